@@ -1,0 +1,10 @@
+Imports System.Data.SqlClient
+Imports Sylania_Encriptacion_Lib.CLib
+
+''' <summary>
+''' Has no members, so an instance holds no data and no behaviour.
+''' </summary>
+Public Class oAP_TABLA_TARIFARIO_PORCENTAJES
+
+
+End Class

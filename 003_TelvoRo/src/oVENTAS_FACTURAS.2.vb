@@ -1,0 +1,286 @@
+Partial Public Class oVENTAS_FACTURAS
+
+    ''' <summary>
+    ''' All statements run on the caller's transaction, so SQL Server can roll back the table and
+    ''' any indexes already made if a later statement throws. The table must not exist beforehand,
+    ''' or the first command fails.
+    ''' </summary>
+    Public Shared Sub CREATE(ByVal trs As SqlClient.SqlTransaction)
+
+        Dim SQL As String
+        ' The primary key is (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO), so REGISTRO repeats across
+        ' companies and locals. NUMERO_LOCAL has no nullability stated, and SQL Server makes
+        ' primary-key columns NOT NULL, so it rejects NULL despite how it is declared.
+        SQL = "CREATE TABLE VENTAS_FACTURAS " & _
+                    "(REGISTRO_CUIT INT NOT NULL, " & _
+                    "NUMERO_LOCAL TINYINT, " & _
+                    "REGISTRO INTEGER NOT NULL, " & _
+                    "REGISTRO_PRIMER_EJEMPLAR INT, " & _
+                    "TIPO_FORMA_EMISION TINYINT, " & _
+                    "TIPO_REGIMEN_FACTURACION TINYINT, " & _
+                    "TIPO_INTERNO TINYINT, " & _
+                    "CONDICION_IVA_EMPRESA TINYINT, " & _
+                    "FECHA DATETIME, " & _
+                    "TIPO_COMPROBANTE SMALLINT, " & _
+                    "LETRA NVARCHAR(1), " & _
+                    "NUMERO1 INT, " & _
+                    "NUMERO2 INT, " & _
+                    "NUMERO2_HASTA INT, " & _
+                    "NUMERO_LOCAL_FACTURA TINYINT, " & _
+                    "REGISTRO_FACTURA INT, " & _
+                    "REGISTRO_PRESUPUESTO INT, " & _
+                    "NUMERO_CLIENTE INT, " & _
+                    "NOMBRE NVARCHAR(50), " & _
+                    "TIPO_DOCUMENTO SMALLINT, " & _
+                    "NUMERO_DOCUMENTO NVARCHAR(15), " & _
+                    "CONDICION_IVA TINYINT, " & _
+                    "CALLE NVARCHAR(50), " & _
+                    "NUMERO_CASA NVARCHAR(6), " & _
+                    "PISO NVARCHAR(5), " & _
+                    "DPTO NVARCHAR(5), " & _
+                    "LOCALIDAD NVARCHAR(50), " & _
+                    "CP NVARCHAR(5), " & _
+                    "CODIGO_PROVINCIA SMALLINT, " & _
+                    "MAIL NVARCHAR(255), " & _
+                    "CONDICION_VENTA TINYINT, " & _
+                    "TIPO_CONCEPTO_FE TINYINT, " & _
+                    "FECHA_DESDE DATETIME, " & _
+                    "FECHA_HASTA DATETIME, " & _
+                    "FECHA_VENCE DATETIME, " & _
+                    "PORCENTAJE_DESCUENTO REAL, " & _
+                    "IMPORTE_DESCUENTO MONEY, " & _
+                    "IMPORTE_GRAVADO MONEY, " & _
+                    "IMPORTE_EXENTO MONEY, " & _
+                    "IMPORTE_NO_GRAVADO MONEY, " & _
+                    "IMPORTE_IVA MONEY, " & _
+                    "IMPORTE_PERCEPCION_IVA_NO_CATEGORIZADO MONEY, " & _
+                    "IMPORTE_PERCEPCION_IVA MONEY, " & _
+                    "IMPORTE_PERCEPCION_IIBB MONEY, " & _
+                    "IMPORTE_PERCEPCION_MUNICIPAL MONEY, " & _
+                    "IMPORTE_IMPUESTOS_INTERNOS MONEY, " & _
+                    "IMPORTE_IMPUESTO_ICLYGN MONEY, " & _
+                    "IMPORTE_IMPUESTO_TH MONEY, " & _
+                    "IMPORTE_TASA_FORESTAL MONEY, " & _
+                    "IMPORTE_OTROS_TRIBUTOS MONEY, " & _
+                    "IMPORTE_TOTAL MONEY, " & _
+                    "IMPORTE_CONTADO MONEY, " & _
+                    "REDONDEO_CONTABLE MONEY, " & _
+                    "REDONDEO_FISCAL MONEY, " & _
+                    "CODIGO_PERCEPCION_IVA SMALLINT, " & _
+                    "CODIGO_PERCEPCION_IIBB SMALLINT, " & _
+                    "CODIGO_PERCEPCION_MUNICIPAL SMALLINT, " & _
+                    "DESCRIPCION NVARCHAR(200), " & _
+                    "NUMERO_VENDEDOR INT, " & _
+                    "TIPO_CONTROL_ENTREGA TINYINT, " & _
+                    "NUMERO_ALMACEN SMALLINT, " & _
+                    "IMPORTE_PAGADO MONEY, " & _
+                    "IMPORTE_OTROS_CREDITOS MONEY, " & _
+                    "NUMERO_CAEI NVARCHAR(20), " & _
+                    "FECHA_VENCE_CAEI DATETIME, " & _
+                    "FE_FECHA_MAIL DATE, " & _
+                    "FE_CODIGO_CFNC08 BIT, " & _
+                    "FE_CODIGO_CFNC09 BIT, " & _
+                    "FE_CODIGO_CFNC10 BIT, " & _
+                    "HOJA TINYINT, " & _
+                    "HOJAS TINYINT, " & _
+                    "NUMERO_CAJA SMALLINT, " & _
+                    "NUMERO_CIERRE_CAJA INT, " & _
+                    "INCOBRABLE BIT, " & _
+                    "TIPO_ESTADO_FACTURA_CREDITO TINYINT, " & _
+                    "ANULADO BIT, " & _
+                    "FECHA_ANULADO DATE, " & _
+                    "TIPO_MONEDA TINYINT, " & _
+                    "COTIZACION_MONEDA MONEY, " & _
+                    "TIPO_COBRANZA_FACTURA_CREDITO TINYINT, " & _
+                    "NUMERO_UNIDAD_NEGOCIO TINYINT, " & _
+                    "NUMERO_ESTABLECIMIENTO SMALLINT, " & _
+                    "CODIGO_ESTADO SMALLINT, " & _
+                    "VENDEDOR_NUMERO_PROVEEDOR INTEGER, " & _
+                    "VENDEDOR_IMPORTE_TOTAL MONEY, " & _
+                    "VENDEDOR_IMPORTE_FACTURADO MONEY, " & _
+                    "BORRADO BIT, " & _
+                    "F_ALTA DATETIME, " & _
+                    "F_MODI DATETIME, " & _
+                    "F_BORR DATETIME, " & _
+                    "USUARIO NVARCHAR(30), " & _
+                    "TERMINAL NVARCHAR(50), " & _
+                    "FLAG_ARCHIVAR BIT, " & _
+                    "NUMERO_TRANSMISION INT, " & _
+                    "VER NVARCHAR(20), " & _
+                    "CONSTRAINT PK_VENTAS_FACTURAS PRIMARY KEY (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO))"
+
+        Using cmd As New SqlClient.SqlCommand(SQL, trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        ' Every index leads with REGISTRO_CUIT to match queries filtered by company first. The
+        ' table has to be created before this point, which is why the CREATE TABLE runs ahead of
+        ' the indexes.
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_NUMERO1_TIPO_COMPROBANTE_NUMERO2 ON VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO1, TIPO_COMPROBANTE, NUMERO2)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_TIPO_DOCUMENTO_NUMERO_DOCUMENTO ON VENTAS_FACTURAS (REGISTRO_CUIT, TIPO_DOCUMENTO, NUMERO_DOCUMENTO)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_FECHA ON VENTAS_FACTURAS (REGISTRO_CUIT, FECHA)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_NUMERO_CLIENTE ON VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO_CLIENTE)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_REGISTRO_FACTURA ON VENTAS_FACTURAS (REGISTRO_CUIT, REGISTRO_FACTURA)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_REGISTRO_PRESUPUESTO ON VENTAS_FACTURAS (REGISTRO_CUIT, REGISTRO_PRESUPUESTO)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_FLAG_ARCHIVAR ON VENTAS_FACTURAS (REGISTRO_CUIT, FLAG_ARCHIVAR)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_NUMERO_ESTABLECIMIENTO ON VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO_ESTABLECIMIENTO)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_NUMERO_ALMACEN ON VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO_ALMACEN)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+        Using cmd As New SqlClient.SqlCommand("CREATE INDEX IX_VENTAS_FACTURAS_NUMERO_CAJA_NUMERO_CIERRE_CAJA ON VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO_CAJA, NUMERO_CIERRE_CAJA)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
+        End Using
+
+    End Sub
+
+    ''' <summary>
+    ''' This returns the full listing SELECT for the chosen currency and builds it afresh on each
+    ''' read.
+    ''' </summary>
+    Public Overloads Shared ReadOnly Property SQL(ByVal tipo_conversion_monetaria As mTiposGeneral.TiposConversionMonetariaENUM) As String
+
+        Get
+
+            ' This holds the source that the rest of the query reads as the alias VENTAS_FACTURAS.
+            ' It must yield every column of VENTAS_FACTURAS, because the query selects
+            ' VENTAS_FACTURAS.* and many named columns.
+            Dim SQL_TABLA_VENTAS_FACTURAS As String
+
+            ' Only MonedaEmision selects the issuing-currency source. Every other enum value falls
+            ' back to local currency.
+            If tipo_conversion_monetaria = mTiposGeneral.TiposConversionMonetariaENUM.MonedaEmision Then
+                SQL_TABLA_VENTAS_FACTURAS = SQL_MONEDA_EMISION
+            Else
+                SQL_TABLA_VENTAS_FACTURAS = SQL_MONEDA_LOCAL
+            End If
+
+            ' Each MONTO_ column is zeroed unless ANULADO = 0, so summing them over a listing
+            ' leaves out voided invoices. A NULL ANULADO also fails the test and gives 0, yet
+            ' CARACTER_ANULADO shows blank for it. IMPORTE_SALDO and IMPORTE_CUENTA_CORRIENTE are
+            ' not gated, so they keep their values on voided rows.
+            SQL = "SELECT " & vbCrLf & _
+                         "VENTAS_FACTURAS.*, " & vbCrLf & _
+                         "ISNULL(LTRIM(STR(VENTAS_FACTURAS.NUMERO_CLIENTE)), '') + VENTAS_FACTURAS.NOMBRE + TIPOS_DOCUMENTO.DESCRIPCION + ISNULL(VENTAS_FACTURAS.NUMERO_DOCUMENTO, '') + ISNULL(TIPOS_PROVINCIA.NOMBRE, '') + VENTAS_FACTURAS.DESCRIPCION + TIPOS_CONDICION_IVA_CLIENTES.DESCRIPCION + TIPOS_CONDICION_VENTA.DESCRIPCION + RIGHT('00000' + LTRIM(STR(VENTAS_FACTURAS.NUMERO1)), 5) + RIGHT('00000000' + LTRIM(STR(VENTAS_FACTURAS.NUMERO2)), 8) + TIPOS_COMPROBANTE.DESCRIPCION  AS TEXTO_BUSCAR, " & vbCrLf & _
+                         "TIPOS_COMPROBANTE.DESCRIPCION_CORTA + ' ' + RIGHT('00000' + LTRIM(STR(VENTAS_FACTURAS.NUMERO1)), 5) + ' - ' + RIGHT('00000000' + LTRIM(STR(VENTAS_FACTURAS.NUMERO2)), 8) AS NUMERO_FACTURA, " & vbCrLf & _
+                         "RIGHT('000' + LTRIM(STR(VENTAS_FACTURAS.NUMERO_LOCAL)), 3) + STR(VENTAS_FACTURAS.REGISTRO) AS CLAVE_UNICA, " & vbCrLf & _
+                         "LTRIM(STR(YEAR(VENTAS_FACTURAS.FECHA))) + '/' + RIGHT('00' + LTRIM(STR(MONTH(VENTAS_FACTURAS.FECHA))), 2) AS MES," & vbCrLf & _
+                         "TABLA_CLIENTES.NOMBRE AS NOMBRE_CLIENTE, " & vbCrLf & _
+                         "TABLA_ALMACENES.DESCRIPCION AS DESCRIPCION_ALMACEN, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 1 THEN '√' ELSE '' END AS CARACTER_ANULADO, " & vbCrLf & _
+                         "TIPOS_COMPROBANTE.TIPO_AFIP, " & vbCrLf & _
+                         "TIPOS_COMPROBANTE.DESCRIPCION AS DESCRIPCION_TIPO_COMPROBANTE, " & vbCrLf & _
+                         "TIPOS_COMPROBANTE.DESCRIPCION_CORTA AS DESCRIPCION_CORTA_TIPO_COMPROBANTE, " & vbCrLf & _
+                         "TIPOS_DOCUMENTO.DESCRIPCION AS DESCRIPCION_TIPO_DOCUMENTO, " & vbCrLf & _
+                         "TIPOS_CONDICION_IVA_CLIENTES.DESCRIPCION_CORTA AS DESCRIPCION_CORTA_CONDICION_IVA, " & vbCrLf & _
+                         "TIPOS_CONDICION_IVA_CLIENTES.DESCRIPCION AS DESCRIPCION_CONDICION_IVA, " & vbCrLf & _
+                         "TIPOS_CONCEPTO_FE.DESCRIPCION AS DESCRIPCION_TIPO_CONCEPTO_FE, " & vbCrLf & _
+                         "TIPOS_CONDICION_VENTA.DESCRIPCION AS DESCRIPCION_CONDICION_VENTA, " & vbCrLf & _
+                         "TIPOS_PROVINCIA.NOMBRE AS NOMBRE_PROVINCIA, " & vbCrLf & _
+                         "TIPOS_FORMA_EMISION_FACTURA.DESCRIPCION AS DESCRIPCION_TIPO_FORMA_EMISION, " & vbCrLf & _
+                         "TIPOS_REGIMEN_FACTURACION.DESCRIPCION AS DESCRIPCION_REGIMEN_FACTURACION,  " & vbCrLf & _
+                         "TIPOS_CONTROL_ENTREGA_FACTURA.DESCRIPCION AS DESCRIPCION_TIPO_CONTROL_ENTREGA, " & vbCrLf & _
+                         "TIPOS_ESTADO_FACTURA_CREDITO.DESCRIPCION AS DESCRIPCION_ESTADO_FACTURA_CREDITO," & vbCrLf & _
+                         "TABLA_VENDEDORES.NOMBRE AS NOMBRE_VENDEDOR, " & vbCrLf & _
+                         "TABLA_ESTADOS_VENTAS_FACTURAS.DESCRIPCION AS DESCRIPCION_CODIGO_ESTADO," & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_GRAVADO ELSE 0 END AS MONTO_GRAVADO, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_EXENTO ELSE 0 END AS MONTO_EXENTO, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_IVA ELSE 0 END AS MONTO_IVA, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_NO_GRAVADO ELSE 0 END AS MONTO_NO_GRAVADO, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_PERCEPCION_IVA ELSE 0 END AS MONTO_PERCEPCION_IVA, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_PERCEPCION_IIBB ELSE 0 END AS MONTO_PERCEPCION_IIBB, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_PERCEPCION_MUNICIPAL ELSE 0 END AS MONTO_PERCEPCION_MUNICIPAL, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_IMPUESTOS_INTERNOS ELSE 0 END AS MONTO_IMPUESTOS_INTERNOS, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_IMPUESTO_ICLYGN ELSE 0 END AS MONTO_IMPUESTO_ICLYGN, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_IMPUESTO_TH ELSE 0 END AS MONTO_IMPUESTO_TH, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_PERCEPCION_IVA_NO_CATEGORIZADO ELSE 0 END AS MONTO_PERCEPCION_IVA_NO_CATEGORIZADO, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_TASA_FORESTAL ELSE 0 END AS MONTO_TASA_FORESTAL, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_OTROS_TRIBUTOS ELSE 0 END AS MONTO_OTROS_TRIBUTOS, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_TOTAL ELSE 0 END AS MONTO_TOTAL, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_PAGADO ELSE 0 END AS MONTO_PAGADO, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_OTROS_CREDITOS ELSE 0 END AS MONTO_OTROS_CREDITOS, " & vbCrLf & _
+                         "CASE WHEN VENTAS_FACTURAS.ANULADO = 0 THEN VENTAS_FACTURAS.IMPORTE_TOTAL - VENTAS_FACTURAS.IMPORTE_PAGADO - VENTAS_FACTURAS.IMPORTE_OTROS_CREDITOS ELSE 0 END AS MONTO_SALDO, " & vbCrLf & _
+                         "VENTAS_FACTURAS.IMPORTE_TOTAL - VENTAS_FACTURAS.IMPORTE_CONTADO AS IMPORTE_CUENTA_CORRIENTE, " & vbCrLf & _
+                         "VENTAS_FACTURAS.IMPORTE_TOTAL - VENTAS_FACTURAS.IMPORTE_PAGADO - VENTAS_FACTURAS.IMPORTE_OTROS_CREDITOS AS IMPORTE_SALDO, " & vbCrLf & _
+                         "VENTAS_FACTURAS2.LETRA + ' ' + RIGHT('00000' + LTRIM(STR(VENTAS_FACTURAS2.NUMERO1)), 5) + ' - ' + RIGHT('00000000' + LTRIM(STR(VENTAS_FACTURAS2.NUMERO2)), 8) AS NUMERO_FACTURA_REGISTRO_FACTURA, " & vbCrLf & _
+                         "(SELECT COUNT(DISTINCT REGISTRO_REMITO) FROM VENTAS_FACTURAS_REMITOS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND REGISTRO = VENTAS_FACTURAS.REGISTRO) AS COUNT_VENTAS_FACTURAS_REMITOS, " & vbCrLf & _
+                         "'X ' + RIGHT('00000' + LTRIM(STR(VENTAS_PRESUPUESTOS.NUMERO1)), 5) + ' - ' + RIGHT('00000000' + LTRIM(STR(VENTAS_PRESUPUESTOS.NUMERO2)), 8) AS NUMERO_PRESUPUESTO, " & vbCrLf & _
+                         "TABLA_CAJAS.DESCRIPCION AS DESCRIPCION_CAJA, " & vbCrLf & _
+                         "(" & SQL_COMPROBANTES_ASOCIADOS & ") AS COMPROBANTES_ASOCIADOS, " & vbCrLf & _
+                         "(" & SQL_NUMERO_RECIBO & ") AS NUMERO_RECIBO, " & vbCrLf & _
+                         "(" & SQL_FECHA_RECIBO & ") AS FECHA_RECIBO,  " & vbCrLf & _
+                         "(" & SQL_NUMERO_REMITOS1 & ") + ' AL ' + ( " & SQL_NUMERO_REMITOS2 & ") AS NUMEROS_REMITOS,  " & vbCrLf & _
+                         "(" & SQL_NUMERO_PEDIDOS1 & ") + ' AL ' + ( " & SQL_NUMERO_PEDIDOS2 & ") AS NUMEROS_PEDIDOS,  " & vbCrLf & _
+                         "(" & SQL_NUMERO_CIERRE_Z & ") AS NUMERO2_CIERRE_Z, " & vbCrLf & _
+                         "TABLA_UNIDADES_NEGOCIO.DESCRIPCION AS DESCRIPCION_UNIDAD_NEGOCIO,  " & vbCrLf & _
+                         "TABLA_LOCALES.DESCRIPCION AS DESCRIPCION_LOCAL,  " & vbCrLf & _
+                         "TABLA_ESTABLECIMIENTOS.DESCRIPCION AS DESCRIPCION_ESTABLECIMIENTO," & vbCrLf & _
+                         "LTRIM(STR(TABLA_PROVEEDORES.NUMERO)) + ' - ' + TABLA_PROVEEDORES.NOMBRE AS VENDEDOR_NOMBRE_PROVEEDOR," & vbCrLf & _
+                         "VENTAS_FACTURAS.VENDEDOR_IMPORTE_TOTAL - VENTAS_FACTURAS.VENDEDOR_IMPORTE_FACTURADO AS VENDEDOR_IMPORTE_SALDO," & vbCrLf & _
+                         "VENTAS_FACTURAS.IMPORTE_TOTAL - VENTAS_FACTURAS.VENDEDOR_IMPORTE_TOTAL AS TOTAL_NETO_VENDEDOR," & vbCrLf & _
+                         "TIPOS_MONEDA.SIGNO AS SIGNO_MONEDA," & vbCrLf & _
+                         "TIPOS_COBRANZA_FACTURA_CREDITO.VALOR AS VALOR_TIPO_COBRANZA_FACTURA_CREDITO," & vbCrLf & _
+                         "(SELECT ISNULL(SUM(IMPORTE_GRAVADO), 0) FROM VENTAS_FACTURAS_ITEMS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL AND REGISTRO = VENTAS_FACTURAS.REGISTRO AND VENTAS_FACTURAS_ITEMS.TIPO_PORCENTAJE_IVA = " & CByte(mTiposGeneral.TiposPorcentajeIVA.iva_21) & ") AS IMPORTE_GRAVADO_210, " & vbCrLf & _
+                         "(SELECT ISNULL(SUM(IMPORTE_GRAVADO), 0) FROM VENTAS_FACTURAS_ITEMS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL AND REGISTRO = VENTAS_FACTURAS.REGISTRO AND VENTAS_FACTURAS_ITEMS.TIPO_PORCENTAJE_IVA = " & CByte(mTiposGeneral.TiposPorcentajeIVA.iva_10_5) & ") AS IMPORTE_GRAVADO_105, " & vbCrLf & _
+                         "(SELECT ISNULL(SUM(IMPORTE_GRAVADO), 0) FROM VENTAS_FACTURAS_ITEMS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL AND REGISTRO = VENTAS_FACTURAS.REGISTRO AND VENTAS_FACTURAS_ITEMS.TIPO_PORCENTAJE_IVA = " & CByte(mTiposGeneral.TiposPorcentajeIVA.iva_27) & ") AS IMPORTE_GRAVADO_270," & vbCrLf & _
+                         "(SELECT ISNULL(SUM(IMPORTE_GRAVADO), 0) FROM VENTAS_FACTURAS_ITEMS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL AND REGISTRO = VENTAS_FACTURAS.REGISTRO AND VENTAS_FACTURAS_ITEMS.TIPO_PORCENTAJE_IVA = " & CByte(mTiposGeneral.TiposPorcentajeIVA.iva_2_5) & ") AS IMPORTE_GRAVADO_025, " & vbCrLf & _
+                         "(SELECT ISNULL(SUM(IMPORTE_GRAVADO), 0) FROM VENTAS_FACTURAS_ITEMS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL AND REGISTRO = VENTAS_FACTURAS.REGISTRO AND VENTAS_FACTURAS_ITEMS.TIPO_PORCENTAJE_IVA = " & CByte(mTiposGeneral.TiposPorcentajeIVA.iva_5) & ") AS IMPORTE_GRAVADO_050, " & vbCrLf & _
+                         "(SELECT ISNULL(SUM(IMPORTE_GRAVADO), 0) FROM VENTAS_FACTURAS_ITEMS WHERE REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL AND REGISTRO = VENTAS_FACTURAS.REGISTRO AND VENTAS_FACTURAS_ITEMS.TIPO_PORCENTAJE_IVA = " & CByte(mTiposGeneral.TiposPorcentajeIVA.iva_0) & ") AS IMPORTE_GRAVADO_000 " & vbCrLf & _
+                         "FROM (" & SQL_TABLA_VENTAS_FACTURAS & ") AS VENTAS_FACTURAS  " & vbCrLf & _
+                         "LEFT JOIN TABLA_CLIENTES ON TABLA_CLIENTES.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_CLIENTES.NUMERO = VENTAS_FACTURAS.NUMERO_CLIENTE  " & vbCrLf & _
+                         "LEFT JOIN VENTAS_FACTURAS AS VENTAS_FACTURAS2 ON VENTAS_FACTURAS2.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND VENTAS_FACTURAS2.NUMERO_LOCAL = VENTAS_FACTURAS.NUMERO_LOCAL_FACTURA AND VENTAS_FACTURAS2.REGISTRO = VENTAS_FACTURAS.REGISTRO_FACTURA  " & vbCrLf & _
+                         "LEFT JOIN VENTAS_PRESUPUESTOS ON VENTAS_PRESUPUESTOS.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND VENTAS_PRESUPUESTOS.REGISTRO = VENTAS_FACTURAS.REGISTRO_PRESUPUESTO  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_COMPROBANTE ON TIPOS_COMPROBANTE.TIPO = VENTAS_FACTURAS.TIPO_COMPROBANTE  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_DOCUMENTO ON TIPOS_DOCUMENTO.TIPO = VENTAS_FACTURAS.TIPO_DOCUMENTO  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_CONDICION_IVA_CLIENTES ON TIPOS_CONDICION_IVA_CLIENTES.TIPO = VENTAS_FACTURAS.CONDICION_IVA  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_CONDICION_VENTA ON TIPOS_CONDICION_VENTA.TIPO = VENTAS_FACTURAS.CONDICION_VENTA  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_CONCEPTO_FE ON TIPOS_CONCEPTO_FE.TIPO = VENTAS_FACTURAS.TIPO_CONCEPTO_FE  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_FORMA_EMISION_FACTURA ON TIPOS_FORMA_EMISION_FACTURA.TIPO = VENTAS_FACTURAS.TIPO_FORMA_EMISION  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_REGIMEN_FACTURACION ON TIPOS_REGIMEN_FACTURACION.TIPO = VENTAS_FACTURAS.TIPO_REGIMEN_FACTURACION  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_PROVINCIA ON TIPOS_PROVINCIA.CODIGO = VENTAS_FACTURAS.CODIGO_PROVINCIA  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_CONTROL_ENTREGA_FACTURA ON TIPOS_CONTROL_ENTREGA_FACTURA.TIPO = VENTAS_FACTURAS.TIPO_CONTROL_ENTREGA  " & vbCrLf & _
+                         "LEFT JOIN TIPOS_ESTADO_FACTURA_CREDITO ON TIPOS_ESTADO_FACTURA_CREDITO.TIPO = VENTAS_FACTURAS.TIPO_ESTADO_FACTURA_CREDITO " & vbCrLf & _
+                         "LEFT JOIN TIPOS_MONEDA ON TIPOS_MONEDA.TIPO = VENTAS_FACTURAS.TIPO_MONEDA " & vbCrLf & _
+                         "LEFT JOIN TABLA_VENDEDORES ON TABLA_VENDEDORES.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_VENDEDORES.NUMERO = VENTAS_FACTURAS.NUMERO_VENDEDOR  " & vbCrLf & _
+                         "LEFT JOIN TABLA_CAJAS ON TABLA_CAJAS.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_CAJAS.NUMERO = VENTAS_FACTURAS.NUMERO_CAJA  " & vbCrLf & _
+                         "LEFT JOIN TABLA_LOCALES ON TABLA_LOCALES.NUMERO = VENTAS_FACTURAS.NUMERO_LOCAL  " & vbCrLf & _
+                         "LEFT JOIN TABLA_PUNTOS_VENTA ON TABLA_PUNTOS_VENTA.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_PUNTOS_VENTA.NUMERO = VENTAS_FACTURAS.NUMERO1  " & vbCrLf & _
+                         "LEFT JOIN TABLA_UNIDADES_NEGOCIO ON TABLA_UNIDADES_NEGOCIO.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_UNIDADES_NEGOCIO.NUMERO = VENTAS_FACTURAS.NUMERO_UNIDAD_NEGOCIO  " & vbCrLf & _
+                         "LEFT JOIN TABLA_ALMACENES ON TABLA_ALMACENES.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_ALMACENES.NUMERO = VENTAS_FACTURAS.NUMERO_ALMACEN  " & vbCrLf & _
+                         "LEFT JOIN TABLA_ESTABLECIMIENTOS ON TABLA_ESTABLECIMIENTOS.NUMERO = VENTAS_FACTURAS.NUMERO_ESTABLECIMIENTO " & vbCrLf & _
+                         "LEFT JOIN TABLA_ESTADOS_VENTAS_FACTURAS ON TABLA_ESTADOS_VENTAS_FACTURAS.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_ESTADOS_VENTAS_FACTURAS.CODIGO = VENTAS_FACTURAS.CODIGO_ESTADO" & vbCrLf & _
+                         "LEFT JOIN TABLA_PROVEEDORES ON TABLA_PROVEEDORES.REGISTRO_CUIT = VENTAS_FACTURAS.REGISTRO_CUIT AND TABLA_PROVEEDORES.NUMERO = VENTAS_FACTURAS.VENDEDOR_NUMERO_PROVEEDOR" & vbCrLf & _
+                         "LEFT JOIN TIPOS_COBRANZA_FACTURA_CREDITO ON TIPOS_COBRANZA_FACTURA_CREDITO.TIPO = VENTAS_FACTURAS.TIPO_COBRANZA_FACTURA_CREDITO" & vbCrLf & _
+                         ""
+
+            Return SQL
+
+        End Get
+
+    End Property
+
+End Class

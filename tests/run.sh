@@ -1,0 +1,32 @@
+#!/usr/bin/env bash
+# Builds the whole solution and runs the tests under Mono (with Xvfb for the forms).
+# Usage, from the repository root: bash tests/run.sh
+set -euo pipefail
+cd "$(dirname "$0")/.."
+dotnet build ELVEDOR.sln -nologo -v:q
+export MONO_IOMAP=all
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  XVFB_PID=$!
+  trap 'kill $XVFB_PID 2>/dev/null || true' EXIT
+  export DISPLAY=:99
+fi
+RUNNER=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
+status=0
+for dll in tests/*/bin/Debug/net48/*.Tests.dll tests/Tests/bin/Debug/net48/Tests.dll; do
+  [ -f "$dll" ] || continue
+  mono "$RUNNER" "$dll" -noshadow -xml "${dll%.dll}.xml" || status=1
+done
+# The closing line: totals over every test assembly.
+python3 - tests <<'PY'
+import glob, sys, xml.etree.ElementTree as ET
+p = f = s = 0
+for x in glob.glob(sys.argv[1] + "/*/bin/Debug/net48/*.xml"):
+    try:
+        for a in ET.parse(x).getroot().iter("assembly"):
+            p += int(a.get("passed", 0)); f += int(a.get("failed", 0)) + int(a.get("errors", 0)); s += int(a.get("skipped", 0))
+    except ET.ParseError:
+        pass
+print(f"{p} passed, {f} failed, {s} skipped")
+PY
+exit $status

@@ -233,11 +233,15 @@ Class Conexion
         If st.Sql Is Nothing Then o.Done(fin, mas, 0, 0) : Continue For
         Using c As New MySqlCommand(st.Sql, Db), r = c.ExecuteReader()
           If r.FieldCount > 0 Then
-            o.Done(fin, mas Or &H10, &HC1, Resultado(o, r))
+            Dim filas As New Salida, n = Resultado(filas, r)
+            o.B(filas.M.ToArray()) : o.Done(fin, mas Or &H10, &HC1, n)
           Else
             r.Close()
             If st.Usar IsNot Nothing Then o.Env(1, Salida.BVarBytes(st.Usar), Salida.BVarBytes(BaseActual)) : BaseActual = st.Usar
-            If st.Ddl Then Traductor.Olvidar() : o.Done(fin, mas, 0, 0) Else o.Done(fin, mas Or &H10, st.Comando, r.RecordsAffected)
+            If Not st.Ddl Then o.Done(fin, mas Or &H10, st.Comando, r.RecordsAffected) : Continue For
+            ' MariaDB commits before and after DDL: the rest of the client's transaction goes on in a new one.
+            Traductor.Olvidar() : o.Done(fin, mas, 0, 0)
+            If trsActual <> 0 Then Sql("START TRANSACTION")
           End If
         End Using
       Next
@@ -262,15 +266,15 @@ Class Conexion
     o.B(&H81) : o.U16(n)
     For i = 0 To n - 1
       Dim t = r.GetFieldType(i), j = i, calculada = String.IsNullOrEmpty(TryCast(esquema.Rows(i)("BaseColumnName"), String))
-      Dim cabe = filas.All(Function(f) IsDBNull(f(j)) OrElse (CDec(f(j)) >= Integer.MinValue AndAlso CDec(f(j)) <= Integer.MaxValue AndAlso CDec(f(j)) = Decimal.Truncate(CDec(f(j)))))
+      Dim cabe = Function() calculada AndAlso filas.All(Function(f) IsDBNull(f(j)) OrElse (CDec(f(j)) >= Integer.MinValue AndAlso CDec(f(j)) <= Integer.MaxValue AndAlso CDec(f(j)) = Decimal.Truncate(CDec(f(j)))))
       escalas(i) = CByte(Math.Min(10, If(IsDBNull(esquema.Rows(i)("NumericScale")), 0, CInt(esquema.Rows(i)("NumericScale")))))
       Select Case Type.GetTypeCode(t)
         Case TypeCode.Boolean : tipos(i) = "b"c
         Case TypeCode.Byte : tipos(i) = "1"c
         Case TypeCode.SByte, TypeCode.Int16 : tipos(i) = "2"c
         Case TypeCode.UInt16, TypeCode.Int32 : tipos(i) = "4"c
-        Case TypeCode.UInt32, TypeCode.Int64, TypeCode.UInt64 : tipos(i) = If(calculada AndAlso cabe, "4"c, "8"c) ' COUNT(*), MAX(x)+1: int
-        Case TypeCode.Decimal : tipos(i) = If(calculada AndAlso escalas(i) = 0 AndAlso cabe, "4"c, "m"c)             ' SUM(int): int
+        Case TypeCode.UInt32, TypeCode.Int64, TypeCode.UInt64 : tipos(i) = If(cabe(), "4"c, "8"c) ' COUNT(*), MAX(x)+1: int
+        Case TypeCode.Decimal : tipos(i) = If(escalas(i) = 0 AndAlso cabe(), "4"c, "m"c)             ' SUM(int): int
         Case TypeCode.Single : tipos(i) = "f"c
         Case TypeCode.Double : tipos(i) = "d"c
         Case TypeCode.DateTime : tipos(i) = "t"c

@@ -18,6 +18,7 @@ Class Conexion
   Private ReadOnly sesiones As New Dictionary(Of Integer, Sesion)
   Private mars As Boolean, tamPaquete As Integer = 4096
   Private baseInicial As String = "master", trsActual As Long
+  Private ReadOnly deshacer As New List(Of String) ' undoes the DDL of the open transaction, as SQL Server rolls it back
   Friend BaseActual As String = "master"
   Friend Db As MySqlConnection
 
@@ -57,6 +58,7 @@ Class Conexion
       If Not TypeOf ex Is IOException AndAlso Not TypeOf ex Is ObjectDisposedException Then Console.WriteLine(ex.ToString())
     Finally
       red.Dispose()
+      If trsActual <> 0 Then Revertir()
       If Db IsNot Nothing Then Db.Dispose()
     End Try
   End Sub
@@ -95,9 +97,21 @@ Class Conexion
 
   ' A reused pooled connection: roll back what was left open and go back to the login's database.
   Private Sub Reiniciar(o As Salida)
-    If trsActual <> 0 Then Sql("ROLLBACK") : trsActual = 0
+    If trsActual <> 0 Then Revertir()
     If BaseActual <> baseInicial Then Sql("USE `" & baseInicial & "`") : BaseActual = baseInicial
     o.Env(18, New Byte() {0}, New Byte() {0})
+  End Sub
+
+  Private Sub Revertir()
+    Sql("ROLLBACK")
+    trsActual = 0
+    For k = deshacer.Count - 1 To 0 Step -1
+      Try
+        Sql(deshacer(k))
+      Catch ex As MySqlException
+      End Try
+    Next
+    deshacer.Clear()
   End Sub
 
   Private Sub PreLogin(s As Sesion, m As Byte())
@@ -200,9 +214,8 @@ Class Conexion
           o.Env(8, Salida.Var(BitConverter.GetBytes(trsActual)), New Byte() {0})
         Case 7, 8
           Dim confirmar = BitConverter.ToUInt16(m, p) = 7
-          Sql(If(confirmar, "COMMIT", "ROLLBACK"))
           o.Env(CByte(If(confirmar, 9, 10)), New Byte() {0}, Salida.Var(BitConverter.GetBytes(trsActual)))
-          trsActual = 0
+          If confirmar Then Sql("COMMIT") : trsActual = 0 : deshacer.Clear() Else Revertir()
         Case Else
           o.Err(50000, 16, "Transaction request not supported by the stand-in.") : o.Done(&HFD, 2, 0, 0) : Return
       End Select
@@ -242,6 +255,7 @@ Class Conexion
             ' MariaDB commits before and after DDL: the rest of the client's transaction goes on in a new one.
             Traductor.Olvidar() : o.Done(fin, mas, 0, 0)
             If trsActual <> 0 Then Sql("START TRANSACTION")
+            If trsActual <> 0 AndAlso st.Deshacer IsNot Nothing Then deshacer.Add(st.Deshacer)
           End If
         End Using
       Next

@@ -13,7 +13,7 @@ Class TraduccionException
 End Class
 
 Class Sentencia
-  Public Sql As String, Comando As Integer, Ddl As Boolean, Usar As String
+  Public Sql As String, Comando As Integer, Ddl As Boolean, Usar As String, Deshacer As String
 End Class
 
 ' A token: W word, N number, S string literal, L other literal, O operator, G parenthesised group (Hijos).
@@ -80,6 +80,9 @@ Class Traductor
     If l(0).Es("DELETE") AndAlso Not dos.Es("FROM") Then l.Insert(1, New Nodo("W"c, "FROM"))
     Procesar(l, l(0).Es("CREATE", "ALTER") AndAlso dos.Es("TABLE"))
     s.Sql = Texto(l)
+    Dim k = l.FindIndex(Function(n) n.Es("ON"))
+    If l(0).Es("CREATE") AndAlso l(1).Es("TABLE") Then s.Deshacer = "DROP TABLE IF EXISTS " & l(2).Texto
+    If l(0).Es("CREATE") AndAlso l(1).Es("INDEX") AndAlso k > 0 Then s.Deshacer = "DROP INDEX IF EXISTS " & l(2).Texto & " ON " & l(k + 1).Texto
     Return s
   End Function
 
@@ -266,6 +269,16 @@ Class Traductor
     Return sb.ToString()
   End Function
 
+  ' SQL Server names may have 128 characters, MariaDB's 64: a longer one is cut and marked with a hash of the whole.
+  Private Shared Function Corto(nombre As String) As String
+    If nombre.Length <= 64 Then Return nombre
+    Dim h As UInteger = 2166136261UI
+    For Each c In nombre.ToUpperInvariant()
+      h = (h Xor AscW(c)) * 16777619UI
+    Next
+    Return nombre.Substring(0, 55) & "_" & h.ToString("X8")
+  End Function
+
   Private Shared Function Letra(c As Char) As Boolean
     Return Char.IsLetterOrDigit(c) OrElse c = "_"c OrElse c = "#"c OrElse c = "$"c
   End Function
@@ -322,7 +335,7 @@ Class Traductor
         Do While j < n AndAlso Letra(t(j))
           j += 1
         Loop
-        cur.Add(New Nodo("W"c, t.Substring(i, j - i)))
+        cur.Add(New Nodo("W"c, Corto(t.Substring(i, j - i))))
       ElseIf c = "("c Then
         Dim g As New Nodo("G"c, "", New List(Of Nodo))
         cur.Add(g) : pila.Push(cur) : cur = g.Hijos

@@ -90,12 +90,15 @@ Class Traductor
     For Each n In l
       If n.Tipo = "G"c Then Procesar(n.Hijos, ddl)
     Next
+    Dim limite As String = Nothing, k = l.FindIndex(Function(x) x.Es("TOP"))
+    If k > 0 AndAlso k + 1 < l.Count AndAlso l(k + 1).Tipo = "N"c AndAlso l(k - 1).Es("SELECT", "DISTINCT") Then limite = l(k + 1).Texto : l.RemoveRange(k, 2)
     Dim a = 0, j = 0
     Do While j <= l.Count
       If j = l.Count OrElse Frontera(l, j) Then j = Concatenar(l, a, j, ddl) : a = j + 1
       j += 1
     Loop
     Reescribir(l, ddl)
+    If limite IsNot Nothing Then l.Add(New Nodo("W"c, "LIMIT")) : l.Add(New Nodo("N"c, limite))
   End Sub
 
   ' Where a chain of '+' ends: a comma, a comparison, a keyword, or a column alias.
@@ -159,14 +162,13 @@ Class Traductor
   End Function
 
   Private Sub Reescribir(l As List(Of Nodo), ddl As Boolean)
-    Dim limite As String = Nothing, i = 0
+    Dim i = 0
     While i < l.Count
       Dim n = l(i), sig = If(i + 1 < l.Count, l(i + 1), New Nodo("O"c, "")), ant = If(i > 0, l(i - 1), New Nodo("O"c, ""))
       Dim g = sig.Tipo = "G"c, h = If(g, sig.Hijos, Nothing), a = If(g, Partir(h), Nothing)
       If n.Tipo = "W"c Then
         Select Case n.Texto.ToUpperInvariant()
           Case "DBO" : If sig.Op(".") Then l.RemoveRange(i, 2) : Continue While
-          Case "TOP" : If sig.Tipo = "N"c AndAlso ant.Es("SELECT", "DISTINCT") Then limite = sig.Texto : l.RemoveRange(i, 2) : Continue While
           Case "CLUSTERED", "NONCLUSTERED" : l.RemoveAt(i) : Continue While
           Case "ISNULL" : n.Texto = "IFNULL"
           Case "LEN" : If g Then i = Cambiar(l, i, 2, "CHAR_LENGTH(RTRIM(" & Texto(h) & "))") : Continue While
@@ -205,7 +207,6 @@ Class Traductor
       End If
       i += 1
     End While
-    If limite IsNot Nothing Then l.Add(New Nodo("W"c, "LIMIT")) : l.Add(New Nodo("N"c, limite))
   End Sub
 
   ' Column types of CREATE TABLE / ALTER TABLE ADD in MariaDB terms (Nothing: the same).

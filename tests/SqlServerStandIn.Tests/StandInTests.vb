@@ -43,7 +43,6 @@ Public Class StandInTests
   <Fact>
   Public Sub TablaConTodosLosTiposEnUnaTransaccionConLectorAbierto()
     Using cn = Abrir()
-      If Not IsDBNull(New SqlCommand("SELECT OBJECT_ID('PRUEBA_TIPOS')", cn).ExecuteScalar()) Then Call New SqlCommand("DROP TABLE PRUEBA_TIPOS", cn).ExecuteNonQuery()
       Dim trs = cn.BeginTransaction()
       Call New SqlCommand("CREATE TABLE PRUEBA_TIPOS (REGISTRO_CUIT INT NOT NULL, REGISTRO INTEGER NOT NULL, TIPO TINYINT, RENGLON SMALLINT, GRANDE BIGINT, ANULADO BIT, " &
         "IMPORTE MONEY, CANTIDAD DECIMAL, PESO REAL, FACTOR FLOAT, FECHA DATETIME, DIA DATE, NOMBRE NVARCHAR(50), LETRA CHAR(1), DETALLES NVARCHAR(MAX), FORMATO XML, " &
@@ -82,7 +81,7 @@ Public Class StandInTests
       Assert.Equal(4, escalar("SELECT ISNULL(MAX(REGISTRO), 0) + 1 FROM PRUEBA_TIPOS WHERE REGISTRO_CUIT = 7"))
       Assert.Equal(2, New SqlCommand("DELETE PRUEBA_TIPOS WHERE REGISTRO > 1", trs.Connection, trs).ExecuteNonQuery())
       trs.Rollback()
-      Assert.Equal(0, New SqlCommand("SELECT COUNT(*) FROM PRUEBA_TIPOS", cn).ExecuteScalar())
+      Assert.Equal(DBNull.Value, New SqlCommand("SELECT OBJECT_ID('PRUEBA_TIPOS')", cn).ExecuteScalar())
     End Using
   End Sub
 
@@ -90,7 +89,7 @@ Public Class StandInTests
   Public Sub TraduceLasFormasDeTSqlDelPrograma()
     Using cn = Abrir()
       Dim t As New DataTable
-      Using da As New SqlDataAdapter("SELECT TOP 1" & "ISNULL(RIGHT('00000' + LTRIM(STR(@N)), 5), '') AS NUMERO, LTRIM(STR(12.6)) + ' - ' + N'√' AS TEXTO, @N + 1 AS SUMA, " &
+      Using da As New SqlDataAdapter("SELECT TOP 1" & "ISNULL(RIGHT('00000' + LTRIM(STR(@N)), 5), '') + '-' + 'A' AS NUMERO, LTRIM(STR(12.6)) + ' - ' + N'√' AS TEXTO, @N + 1 AS SUMA, " &
           "CONVERT(NVARCHAR, 42) + 'x' AS CONV, CAST('7' AS INT) AS ENTERO, LEN('abc  ') AS LARGO, ISNUMERIC('12') AS NUM, YEAR('20240115') AS ANIO, MONTH(@F) AS MES, " &
           "CASE WHEN 'abc' = 'ABC ' THEN 1 ELSE 0 END AS IGUALES", cn)
         da.SelectCommand.Parameters.AddWithValue("@N", 42)
@@ -98,7 +97,7 @@ Public Class StandInTests
         da.Fill(t)
       End Using
       Dim f = t.Rows(0)
-      Assert.Equal({"00042", "13 - √", "43", "42x", "7", "3", "1", "2024", "3", "1"}, t.Columns.Cast(Of DataColumn).Select(Function(c) f(c).ToString()).ToArray())
+      Assert.Equal({"00042-A", "13 - √", "43", "42x", "7", "3", "1", "2024", "3", "1"}, t.Columns.Cast(Of DataColumn).Select(Function(c) f(c).ToString()).ToArray())
       Assert.Equal(GetType(Integer), t.Columns("SUMA").DataType)
       Assert.Equal(0, New SqlCommand("SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = 'NO_EXISTE'", cn).ExecuteScalar())
     End Using

@@ -1,14 +1,17 @@
 #!/usr/bin/env bash
-# Builds the whole solution and runs the tests under Mono (with Xvfb for the forms).
+# Builds the whole solution, starts the SQL Server stand-in (stubs/) and runs the tests under Mono
+# (with Xvfb for the forms).
 # Usage, from the repository root: bash tests/run.sh
 set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ELVEDOR.sln -nologo -v:q
 export MONO_IOMAP=all
+bash stubs/start-sqlserver-standin.sh
+trap 'bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
   XVFB_PID=$!
-  trap 'kill $XVFB_PID 2>/dev/null || true' EXIT
+  trap 'kill $XVFB_PID 2>/dev/null || true; bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
   export DISPLAY=:99
 fi
 RUNNER=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe

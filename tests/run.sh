@@ -6,13 +6,16 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ELVEDOR.sln -nologo -v:q
 export MONO_IOMAP=all
-bash stubs/start-sqlserver-standin.sh
-trap 'bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
+# Start the stand-in unless one is already running; stop it at the end only if this run started it.
+STOP=true
+if (exec 3<>/dev/tcp/127.0.0.1/${STANDIN_PORT:-14330}) 2>/dev/null; then STOP=: ; else bash stubs/start-sqlserver-standin.sh; fi
+trap '$STOP bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
 if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  DISPLAY_NUM=$((100 + $$ % 500))
+  Xvfb :$DISPLAY_NUM -screen 0 1280x1024x24 >/dev/null 2>&1 &
   XVFB_PID=$!
-  trap 'kill $XVFB_PID 2>/dev/null || true; bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
-  export DISPLAY=:99
+  trap 'kill $XVFB_PID 2>/dev/null || true; $STOP bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
+  export DISPLAY=:$DISPLAY_NUM
 fi
 RUNNER=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
 status=0

@@ -7,7 +7,7 @@ cd "$(dirname "$0")/.."
 dotnet build ELVEDOR.sln -nologo -v:q
 export MONO_IOMAP=all
 # Start the stand-in unless one is already running; stop it at the end only if this run started it.
-STOP=true
+STOP=
 if (exec 3<>/dev/tcp/127.0.0.1/${STANDIN_PORT:-14330}) 2>/dev/null; then STOP=: ; else bash stubs/start-sqlserver-standin.sh; fi
 trap '$STOP bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
 if [ -z "${DISPLAY:-}" ]; then

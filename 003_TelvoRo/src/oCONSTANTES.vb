@@ -195,8 +195,8 @@ Public Class oTIPOS_WEBSERVICES
 
         ' Addresses go in INSERT's parameter order: URLWSAAWSDL, URLWSFEV1, URLWSPADRONA4,
         ' URLWSPADRONA5, URLWSFECRED. A swapped pair is not detected here.
-        INSERT(trs, TiposWebServicesEnum.Codigo_01_Produccion, "Web Services de producción", "https://wsaa.afip.gov.ar/ws/services/LoginCms?WSDL", "https://servicios1.afip.gov.ar/wsfev1/service.asmx?WSDL", "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA4?WSDL", "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA5?WSDL", "https://serviciosjava.afip.gob.ar/wsfecred/FECredService?wsdl")
-        INSERT(trs, TiposWebServicesEnum.Codigo_02_Homologación, "Web Services de homologación", "https://wsaahomo.afip.gov.ar/ws/services/LoginCms?WSDL", "https://wswhomo.afip.gov.ar/wsfev1/service.asmx?WSDL", "https://awshomo.afip.gov.ar/sr-padron/webservices/personaServiceA4?WSDL", "https://awshomo.afip.gov.ar/sr-padron/webservices/personaServiceA5?WSDL", "https://fwshomo.afip.gov.ar/wsfecred/FECredService?wsdl")
+        INSERT(trs, TiposWebServicesEnum.Produccion, "Web Services de producción", "https://wsaa.afip.gov.ar/ws/services/LoginCms?WSDL", "https://servicios1.afip.gov.ar/wsfev1/service.asmx?WSDL", "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA4?WSDL", "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA5?WSDL", "https://serviciosjava.afip.gob.ar/wsfecred/FECredService?wsdl")
+        INSERT(trs, TiposWebServicesEnum.Homologacion, "Web Services de homologación", "https://wsaahomo.afip.gov.ar/ws/services/LoginCms?WSDL", "https://wswhomo.afip.gov.ar/wsfev1/service.asmx?WSDL", "https://awshomo.afip.gov.ar/sr-padron/webservices/personaServiceA4?WSDL", "https://awshomo.afip.gov.ar/sr-padron/webservices/personaServiceA5?WSDL", "https://fwshomo.afip.gov.ar/wsfecred/FECredService?wsdl")
 
     End Sub
 

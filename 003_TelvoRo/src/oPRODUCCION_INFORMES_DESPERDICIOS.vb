@@ -164,7 +164,7 @@ Public Class oPRODUCCION_INFORMES_DESPERDICIOS
 
         ' A report may have no movement (none of its lines qualified), so a 0 result means nothing
         ' to remove.
-        Dim registro_asientos_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovTiposMovimientosStockENUM.informe_desperdicios, mDB.P_NUMERO_LOCAL, registro)
+        Dim registro_asientos_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.InformeDesperdicios, mDB.P_NUMERO_LOCAL, registro)
         If registro_asientos_stock <> 0 Then
             oASIENTOS_STOCK.DELETE(trs, mDB.P_NUMERO_LOCAL, registro_asientos_stock)
         End If
@@ -215,7 +215,7 @@ Public Class oPRODUCCION_INFORMES_DESPERDICIOS
     ''' </summary>
     Public Shared Sub DELETE(trs As SqlClient.SqlTransaction, registro As Integer)
 
-        Dim registro_asientos_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovTiposMovimientosStockENUM.informe_desperdicios, mDB.P_NUMERO_LOCAL, registro)
+        Dim registro_asientos_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.InformeDesperdicios, mDB.P_NUMERO_LOCAL, registro)
         If registro_asientos_stock <> 0 Then
             oASIENTOS_STOCK.DELETE(trs, mDB.P_NUMERO_LOCAL, registro_asientos_stock)
         End If
@@ -430,7 +430,7 @@ Public Class oPRODUCCION_INFORMES_DESPERDICIOS
 
         ' When no line qualifies, no movement header is written at all.
         If ds_asientos.ASIENTOS_STOCK_ITEMS.Count > 0 Then
-            oASIENTOS_STOCK.INSERT(trs, mTiposGeneral.TiposMovimientosStockENUM.InformeDesperdicios, registro, fecha, "DE", "X", numero1, numero2, Integer.MinValue, Integer.MinValue, Short.MinValue, "", "", Integer.MinValue, oTIPOS_MOVIMIENTO_STOCK.SELECT_DESCRIPCION(mTiposGeneral.TiposMovTiposMovimientosStockENUM.informe_desperdicios), Short.MinValue, Integer.MinValue, ds_asientos)
+            oASIENTOS_STOCK.INSERT(trs, mTiposGeneral.TiposMovimientosStockENUM.InformeDesperdicios, registro, fecha, "DE", "X", numero1, numero2, Integer.MinValue, Integer.MinValue, Short.MinValue, "", "", Integer.MinValue, oTIPOS_MOVIMIENTO_STOCK.SELECT_DESCRIPCION(mTiposGeneral.TiposMovimientosStockENUM.InformeDesperdicios), Short.MinValue, Integer.MinValue, ds_asientos)
         End If
 
     End Sub

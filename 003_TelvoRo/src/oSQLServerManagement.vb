@@ -17,7 +17,7 @@ Public Class oSQLServerManagement
     Dim ln_create_database As String
 
     '// Cadena de conexión a SqlServer
-    ln_cadena_conexion_sql_server = "Server=" & NombreServidor & "\" & NombreInstancia & ";Initial Catalog = master; User ID =" & login_name & "; Password =" & password
+    ln_cadena_conexion_sql_server = "Server=" & NombreServidor & IIf(NombreInstancia <> "", "\" & NombreInstancia, "") & ";Initial Catalog = master; User ID =" & login_name & "; Password =" & password
 
     ' With PathDataBase "D:\Data" and NombreBaseDatos "Empresa", the files are D:\Data\Empresa.mdf
     ' and D:\Data\Empresa_log.ldf. The paths are as seen by the SQL Server machine.
@@ -67,7 +67,7 @@ Public Class oSQLServerManagement
     ln_select = "SELECT COUNT(*) FROM DBO.SYSDATABASES WHERE NAME = @NAME"
 
     '// Cadena de conexión a SqlServer
-    ln_cadena_conexion_sql_server = "Server=" & NombreServidor & "\" & NombreInstancia & ";Initial Catalog = master; User ID =" & login_name_sqlserver & "; Password =" & password_sqlserver
+    ln_cadena_conexion_sql_server = "Server=" & NombreServidor & IIf(NombreInstancia <> "", "\" & NombreInstancia, "") & ";Initial Catalog = master; User ID =" & login_name_sqlserver & "; Password =" & password_sqlserver
 
     Using cnx = New SqlConnection(ln_cadena_conexion_sql_server)
 

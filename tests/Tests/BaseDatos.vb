@@ -59,6 +59,15 @@ Public Module BaseDatos
    End Sub
 
    ''' <summary>
+   ''' A new database (Nueva) with every table of the program and its seeds, built by TelvoRo's
+   ''' routine oARMADO_BASE_DATOS.CREATE, as the program and the example build one.
+   ''' </summary>
+   Public Sub Completa(nombre As String)
+      Nueva(nombre)
+      oARMADO_BASE_DATOS.CREATE()
+   End Sub
+
+   ''' <summary>
    ''' Runs the given work in one transaction on the program's connection and commits it.
    ''' </summary>
    Public Sub EnTransaccion(trabajo As Action(Of SqlTransaction))

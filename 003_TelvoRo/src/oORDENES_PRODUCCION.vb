@@ -459,11 +459,11 @@ Public Class oORDENES_PRODUCCION
         For Each drCOMPRAS As DataRow In dtCOMPRAS.Rows
             Dim drPEDIDOS_REQUERIMIENTOS As DataSetORDENES_PRODUCCION.ORDENES_PRODUCCION_REQUERIMIENTOSRow = dsORDENES_PRODUCCION.ORDENES_PRODUCCION_REQUERIMIENTOS.NewORDENES_PRODUCCION_REQUERIMIENTOSRow
             With drPEDIDOS_REQUERIMIENTOS
-                .CODIGO = drCOMPRAS("CODIGO").ToString
+                .CODIGO = drCOMPRAS("CODIGO_MATERIA_PRIMA").ToString
                 ' Each structure row costs two more queries, one for the description and one for
                 ' the unit.
-                .DESCRIPCION = oTABLA_ITEMS_VENTA.SELECT_DESCRIPCION(drCOMPRAS("CODIGO").ToString, Nothing)
-                .UNIDAD_MEDIDA = oTABLA_ITEMS_VENTA.SELECT_UNIDAD_MEDIDA(drCOMPRAS("CODIGO").ToString, Nothing)
+                .DESCRIPCION = oTABLA_ITEMS_VENTA.SELECT_DESCRIPCION(drCOMPRAS("CODIGO_MATERIA_PRIMA").ToString, Nothing)
+                .UNIDAD_MEDIDA = oTABLA_ITEMS_VENTA.SELECT_UNIDAD_MEDIDA(drCOMPRAS("CODIGO_MATERIA_PRIMA").ToString, Nothing)
                 ' The required quantity is the order quantity times the structure quantity. An
                 ' order for 10 with 2.5 per unit needs 25.
                 .CANTIDAD = cantidad * CType(drCOMPRAS("CANTIDAD"), Decimal)

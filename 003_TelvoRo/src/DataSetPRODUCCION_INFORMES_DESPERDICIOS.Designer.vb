@@ -256,11 +256,12 @@ Partial Public Class DataSetPRODUCCION_INFORMES_DESPERDICIOS
 
         Public Property NUMERO_PROVEEDOR() As Integer
             Get
-                Try
+                ' NullValue of the column: the items store "no supplier" (Integer.MinValue) as NULL.
+                If Me.IsNull(Me.tableITEMS.NUMERO_PROVEEDORColumn) Then
+                    Return Integer.MinValue
+                Else
                     Return CType(Me(Me.tableITEMS.NUMERO_PROVEEDORColumn), Integer)
-                Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException("The value for column 'NUMERO_PROVEEDOR' in table 'ITEMS' is DBNull.", e)
-                End Try
+                End If
             End Get
             Set(ByVal value As Integer)
                 Me(Me.tableITEMS.NUMERO_PROVEEDORColumn) = value

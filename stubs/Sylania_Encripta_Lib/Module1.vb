@@ -17,7 +17,11 @@ Public Module Module1
         End Using
     End Function
 
+    ''' <summary>
+    ''' An empty setting (a CONFIGURACION.XML written by hand) reads back as empty.
+    ''' </summary>
     Public Function DesencriptaDES(ByVal cifrado As String, ByVal clave As String, ByVal vector As String) As String
+        If cifrado = "" Then Return ""
         Using des As DES = DES.Create(), descifrador As ICryptoTransform = des.CreateDecryptor(Encoding.ASCII.GetBytes(clave), Encoding.ASCII.GetBytes(vector))
             Dim datos() As Byte = Convert.FromBase64String(cifrado)
             Return Encoding.UTF8.GetString(descifrador.TransformFinalBlock(datos, 0, datos.Length))

@@ -33,6 +33,12 @@ Public Class oARMADO_BASE_DATOS
         oTABLA_CUITS.CREATE(trs)
         oTABLA_ESTADOS_VENTAS_FACTURAS.CREATE(trs)
 
+        'SEGURIDAD
+        oSEGURIDAD_PERMISOS.CREATE(trs)
+        oSEGURIDAD_USUARIOS.CREATE(trs)
+        oSEGURIDAD_USUARIOS_GRUPOS.CREATE(trs)
+        oSEGURIDAD_MODULOS.CREATE(trs)
+
         'VERSION
         oVERSION.CREATE_VERSION(trs)
         oVERSION.CREATE_VERSION_HISTORIAL(trs)
@@ -238,16 +244,11 @@ Public Class oARMADO_BASE_DATOS
         oVENTAS_REMITOS_FACTURAS.CREATE(trs)
 
         ' PENDIENTES: the classes below do not compile yet (TelvoRo.vbproj, COMPILE REMOVE list).
-        ' Take each call out of this comment when its class compiles; keep the security ones in
-        ' this order (SEGURIDAD_MODULOS seeds SUPERVISORES rows into SEGURIDAD_PERMISOS, and the
-        ' SUPERVISOR user and SUPERVISORES group come before SEGURIDAD_USUARIOS_GRUPOS seeds them).
-        ' Tables with no CREATE yet: COMPRAS_FACTURAS (oCOMPRAS_FACTURAS) and SEGURIDAD_GRUPOS
-        ' (oSEGURIDAD_GRUPOS).
-        'oSEGURIDAD_PERMISOS.CREATE(trs)
+        ' Take each call out of this comment when its class compiles. oSEGURIDAD_GRUPOS goes to
+        ' 'SEGURIDAD above, right after oSEGURIDAD_PERMISOS (its seed, the SUPERVISORES group, comes
+        ' before SEGURIDAD_USUARIOS_GRUPOS puts SUPERVISOR in it). oSEGURIDAD_GRUPOS and
+        ' oCOMPRAS_FACTURAS get their CREATE in their own issues (AlnoNor; scale tickets).
         'oSEGURIDAD_GRUPOS.CREATE(trs)
-        'oSEGURIDAD_USUARIOS.CREATE(trs)
-        'oSEGURIDAD_USUARIOS_GRUPOS.CREATE(trs)
-        'oSEGURIDAD_MODULOS.CREATE(trs)
         'oCOMPRAS_FACTURAS.CREATE(trs)
         'oASIENTOS_COSTOS_CONCEPTOS.CREATE(trs)
         'oASIENTOS_STOCK.CREATE(trs)

@@ -26,6 +26,11 @@ Public Module BaseDatos
       End Get
    End Property
 
+   ''' <summary>
+   ''' The first password of SUPERVISOR in the databases that Completa builds.
+   ''' </summary>
+   Public Const CONTRASENIA_SUPERVISOR As String = "Prueba.1234"
+
    Private Function Valor(nombre As String) As String
       Dim v = Environment.GetEnvironmentVariable(nombre)
       If Not String.IsNullOrEmpty(v) Then Return v
@@ -64,6 +69,8 @@ Public Module BaseDatos
    ''' </summary>
    Public Sub Completa(nombre As String)
       Nueva(nombre)
+      ' The first password of SUPERVISOR, which the installer gives (see the Fenix_Mensajes_Pantalla_GT stand-in).
+      If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("FENIX_SUPERVISOR_PASSWORD")) Then Environment.SetEnvironmentVariable("FENIX_SUPERVISOR_PASSWORD", CONTRASENIA_SUPERVISOR)
       oARMADO_BASE_DATOS.CREATE()
    End Sub
 

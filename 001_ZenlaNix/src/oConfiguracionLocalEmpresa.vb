@@ -157,7 +157,7 @@ Public Class oConfiguracionLocalEmpresa
                 XmlConfiguracion.SelectSingleNode("//CONFIGURACION").AppendChild(XmlConfiguracion.CreateElement("PUNTO_VENTA_CAJA_TIQUE")).AppendChild(XmlConfiguracion.CreateTextNode(""))
             End If
             XmlConfiguracion.SelectSingleNode("//CONFIGURACION").AppendChild(XmlConfiguracion.CreateElement("PUNTO_VENTA_CAJA_FACTURA_ELECTRONICA")).AppendChild(XmlConfiguracion.CreateTextNode(""))
-            XmlConfiguracion.SelectSingleNode("//CONFIGURACION").AppendChild(XmlConfiguracion.CreateElement("TIPO_COMPROBANTE_INICIAL_PUNTO_VENTA")).AppendChild(XmlConfiguracion.CreateTextNode(CShort(TiposComprobanteENUM.RemitoR_38).ToString))
+            XmlConfiguracion.SelectSingleNode("//CONFIGURACION").AppendChild(XmlConfiguracion.CreateElement("TIPO_COMPROBANTE_INICIAL_PUNTO_VENTA")).AppendChild(XmlConfiguracion.CreateTextNode(CShort(TiposComprobanteENUM.Tique).ToString))
             Try
                 ' When PUNTO_VENTA_TIQUE is absent, or is not a direct child of CONFIGURACION,
                 ' RemoveChild throws. The empty Catch lets the upgrade go on to version 26 either
@@ -961,7 +961,7 @@ Public Class oConfiguracionLocalEmpresa
                     tipo_comprobante = 0
                 End If
             Catch ex As Exception
-                tipo_comprobante = TiposComprobanteENUM.SinComprobante_0
+                tipo_comprobante = TiposComprobanteENUM.Otro
             End Try
             Return tipo_comprobante
         End Get
@@ -1032,7 +1032,7 @@ Public Class oConfiguracionLocalEmpresa
         Set(ByVal value As TelvoRo.mTiposGeneral.TiposActividadENUM)
             ' NO_DEFINIDO is stored as empty text, which the getter reads back as 0, whatever
             ' value NO_DEFINIDO has.
-            If value <> TiposActividadENUM.NO_DEFINIDO Then
+            If value <> TiposActividadENUM.Nulo Then
                 XmlConfiguracion.SelectSingleNode("//TIPO_ACTIVIDAD").InnerText = CByte(value).ToString
             Else
                 XmlConfiguracion.SelectSingleNode("//TIPO_ACTIVIDAD").InnerText = ""
@@ -1283,7 +1283,7 @@ Public Class oConfiguracionLocalEmpresa
             Dim concepto As Byte
             ' Unparseable or over-255 text falls back to Productos_0, matching the template's 0.
             If Byte.TryParse(XmlConfiguracion.SelectSingleNode("//TIPO_CONCEPTO_FACTURA_VENTA").InnerText, concepto) = False Then
-                concepto = TiposConceptoFacturaVentaENUM.Productos_0
+                concepto = TiposConceptoFacturaVentaENUM.Nulo
             End If
 
             Return concepto

@@ -23,7 +23,8 @@ Public Class oARMADO_BASE_DATOS
     ''' Tables that other seeds read come first: TABLA_LOCALES reads the local number from
     ''' GT_META_DATOS and TABLA_CAJAS gives each company of TABLA_CUITS its first cash box; and
     ''' SEGURIDAD_PERMISOS before SEGURIDAD_MODULOS, whose seed gives SUPERVISORES the rights of
-    ''' each screen. VERSION and VERSION_HISTORIAL are created once, through oVERSION
+    ''' each screen, and the SUPERVISORES group and SUPERVISOR user before SEGURIDAD_USUARIOS_GRUPOS
+    ''' joins them. VERSION and VERSION_HISTORIAL are created once, through oVERSION
     ''' (oVERSION_PUNTO_VENTA builds the same tables), with the number of this build.
     ''' </summary>
     Public Shared Sub CREATE(ByVal trs As SqlTransaction)
@@ -35,6 +36,7 @@ Public Class oARMADO_BASE_DATOS
 
         'SEGURIDAD
         oSEGURIDAD_PERMISOS.CREATE(trs)
+        oSEGURIDAD_GRUPOS.CREATE(trs)
         oSEGURIDAD_USUARIOS.CREATE(trs)
         oSEGURIDAD_USUARIOS_GRUPOS.CREATE(trs)
         oSEGURIDAD_MODULOS.CREATE(trs)
@@ -244,11 +246,8 @@ Public Class oARMADO_BASE_DATOS
         oVENTAS_REMITOS_FACTURAS.CREATE(trs)
 
         ' PENDIENTES: the classes below do not compile yet (TelvoRo.vbproj, COMPILE REMOVE list).
-        ' Take each call out of this comment when its class compiles. oSEGURIDAD_GRUPOS goes to
-        ' 'SEGURIDAD above, right after oSEGURIDAD_PERMISOS (its seed, the SUPERVISORES group, comes
-        ' before SEGURIDAD_USUARIOS_GRUPOS puts SUPERVISOR in it). oSEGURIDAD_GRUPOS and
-        ' oCOMPRAS_FACTURAS get their CREATE in their own issues (AlnoNor; scale tickets).
-        'oSEGURIDAD_GRUPOS.CREATE(trs)
+        ' Take each call out of this comment when its class compiles. oCOMPRAS_FACTURAS gets its
+        ' CREATE in the scale-tickets issue.
         'oCOMPRAS_FACTURAS.CREATE(trs)
         'oASIENTOS_COSTOS_CONCEPTOS.CREATE(trs)
         'oASIENTOS_STOCK.CREATE(trs)

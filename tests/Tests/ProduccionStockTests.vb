@@ -1,0 +1,91 @@
+Imports TelvoRo
+Imports Xunit
+
+''' <summary>
+''' Production reports, waste reports and provisions with their stock entries, through TelvoRo's
+''' classes on a database built by the routine.
+''' </summary>
+Public Class ProduccionStockTests
+
+   <Fact>
+   Public Sub Un_informe_de_produccion_ingresa_lo_producido_y_egresa_la_materia_prima()
+      Almacenes("ELVEDOR_TEST_INFORMES_PRODUCCION")
+      Dim ds As New DataSetPRODUCCION_INFORMES_PRODUCCION
+      Dim item = ds.ITEMS.NewITEMSRow
+      item.CODIGO = "P1" : item.DESCRIPCION = "PRODUCTO" : item.UNIDAD_MEDIDA = "KG" : item.CANTIDAD = 10D : item.NUMERO_ALMACEN = 1 : item.NUMERO_LOTE = ""
+      ds.ITEMS.AddITEMSRow(item)
+      Dim mp = ds.MATERIA_PRIMA.NewMATERIA_PRIMARow
+      mp.CODIGO = "P1" : mp.CODIGO_MATERIA_PRIMA = "MP1" : mp.DESCRIPCION = "YERBA VERDE" : mp.UNIDAD_MEDIDA = "KG" : mp.CANTIDAD = 25D : mp.NUMERO_ALMACEN = 1 : mp.NUMERO_LOTE = "" : mp.NUMERO_PROVEEDOR = 7
+      ds.MATERIA_PRIMA.AddMATERIA_PRIMARow(mp)
+
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oPRODUCCION_INFORMES_PRODUCCION.INSERT(trs, Date.Today, 1, 15, "", ds))
+      Assert.Equal(10D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("P1", 1, ""))
+      Assert.Equal(-25D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+
+      BaseDatos.EnTransaccion(Sub(trs) oPRODUCCION_INFORMES_PRODUCCION.DELETE(trs, registro))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("P1", 1, ""))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+   End Sub
+
+   <Fact>
+   Public Sub Un_informe_de_desperdicios_egresa_sus_items_del_stock()
+      Almacenes("ELVEDOR_TEST_DESPERDICIOS")
+      Dim ds As New DataSetPRODUCCION_INFORMES_DESPERDICIOS
+      Dim item = ds.ITEMS.NewITEMSRow
+      item.CODIGO = "MP1" : item.DESCRIPCION = "YERBA VERDE" : item.UNIDAD_MEDIDA = "KG" : item.CANTIDAD = 3D : item.NUMERO_ALMACEN = 1 : item.NUMERO_LOTE = "" : item.NUMERO_PROVEEDOR = Integer.MinValue
+      ds.ITEMS.AddITEMSRow(item)
+
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oPRODUCCION_INFORMES_DESPERDICIOS.INSERT(trs, Date.Today, 1, 4, "", ds))
+      Assert.Equal(-3D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+      Assert.True(oASIENTOS_STOCK.EXISTE(mTiposGeneral.TiposMovimientosStockENUM.InformeDesperdicios, 0, registro))
+   End Sub
+
+   <Fact>
+   Public Sub Una_provision_interna_pasa_sus_items_de_un_almacen_a_otro()
+      Almacenes("ELVEDOR_TEST_PROVISIONES_INTERNAS")
+      Dim ds As New DataSetPROVISIONES_INTERNAS
+      Dim item = ds.ITEMS.NewITEMSRow
+      item.RENGLON = 1 : item.CODIGO = "MP1" : item.DESCRIPCION = "YERBA VERDE" : item.UNIDAD_MEDIDA = "KG" : item.NUMERO_LOTE = "" : item.NUMERO_PROVEEDOR = 0
+      item.CANTIDAD = 4D : item.PRECIO_NETO_COMPRA = 85D : item.FECHA_PRECIO_COMPRA = #3/1/2023# : item.BULTO = False
+      ds.ITEMS.AddITEMSRow(item)
+
+      BaseDatos.EnTransaccion(Sub(trs) oPROVISIONES_INTERNAS.INSERT(trs, mTiposGeneral.TiposFormaEmisionProvisionInternaENUM.Manual, Date.Today, 1, 9,
+                                                                    mTiposGeneral.TiposDestinoProvisionInternaENUM.Almacen, 2, "DEPOSITO", "", 1, 0, Short.MinValue, False, ds))
+      Assert.Equal(-4D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+      Assert.Equal(4D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 2, ""))
+   End Sub
+
+   <Fact>
+   Public Sub Una_provision_de_rodados_egresa_sus_items_y_registra_los_del_rodado()
+      Almacenes("ELVEDOR_TEST_PROVISIONES_RODADOS")
+      Dim ds As New DataSetPROVISIONES_RODADOS
+      Dim item = ds.ITEMS.NewITEMSRow
+      item.RENGLON = 1 : item.CODIGO = "MP1" : item.DESCRIPCION = "YERBA VERDE" : item.UNIDAD_MEDIDA = "KG" : item.CANTIDAD = 2D
+      item.CANTIDAD_ANTERIOR = Decimal.MinValue : item.KM_ANTERIOR = Decimal.MinValue : item.PRECIO_NETO_COMPRA = 85D : item.FECHA_PRECIO_COMPRA = #3/1/2023# : item.BULTO = False
+      ds.ITEMS.AddITEMSRow(item)
+
+      BaseDatos.EnTransaccion(Sub(trs) oPROVISIONES_RODADOS.INSERT(trs, mTiposGeneral.TiposFormaEmisionProvisionRodadosENUM.Manual, Date.Today, 1, 3,
+                                                                   mTiposGeneral.TiposProveedorProvisionRodadosENUM.AlmacenInterno, 5, "AB123CD", "CAMION", 120000D, 1, 0, Short.MinValue, "", ds))
+      Assert.Equal(-2D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+      Assert.True(oTABLA_RODADOS_ITEMS.EXISTE(5, "MP1"))
+   End Sub
+
+   ''' <summary>
+   ''' A new database with company 1, a raw material MP1 and a product P1, both kept in stock in
+   ''' warehouses 1 and 2.
+   ''' </summary>
+   Private Shared Sub Almacenes(nombre As String)
+      BaseDatos.Completa(nombre)
+      mDB.REGISTRO_CUIT = 1
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 For Each codigo In {"MP1", "P1"}
+                                    MaestrosTests.MateriaPrima(trs, codigo, 85D, #3/1/2023#)
+                                    oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, codigo, 1, -1, -1, #1/1/2023#, Nothing)
+                                    oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, codigo, 2, -1, -1, #1/1/2023#, Nothing)
+                                 Next
+                              End Sub)
+   End Sub
+
+End Class

@@ -202,6 +202,111 @@ Public Module mTiposGeneral
         Tipo2001Impuestos = 2001
 
     End Enum
+    ''' <summary>
+    ''' Keys of the TIPOS_COMPROBANTE catalogue that oTIPOS_COMPROBANTE.INICIALIZA seeds. A voucher
+    ''' type that TiposComprobanteENUM already names keeps that value, so the catalogue row is found
+    ''' under the TIPO_COMPROBANTE the sales classes store; the others take the free numbers from 120.
+    ''' </summary>
+    Public Enum eTipoComprobante As Short
+        FACTURA_C = TiposComprobanteENUM.FacturaC
+        Nota_de_Débito_C = TiposComprobanteENUM.NotaDebitoC
+        Nota_de_Crédito_C = TiposComprobanteENUM.NotaCreditoC
+        Recibo_C = TiposComprobanteENUM.ReciboC
+        FACTURA_A = TiposComprobanteENUM.FacturaA
+        FACTURA_B = TiposComprobanteENUM.FacturaB
+        Nota_de_Débito_A = TiposComprobanteENUM.NotaDebitoA
+        Nota_de_Débito_B = TiposComprobanteENUM.NotaDebitoB
+        Nota_de_Crédito_A = TiposComprobanteENUM.NotaCreditoA
+        Nota_de_Crédito_B = TiposComprobanteENUM.NotaCreditoB
+        Recibo_A = TiposComprobanteENUM.ReciboA
+        Recibo_B = TiposComprobanteENUM.ReciboB
+        Factura_M = TiposComprobanteENUM.FacturaM
+        Nota_de_Débito_M = TiposComprobanteENUM.NotaDebitoM
+        Nota_de_Crédito_M = TiposComprobanteENUM.NotaCreditoM
+        Recibo_M = TiposComprobanteENUM.ReciboFacturaM
+        FACTURA_E = TiposComprobanteENUM.FacturaE
+        Nota_de_Debito_E = TiposComprobanteENUM.NotaDebitoE
+        Nota_de_Credito_E = TiposComprobanteENUM.NotaCreditoE
+        Nota_de_Venta_al_contado_C = TiposComprobanteENUM.NotaVentaContadoC
+        Nota_de_Venta_al_contado_A = TiposComprobanteENUM.NotaVentaContadoA
+        Nota_de_Venta_al_contado_B = TiposComprobanteENUM.NotaVentaContadoB
+        Nota_de_Venta_al_contado_M = TiposComprobanteENUM.NotaVentaContadoM
+        TICKET_FACTURA_A = TiposComprobanteENUM.TicketFacturaA
+        TICKET_DEBITO_A = TiposComprobanteENUM.TicketNotaDebitoA
+        TICKET_CREDITO_A = TiposComprobanteENUM.TicketNotaCreditoA
+        TICKET_FACTURA_B = TiposComprobanteENUM.TicketFacturaB
+        TICKET_DEBITO_B = TiposComprobanteENUM.TicketNotaDebitoB
+        TICKET_CREDITO_B = TiposComprobanteENUM.TicketNotaCreditoB
+        TIQUE_FACTURA_C = TiposComprobanteENUM.TicketFacturaC
+        TICKET_FACTURA_M = 120
+        TICKET_CREDITO_M = 121
+        TICKET_DEBITO_M = 122
+        LIQUIDACION_DE_SERVICIOS_PUBLICOS_CLASE_A = 123
+        LIQUIDACION_DE_SERVICIOS_PUBLICOS_CLASE_B = 124
+        TIQUE = TiposComprobanteENUM.Tique
+        CPTES_A_DE_COMPRA_PRIMARIA_PARA_EL_SECTOR_PESQUERO_MARITIMO = 125
+        CPTES_A_DE_COSIGNACION_PRIMARIA_PARA_EL_SECTOR_PESQUERO_MARITIMO = 126
+        LIQUIDACION_UNICA_COMERCIAL_IMPOSITIVA_CLASE_A = 127
+        OTROS_COMPROBANTES_A_QUE_CUMPLEN_CON_LA_R_G_1415 = 128
+        NOTA_DEBITO_LIQUIDACION_UNICA_COMERCIAL_IMPOSITIVA_CLASE_A = 129
+        NOTA_DE_CREDITO_LIQUIDACION_UNICA_COMERCIAL_IMPOSITIVA_CLASE_A = 130
+        CUENTAS_DE_VENTA_Y_LIQUIDO_PRODUCTO_A = 131
+        LIQUIDACIONES_A = 132
+        CPTES_B_DE_COMPRA_PRIMARIA_PARA_EL_SECTOR_PESQUERO_MARITIMO = 133
+        CPTES_B_DE_CONSIGNACION_PRIMARIA_PARA_EL_SECTOR_PESQUERO_MARITIMO = 134
+        LIQUIDACION_UNICA_COMERCIAL_IMPOSITIVA_CLASE_B = 135
+        COMPROBANTES_B_DEL_ANEXO_I_APARTADO_A_INC_F_RG_1415 = 136
+        OTROS_COMPROBANTES_B_QUE_CUMPLAN_CON_LA_R_G_1415 = 137
+        NOTA_DE_CREDITO_LIQUIDACION_UNICA_COMERCIAL_IMPOSITIVA_CLASE_B = 138
+        NOTA_DEBITO_LIQUIDACION_UNICA_COMERCIAL_IMPOSITIVA_CLASE_B = 139
+        CUENTAS_DE_VENTA_Y_LIQUIDO_PRODUCTO_B = 140
+        LIQUIDACIONES_B = 141
+        COMPROBANTES_C_DEL_Anexo_I_Apartado_A_INC_F_R_G_1415 = 142
+        OTROS_COMPROBANTES_C_QUE_CUMPLAN_CON_LA_R_G_1415 = 143
+        TIQUE_NOTA_DE_CREDITO_C = TiposComprobanteENUM.TicketNotaCreditoC
+        TIQUE_NOTA_DE_DEBITO_C = TiposComprobanteENUM.TicketNotaDebitoC
+        OTROS_COMPROBANTES_M_QUE_CUMPLAN_CON_LA_R_G_N_1415 = 144
+        CUENTAS_DE_VENTA_Y_LIQUIDO_PRODUCTO_M = 145
+        LIQUIDACIONES_M = 146
+        TIQUE_NOTA_DE_DEBITO_M = 147
+        COMPROBANTES_DE_COMPRA_DE_BIENES_USADOS = 148
+        COMPROBANTES_PARA_RECICLAR_MATERIALES = 149
+        LIQUIDACION_PRIMARIA_DE_GRANOS = 150
+        COMPROBANTES_A_DEL_APARTADO_A_INCISO_F_R_G_N_1415 = 151
+        NOTAS_DE_DEBITO_O_DOCUMENTO_EQUIVALENTE_QUE_CUMPLAN_CON_LA_R_G_N_1415 = 152
+        NOTAS_DE_CREDITO_O_DOCUMENTO_EQUIVALENTE_QUE_CUMPLAN_CON_LA_R_G_N_1415 = 153
+        COMPROBANTES_DE_COMPRA_DE_BIENES_NO_REGISTRABLES_A_CONSUMIDORES_FINALES = 154
+        RECIBO_FACTURA_A_REGIMEN_DE_FACTURA_DE_CREDITO = 155
+        COMPROBANTES_M_DEL_ANEXO_I_APARTADO_A_INC_F_R_G_N_1415 = 156
+        DESPACHO_DE_IMPORTACION = 157
+        RECIBOS_FACTURA_RECIBOS_FACTURA_DE_CREDITOS = 158
+        NOTA_DE_CREDITO_OTROS_COMP_QUE_NO_CUMPLEN_CON_LA_R_G_1415_Y_SUS_MODIF = 159
+        OTROS_COMP_QUE_NO_CUMPLEN_CON_LA_R_G_1415_Y_SUS_MODIF = 160
+        TIQUE_NOTA_DE_CREDITO = 161
+        LIQUIDACION_SECUNDARIA_DE_GRANOS = 162
+        CERTIFICACION_ELECTRONICA = 163
+        CUENTA_DE_VENTA_Y_LIQUIDO_PRODUCTO_A_SERCTOR_PECUARIO = 164
+        CUENTA_DE_VENTA_Y_LIQUIDO_PRODUCTO_B_SERCTOR_PECUARIO = 165
+        LIQUIDACION_DE_COMPRA_A_SECTOR_PECUARIO = 166
+        LIQUIDACION_DE_COMPRA_B_SECTOR_PECUARIO = 167
+        LIQUIDACION_DE_COMPRA_DIRECTA_A_SERCTOR_PECUARIO = 168
+        LIQUIDACION_DE_COMPRA_DIRECTA_B_SERCTOR_PECUARIO = 169
+        LIQUIDACION_DE_COMPRA_DIRECTA_C_SERCTOR_PECUARIO = 170
+        LIQUIDACION_DE_VENTA_DIRECTA_A_SERCTOR_PECUARIO = 171
+        LIQUIDACION_DE_VENTA_DIRECTA_B_SERCTOR_PECUARIO = 172
+        FCE_FA_MiPyME_A = TiposComprobanteENUM.FacturaCreditoElectronicaFAMiPyMEA
+        FCE_ND_MiPyME_A = TiposComprobanteENUM.FacturaCreditoElectronicaNDMiPyMEA
+        FCE_NC_MiPyME_A = TiposComprobanteENUM.FacturaCreditoElectronicaNCMiPyMEA
+        FCE_FA_MiPyME_B = TiposComprobanteENUM.FacturaCreditoElectronicaFAMiPyMEB
+        FCE_ND_MiPyME_B = TiposComprobanteENUM.FacturaCreditoElectronicaNDMiPyMEB
+        FCE_NC_MiPyME_B = TiposComprobanteENUM.FacturaCreditoElectronicaNCMiPyMEB
+        FCE_FA_MiPyME_C = TiposComprobanteENUM.FacturaCreditoElectronicaFAMiPyMEC
+        FCE_ND_MiPyME_C = TiposComprobanteENUM.FacturaCreditoElectronicaNDMiPyMEC
+        FCE_NC_MiPyME_C = TiposComprobanteENUM.FacturaCreditoElectronicaNCMiPyMEC
+        REMITO = 173
+        BOLETAS_DE_IMPUESTOS_Y_OTROS_SIMILARES_EXCLUIDOS_DE_SUBDIARIOS_IVA = 174
+        SUELDOS = 175
+    End Enum
 
     Public Enum TiposComprobanteRecepcionEnum As Byte
         Factura = 1

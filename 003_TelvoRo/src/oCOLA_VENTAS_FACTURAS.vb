@@ -579,7 +579,7 @@ Public Class oCOLA_VENTAS_FACTURAS
             ' gets is importe_pagado, not importe_contado. The returned registro is not kept after
             ' this method.
             registro_asiento = oCOLA_ASIENTOS_TESORERIA.INSERT(trs, TiposMovimientosTesoreriaENUM.Ventas, P_NUMERO_LOCAL, registro, tipo_comprobante, fecha, _
-            oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, numero_caja, numero_cierre_caja, dsASIENTOS_TESORERIA, RetencionSufridaIVA)
+            oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, numero_caja, numero_cierre_caja, dsASIENTOS_TESORERIA, RetencionSufridaIVA, Nothing, Nothing, Nothing)
         End If
 
         ' Associated vouchers are read by column name. The CUIT is stored as text and a DBNull
@@ -752,13 +752,13 @@ Public Class oCOLA_VENTAS_FACTURAS
             ' is importe_pagado.
             If importe_contado <> 0 Then
                 oCOLA_ASIENTOS_TESORERIA.UPDATE(trs, numero_local, registro_asiento, TiposMovimientosTesoreriaENUM.Ventas, numero_local, registro, tipo_comprobante, _
-                fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, dsASIENTOS_TESORERIA, RetencionSufridaIVA)
+                fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, dsASIENTOS_TESORERIA, RetencionSufridaIVA, Nothing, Nothing, Nothing)
             Else
                 oCOLA_ASIENTOS_TESORERIA.DELETE(trs, numero_local, registro_asiento)
             End If
         Else
             If importe_contado <> 0 Then
-                registro_asiento = oCOLA_ASIENTOS_TESORERIA.INSERT(trs, TiposMovimientosTesoreriaENUM.Ventas, P_NUMERO_LOCAL, registro, tipo_comprobante, fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, numero_caja, numero_cierre_caja, dsASIENTOS_TESORERIA, RetencionSufridaIVA)
+                registro_asiento = oCOLA_ASIENTOS_TESORERIA.INSERT(trs, TiposMovimientosTesoreriaENUM.Ventas, P_NUMERO_LOCAL, registro, tipo_comprobante, fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, numero_caja, numero_cierre_caja, dsASIENTOS_TESORERIA, RetencionSufridaIVA, Nothing, Nothing, Nothing)
             End If
         End If
 
@@ -1296,7 +1296,7 @@ Public Class oCOLA_VENTAS_FACTURAS
             ' Fiscal rounding, CAEI, amount paid, other credits and the cash-close number are all
             ' 0 or empty. No linked invoice, errors, treasury dataset or IVA retention are passed.
             ' The version is the running application's ProductVersion.
-            registro = INSERT(trs, TiposRegimenFacturacionENUM.RegimenNormal, TiposFormaEmisionFacturaENUM.Manual, fecha, tipo_comprobante, oTIPOS_COMPROBANTE.SELECT_LETRA(tipo_comprobante), numero1, numero2, numero2, numero_cliente, condicion_iva, tipo_documento, numero_documento, nombre, calle, numero_casa, piso, dpto, localidad, cp, codigo_provincia, mail, _
+            registro = INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, fecha, tipo_comprobante, oTIPOS_COMPROBANTE.SELECT_LETRA(tipo_comprobante), numero1, numero2, numero2, numero_cliente, condicion_iva, tipo_documento, numero_documento, nombre, calle, numero_casa, piso, dpto, localidad, cp, codigo_provincia, mail, _
                               condicion_venta, tipo_concepto_fe, fecha_desde, fecha_hasta, fecha_vence, porcentaje_descuento, importe_descuento, importe_gravado, importe_exento, importe_no_gravado, importe_iva, importe_impuestos_internos, _
                               importe_impuesto_iclygn, importe_impuesto_th, importe_percepcion_iva_no_categorizado, importe_percepcion_iva, importe_percepcion_iibb, importe_percepcion_municipal, importe_tasa_forestal, importe_otros_tributos, _
                               importe_total, importe_contado, redondeo_contable, 0, descripcion, numero_vendedor, tipo_control_entrega, numero_almacen, String.Empty, Date.MinValue, 0, 0, numero_caja, 0, 0, Integer.MinValue, numero_local_factura_nc, 1, 1, Integer.MinValue, numero_unidad_negocio, numero_establecimiento, _

@@ -157,10 +157,10 @@ Public Class oRECIBOS
     ''' </summary>
     Public Shared Function INSERT(ByVal trs As SqlClient.SqlTransaction, _
                 ByVal tipo_forma_emision As TiposFormaEmisionReciboXENUM, ByVal fecha As Date, ByVal numero1 As Integer, ByVal numero2 As Integer, ByVal codigo_imputacion As String, _
-                ByVal numero_cliente, ByVal nombre As String, _
+                ByVal numero_cliente As Object, ByVal nombre As String, _
                 ByVal tipo_documento As Short, ByVal numero_documento As String, _
                 ByVal calle As String, ByVal numero_casa As String, ByVal piso As String, ByVal dpto As String, ByVal localidad As String, ByVal cp As String, _
-                ByVal codigo_provincia, ByVal descripcion As String, _
+                ByVal codigo_provincia As Object, ByVal descripcion As String, _
                 ByVal importe_facturas As Decimal, _
                 ByVal importe_tiques As Decimal, _
                 ByVal importe_vales_compra As Decimal, ByVal importe_otros As Decimal, _
@@ -174,7 +174,7 @@ Public Class oRECIBOS
                 ByVal dsASIENTOS_TESORERIA As DataSetASIENTOS_TESORERIA, _
                 ByVal RetencionIVA As TRetencionSufridaIVA, _
                 ByVal VER As String, _
-                Optional ByVal registro = Nothing) As Integer
+                Optional ByVal registro As Object = Nothing) As Integer
         Dim strsql As String
 
         ' Without an explicit registro, the next number is one past the highest stored for
@@ -795,7 +795,6 @@ Public Class oRECIBOS
     ''' included, since ANULADO is not filtered.
     ''' </summary>
     Public Shared Function EXISTE(ByVal numero1 As Integer, ByVal numero2 As Long) As Boolean
-        Dim existe As Boolean
         Using cn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cn.Open()
             Using cmd As New SqlClient.SqlCommand("Select COUNT(*) FROM RECIBOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " And  NUMERO1 = " & numero1 & " And NUMERO2 = " & numero2, cn)

@@ -838,7 +838,7 @@ Public Class oTABLA_CLIENTES
             ' decide whether uncollectible invoices count.
             Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_TOTAL), 0) " & _
                                         "FROM   VENTAS_FACTURAS " & _
-                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobantesENUM.FC_X_RECIBO_T1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposEstadosComprobantesVentasENUM.Interno_Nota_de_Entrega & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND NUMERO_CLIENTE = " & numero & " AND (VENTAS_FACTURAS.INCOBRABLE = 0 OR 1 = " & (If(excluir_incobrable = False, "1", "0").ToString) & ") AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.Cta_cte & " AND " & WHERE_FECHA
+                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND NUMERO_CLIENTE = " & numero & " AND (VENTAS_FACTURAS.INCOBRABLE = 0 OR 1 = " & (If(excluir_incobrable = False, "1", "0").ToString) & ") AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
             Using cmd As New SqlCommand(COMANDO_SQL, cn)
                 Return CDec(cmd.ExecuteScalar)
             End Using
@@ -879,7 +879,7 @@ Public Class oTABLA_CLIENTES
             ' invoices are included in the total, their cash part is still not subtracted.
             Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_CONTADO), 0) " & _
                                         "FROM   VENTAS_FACTURAS " & _
-                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobantesENUM.FC_X_RECIBO_T1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposEstadosComprobantesVentasENUM.Interno_Nota_de_Entrega & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND INCOBRABLE = 0 AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.Cta_cte & " AND " & WHERE_FECHA
+                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND INCOBRABLE = 0 AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
             Using cmd As New SqlCommand(COMANDO_SQL, cn)
                 Return CDec(cmd.ExecuteScalar)
             End Using
@@ -917,7 +917,7 @@ Public Class oTABLA_CLIENTES
             cn.Open()
             Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_OTROS_CREDITOS), 0) " & _
                                         "FROM   VENTAS_FACTURAS " & _
-                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobantesENUM.FC_X_RECIBO_T1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposEstadosComprobantesVentasENUM.Interno_Nota_de_Entrega & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND INCOBRABLE = 0 AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.Cta_cte & " AND " & WHERE_FECHA
+                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND INCOBRABLE = 0 AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
             Using cmd As New SqlCommand(COMANDO_SQL, cn)
                 Return CDec(cmd.ExecuteScalar)
             End Using
@@ -944,7 +944,7 @@ Public Class oTABLA_CLIENTES
                                         "FROM RECIBOS_FACTURAS " & _
                                         "INNER JOIN RECIBOS ON RECIBOS.REGISTRO_CUIT = RECIBOS_FACTURAS.REGISTRO_CUIT AND RECIBOS.REGISTRO = RECIBOS_FACTURAS.REGISTRO " & _
                                         "INNER JOIN VENTAS_FACTURAS ON VENTAS_FACTURAS.REGISTRO_CUIT = RECIBOS_FACTURAS.REGISTRO_CUIT AND VENTAS_FACTURAS.NUMERO_LOCAL = RECIBOS_FACTURAS.NUMERO_LOCAL_FACTURA AND VENTAS_FACTURAS.REGISTRO = RECIBOS_FACTURAS.REGISTRO_FACTURA " & _
-                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobantesENUM.FC_X_RECIBO_T1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND RECIBOS.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND RECIBOS.ANULADO = 0 AND RECIBOS.TIPO_MONEDA = " & tipo_moneda & " AND RECIBOS.NUMERO_CLIENTE = " & numero & " AND " & WHERE_FECHA
+                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND RECIBOS.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND RECIBOS.ANULADO = 0 AND RECIBOS.TIPO_MONEDA = " & tipo_moneda & " AND RECIBOS.NUMERO_CLIENTE = " & numero & " AND " & WHERE_FECHA
             Using cmd As New SqlCommand(COMANDO_SQL, cn)
                 Return CDec(cmd.ExecuteScalar)
             End Using
@@ -1025,7 +1025,7 @@ Public Class oTABLA_CLIENTES
 
         Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_TOTAL - IMPORTE_PAGADO - IMPORTE_OTROS_CREDITOS), 0) " & _
                                     "FROM   VENTAS_FACTURAS " & _
-                                    "WHERE (TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobantesENUM.FC_X_RECIBO_T1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO = " & mTiposGeneral.TiposEstadosComprobantesVentasENUM.Interno_Comprobante & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ANULADO = 0 AND INCOBRABLE = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND NUMERO_CLIENTE = " & numero_cliente & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.Cta_cte & " AND " & WHERE_FECHA & " AND " & WHERE_NUMERO_UNIDAD_NEGOCIO
+                                    "WHERE (TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO = " & mTiposGeneral.TiposInternoFacturaENUM.Normal & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ANULADO = 0 AND INCOBRABLE = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND NUMERO_CLIENTE = " & numero_cliente & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA & " AND " & WHERE_NUMERO_UNIDAD_NEGOCIO
 
         ' Debt queries use the mDB connection, while the balance queries above use the central
         ' one.

@@ -122,7 +122,7 @@ Partial Public Class oVENTAS_FACTURAS
       ' The sale stock entry is voided only when TIPO_CONTROL_ENTREGA is Factura. Other control
       ' types leave stock untouched here.
       If TIPO_CONTROL_ENTREGA = TiposControlEntregaFacturaVentaENUM.Factura Then
-         Dim registro_stockENT As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.Venta, numero_local, registro)
+         Dim registro_stockENT As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
          oASIENTOS_STOCK.UPDATE_ANULAR(trs, numero_local, registro_stockENT)
       End If
 
@@ -299,7 +299,7 @@ Partial Public Class oVENTAS_FACTURAS
       ' As in UPDATE_ANULAR, only Factura delivery control restores the sale stock entry.
       If TIPO_CONTROL_ENTREGA = TiposControlEntregaFacturaVentaENUM.Factura Then
          If TIPO_CONTROL_ENTREGA = TiposControlEntregaFacturaVentaENUM.Factura Then
-            Dim registro_stockENT As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.Venta, numero_local, registro)
+            Dim registro_stockENT As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
             oASIENTOS_STOCK.UPDATE_REVERTIR_ANULAR(trs, numero_local, registro_stockENT)
          End If
       End If

@@ -216,7 +216,7 @@ Partial Public Class oVENTAS_FACTURAS
         ' A Ficticio invoice keeps no sales stock entry, so any existing one is deleted. Every
         ' other type goes through INSERT_ASIENTOS_STOCK instead.
         If tipo_interno = TiposInternoFacturaENUM.Ficticio Then
-            Dim registro_asiento_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.VentaMercaderias, numero_local, registro)
+            Dim registro_asiento_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
             If registro_asiento_stock <> 0 Then
                 oASIENTOS_STOCK.DELETE(trs, numero_local, registro_asiento_stock)
             End If
@@ -239,7 +239,7 @@ Partial Public Class oVENTAS_FACTURAS
 
         ' The old stock entry is removed and a new one is inserted after the warehouse change, so
         ' the stock movement is rebuilt for the new NUMERO_ALMACEN.
-        Dim registro_asiento_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.VentaMercaderias, numero_local, registro)
+        Dim registro_asiento_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
         If registro_asiento_stock <> 0 Then
             oASIENTOS_STOCK.DELETE(trs, numero_local, registro_asiento_stock)
         End If

@@ -410,7 +410,7 @@ Partial Public Class oVENTAS_FACTURAS
         ' creates none. It receives importe_pagado as passed in, without signo applied, unlike
         ' the header amounts.
         If importe_contado <> Decimal.Zero Then
-            INSERT = oASIENTOS_TESORERIA.INSERT(trs, TiposMovimientosTesoreriaENUM.VentaFacturaContado, P_NUMERO_LOCAL, registro, tipo_comprobante, fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue,
+            INSERT = oASIENTOS_TESORERIA.INSERT(trs, TiposMovimientosTesoreriaENUM.Ventas, P_NUMERO_LOCAL, registro, tipo_comprobante, fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue,
                 tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, numero_caja, numero_cierre_caja, dsASIENTOS_TESORERIA, RetencionSufridaIVA, Nothing, Nothing, Nothing, Nothing)
         End If
 

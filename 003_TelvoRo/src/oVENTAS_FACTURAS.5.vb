@@ -15,7 +15,7 @@ Partial Public Class oVENTAS_FACTURAS
     ' Both entries are looked up before anything is deleted, so the existing cash entry can be
     ' updated rather than duplicated.
     Dim registro_asiento_tesorero As Integer = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Ventas, numero_local, registro)
-    Dim registro_asiento_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.Ventas_Facturas, numero_local, registro)
+    Dim registro_asiento_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
 
     ' The stock entry is always dropped here. It is only rebuilt at the end when
     ' tipo_control_entrega is Factura, so any other mode leaves the invoice with no stock entry.

@@ -222,7 +222,7 @@ Partial Public Class oVENTAS_FACTURAS
             ' NUMERO_LOCAL_MOVIMIENTO.
             Using cm As New SqlClient.SqlCommand("SELECT REGISTRO FROM ASIENTOS_STOCK WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND TIPO_MOVIMIENTO = @TIPO_MOVIMIENTO AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO_MOVIMIENTO = @REGISTRO_MOVIMIENTO", trs.Connection, trs)
                 cm.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-                cm.Parameters.AddWithValue("@TIPO_MOVIMIENTO", TiposMovimientosStockENUM.VentasDevoluciones)
+                cm.Parameters.AddWithValue("@TIPO_MOVIMIENTO", TiposMovimientosStockENUM.FacturaVenta)
                 cm.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
                 cm.Parameters.AddWithValue("@REGISTRO_MOVIMIENTO", registro)
                 Dim dr As SqlClient.SqlDataReader = cm.ExecuteReader

@@ -735,6 +735,9 @@ Public Module mTiposGeneral
         InformeDesperdicios = 11
         ProvisionInterna = 12
         ProvisionRodados = 13
+        TiqueBasculaCompraAnulada = TiqueBasculaCompra
+        TiqueOrigenMateriaPrima = 14
+        TiqueDestinoMateriaPrima = 15
     End Enum
 
     Public Enum TiposMovimientosTesoreriaENUM As Byte

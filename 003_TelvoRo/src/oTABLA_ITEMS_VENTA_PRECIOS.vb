@@ -421,7 +421,7 @@ Public Class oTABLA_ITEMS_VENTA_PRECIOS
 
             For Each dr As DataRow In dt_compra.Rows
 
-                If CByte(dr("TIPO_CONCEPTO")) = mTiposGeneral.TipoConceptoDetalleFacturasCompraENUM.Item Then
+                If CByte(dr("TIPO_CONCEPTO")) = mTiposGeneral.TiposConceptoCompraENUM.ItemVenta Then
 
                     Using cmm As New SqlClient.SqlCommand("SELECT * FROM TABLA_ITEMS_VENTA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO", transaccion.Connection, transaccion)
                         cmm.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
@@ -433,7 +433,7 @@ Public Class oTABLA_ITEMS_VENTA_PRECIOS
 
                         ' Only sale items whose purchase-side update type is Desatendido are
                         ' repriced. Within them, only lists whose own type is Desatendido change.
-                        If CBool(dtr("ITEM_VENTA")) And CByte(dtr("TIPO_ACTUALIZACION_PRECIO_COMPRA")) = mTiposGeneral.TipoActualizacionPrecioCompraENUM.Desatendido Then
+                        If CBool(dtr("ITEM_VENTA")) And CByte(dtr("TIPO_ACTUALIZACION_PRECIO_COMPRA")) = mTiposGeneral.TiposActualizacionPrecioCompraENUM.Desatendido Then
 
                             Dim fecha_ultimo_costo As Date
                             If dtr("FECHA_COSTO") IsNot DBNull.Value Then

@@ -14,7 +14,51 @@ Public Module mTiposGeneral
         Dec = 1
         Entero = 2
         Mayusculas = 3
+        ' Names the forms pass: a decimal amount is Dec, a whole number Entero, upper case
+        ' Mayusculas, anything else Otros.
+        Importe = Dec
+        [Decimal] = Dec
+        Decimales = Dec
+        DECIMAL_DOS_DIGITOS = Dec
+        DECIMAL_POSITIVO = Dec
+        DecimalPositivo = Dec
+        DecimalTrueCadena = Dec
+        Flotante = Dec
+        NUMEROS_CON_DECIMALES = Dec
+        Cantidad = Entero
+        ENT = Entero
+        Digitos = Entero
+        KP_SOLO_ENTEROS = Entero
+        NUMEROS = Entero
+        NumericoEntero = Entero
+        SoloNumerosEnteros = Entero
+        TEXTO_SIN_LETRAS = Entero
+        SoloMayusculas = Mayusculas
+        KP_MAYUSCULAS = Mayusculas
+        ALFA = Otros
+        Alfabetico = Otros
+        Alfanumerico = Otros
+        CadenaConEspacio = Otros
+        Fecha = Otros
+        Fechas = Otros
+        FECHA_DDMMYYYY = Otros
+        KP_MAYUSCULAS_Y_MINUSCULAS = Otros
+        LETRAS = Otros
+        mascara = Otros
+        NumerosYLetras = Otros
+        PRV = Otros
+        SELECCION = Otros
+        SoloNumerosLetras = Otros
+        TEXTO = Otros
+        Texto_Con_Simbolos = Otros
     End Enum
+
+    ''' <summary>
+    ''' "No value" for a number or a date typed in a form, beside Integer.MinValue and
+    ''' mCONSTANTES.FECHA_MINIMA that the classes already use.
+    ''' </summary>
+    Public Const NUMERO_NULO As Integer = Integer.MinValue
+    Public Const FECHA_NULO As Date = FECHA_MINIMA
 
     Public Enum TeclasFuncionPuntoVentaENUM As Byte
         PuertoNormal = 1
@@ -323,6 +367,10 @@ Public Module mTiposGeneral
         Nulo
         FacturaProductor
         LiquidacionCompra
+        CONTROLA_FACTURACION = FacturaProductor
+        SOLO_FACTURAR = FacturaProductor
+        SIN_CONTROL = LiquidacionCompra
+        SIN_CONTROLAR = LiquidacionCompra
     End Enum
 
     Public Enum TiposConversionMonetariaENUM As Byte

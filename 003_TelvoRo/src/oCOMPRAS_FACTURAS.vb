@@ -6,6 +6,17 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class oCOMPRAS_FACTURAS
 
+  ''' <summary>
+  ''' Creates the invoices table inside the caller's transaction, with the columns the purchase, payment
+  ''' and scale-ticket queries read.
+  ''' </summary>
+  Public Shared Sub CREATE(ByVal trs As SqlTransaction)
+    Dim SQL As String = "CREATE TABLE COMPRAS_FACTURAS (REGISTRO_CUIT INT NOT NULL, REGISTRO INT NOT NULL, TIPO_INTERNO TINYINT, FECHA DATETIME, FECHA_CONTABLE DATETIME, TIPO_COMPROBANTE SMALLINT, LETRA NVARCHAR(1), NUMERO1 INT, NUMERO2 INT, NUMERO_PROVEEDOR INT, CONDICION_VENTA TINYINT, FECHA_VENCE DATETIME, IMPORTE_GRAVADO MONEY, IMPORTE_EXENTO MONEY, IMPORTE_NO_GRAVADO MONEY, IMPORTE_OTROS_CREDITOS MONEY, IMPORTE_TOTAL MONEY, IMPORTE_PAGADO MONEY, ANULADO BIT, CONSTRAINT PK_COMPRAS_FACTURAS PRIMARY KEY (REGISTRO_CUIT, REGISTRO))"
+    Using cmd As New SqlCommand(SQL, trs.Connection, trs)
+      cmd.ExecuteNonQuery()
+    End Using
+  End Sub
+
   Public Shared Function SELECT_NUMERO1(registro As Long) As Integer
     SELECT_NUMERO1 = SELECT_CAMPO("NUMERO1", registro, 0)
   End Function

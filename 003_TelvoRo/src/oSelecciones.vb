@@ -61,6 +61,12 @@ Public Class oTIPOS_PRECIO_MATERIA_PRIMA
         INSERT(trs, TiposPrecioMateriaPrimaENUM.PrecioEnProductor, "PRECIO EN PROVEEDOR")
         INSERT(trs, TiposPrecioMateriaPrimaENUM.ProduccionPropia, "PRODUCCION PROPIA")
         INSERT(trs, TiposPrecioMateriaPrimaENUM.FacturaProveedor, "FACTURA DE PROVEEDOR")
+        INSERT(trs, TiposPrecioMateriaPrimaENUM.RINDE_SEGUN_VENTA_DE_PRODUCTOS_PROPIOS, "RINDE SEGUN VENTA DE PRODUCTOS PROPIOS")
+        INSERT(trs, TiposPrecioMateriaPrimaENUM.NO_APLICA, "NO APLICA")
+        INSERT(trs, TiposPrecioMateriaPrimaENUM.INGRESADO_AL_SCR, "INGRESADO AL SCR")
+        INSERT(trs, TiposPrecioMateriaPrimaENUM.PRECIO_A_FIJAR, "PRECIO A FIJAR")
+        INSERT(trs, TiposPrecioMateriaPrimaENUM.PUESTO_EN_SECADERO, "PUESTO EN SECADERO")
+        INSERT(trs, TiposPrecioMateriaPrimaENUM.PRECIO_PORCENTAJE, "PRECIO PORCENTAJE")
 
     End Sub
 End Class

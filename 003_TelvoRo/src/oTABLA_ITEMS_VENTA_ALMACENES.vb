@@ -5,6 +5,12 @@
 Public Class oTABLA_ITEMS_VENTA_ALMACENES
 
     ''' <summary>
+    ''' The warehouse of an item that lists none: no warehouse (Int16.MinValue, stored as NULL), so
+    ''' its ticket posts no stock movement.
+    ''' </summary>
+    Public Const ALMACEN_DEFAULT As Short = Short.MinValue
+
+    ''' <summary>
     ''' Fails if the table already exists. The primary key allows one row per item and warehouse
     ''' within a company.
     ''' </summary>

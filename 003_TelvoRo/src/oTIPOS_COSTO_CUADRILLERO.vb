@@ -55,6 +55,7 @@ Public Class oTIPOS_COSTO_CUADRILLERO
         INSERT(trs, TiposCostoCuadrilleroENUM.PagaComprador, "PAGA EL COMPRADOR")
         INSERT(trs, TiposCostoCuadrilleroENUM.PagaVendedor, "PAGA EL VENDEDOR")
         INSERT(trs, TiposCostoCuadrilleroENUM.Otro, "OTROS")
+        INSERT(trs, TiposCostoCuadrilleroENUM.CLIENTE_CUADRILLERO_NO_CARGADO, "CUADRILLERO NO CARGADO EN EL ITEM")
     End Sub
 
 End Class

@@ -55,6 +55,7 @@ Public Class oTIPOS_LIQUIDACION_MATERIA_PRIMA
         End Using
         INSERT(trs, TiposLiquidacionMateriaPrimaENUM.LiquidacionProducto, "LIQUIDACION DE COMPRA")
         INSERT(trs, TiposLiquidacionMateriaPrimaENUM.FacturaProveedor, "FACTURA PROVEEDOR")
+        INSERT(trs, TiposLiquidacionMateriaPrimaENUM.RINDE_SEGUN_VENTA, "RINDE SEGUN VENTA")
     End Sub
 
 End Class

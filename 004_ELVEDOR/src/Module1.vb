@@ -199,7 +199,7 @@ Module Module1
 
     End Sub
 
-    Public Sub KeyPressed(ByRef e As KeyPressEventArgs, ByVal Tipo As mTiposGeneral.KeyPressedENUM)
+    Public Sub KeyPressed(ByRef e As KeyPressEventArgs, Optional ByVal Tipo As mTiposGeneral.KeyPressedENUM = KeyPressedENUM.Otros)
 
         ' Enter is swallowed and sent as Tab to move to the next field.
         If e.KeyChar = Chr(13) Then

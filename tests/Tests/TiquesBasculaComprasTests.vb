@@ -1,0 +1,115 @@
+Imports System.Data.SqlClient
+Imports TelvoRo
+Imports Xunit
+
+''' <summary>
+''' Purchase tickets and their suppliers through TelvoRo, each step in one transaction as the weighing
+''' forms run it.
+''' </summary>
+Public Class TiquesBasculaComprasTests
+
+   <Fact>
+   Public Sub Un_proveedor_da_su_nombre_y_su_operador_INYM()
+      BaseDatos.Nueva("ELVEDOR_TEST_PROVEEDORES")
+      mDB.REGISTRO_CUIT = 1
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oTABLA_PROVEEDORES.CREATE(trs)
+                                 oTABLA_PROVEEDORES_OPERADOR_INYM.CREATE(trs)
+                                 Proveedor(trs, 7, "K-123")
+                              End Sub)
+      Assert.True(oTABLA_PROVEEDORES.EXISTE(7))
+      Assert.False(oTABLA_PROVEEDORES.EXISTE(8))
+      Assert.Equal("ROMERO HUGO", oTABLA_PROVEEDORES.SELECT_NOMBRE(7))
+      Assert.Equal(1, oTABLA_PROVEEDORES_OPERADOR_INYM.SELECT_COUNT(7))
+      Assert.Equal(CByte(2), oTABLA_PROVEEDORES_OPERADOR_INYM.SELECT_TIPO(7))
+      Assert.Equal("K-123", oTABLA_PROVEEDORES_OPERADOR_INYM.SELECT_NUMERO_OPERADOR(7, 2))
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_de_compra_se_graba_con_su_asiento_de_stock_se_cambia_anula_y_borra()
+      BaseDatos.Nueva("ELVEDOR_TEST_TIQUES_COMPRA")
+      mDB.REGISTRO_CUIT = 1
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oGT_META_DATOS.CREATE(trs, 0)
+                                 oASIENTOS_STOCK.CREATE(trs)
+                                 oASIENTOS_STOCK_ITEMS.CREATE(trs)
+                                 oTABLA_PROVEEDORES.CREATE(trs)
+                                 oTABLA_PROVEEDORES_OPERADOR_INYM.CREATE(trs)
+                                 oTABLA_ITEMS_VENTA.CREATE(trs)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.CREATE(trs)
+                                 oTIQUES_BASCULA_INICIAL.CREATE(trs)
+                                 oTIQUES_BASCULA.CREATE(trs)
+                                 Proveedor(trs, 7, "")
+                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
+                              End Sub)
+
+      Dim inicial, registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 inicial = oTIQUES_BASCULA_INICIAL.INSERT(trs, Date.Today, 1, "YV1", 15200D, Date.Now, "PEREZ", "AB123CD", "", "R-1", "")
+                                 registro = Compra(trs, 0, inicial, 9500D)
+                              End Sub)
+      Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.Equal(CInt(Module2.TiposTiqueBasculaFinalENUM.Compra), TipoTiqueFinal(inicial))
+
+      BaseDatos.EnTransaccion(Sub(trs) Compra(trs, registro, inicial, 9800D))
+      Assert.Equal(9800D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.Equal(9800D, oTIQUES_BASCULA.SELECT_PESO_NETO2(registro))
+
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA.UPDATE_ANULAR(trs, registro, "ANULADO"))
+      Assert.True(oTIQUES_BASCULA.SELECT_ANULADO(registro))
+      Assert.False(oTIQUES_BASCULA.EXISTE_ASIENTO_STOCK(registro))
+
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA.UPDATE_REVERTIR_ANULAR(trs, registro, ""))
+      Assert.Equal(9800D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA.DELETE(trs, registro))
+      Assert.False(oTIQUES_BASCULA.EXISTE(1, 1))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.Equal(CInt(Module2.TiposTiqueBasculaFinalENUM.Nulo), TipoTiqueFinal(inicial))
+   End Sub
+
+   ''' <summary>
+   ''' Ticket 1-1 of supplier 7 into warehouse 1, recorded (registro 0) or rewritten, with the values
+   ''' the final weighing form hands on.
+   ''' </summary>
+   Private Shared Function Compra(trs As SqlTransaction, registro As Integer, inicial As Integer, neto As Decimal) As Integer
+      If registro = 0 Then
+         Return oTIQUES_BASCULA.INSERT(trs, Date.Today, 1, 1, Module2.TiposProductorMateriaPrimaENUM.Proveedor, 7, "ROMERO HUGO", 2, "", "YV1", 15200D, 15200D - neto, 0D, neto, neto,
+                                       Date.Now, Date.Now, 85D, #3/1/2023#, Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA, "PEREZ", "AB123CD", "", "R-1",
+                                       Module2.TiposCosechadorENUM.PersonalPropio, Integer.MinValue, "", neto * 85D, 0D, 0D, Decimal.MinValue, Date.MinValue, Date.MinValue,
+                                       Module2.TiposCostoCuadrilleroENUM.ITEM_NO_MANTIENE, 0D, 0D, inicial, "", 1, "", mTiposGeneral.TiposControlFacturacionTiquesBasculaENUM.CONTROLA_FACTURACION)
+      End If
+      Return oTIQUES_BASCULA.UPDATE(trs, registro, Date.Today, 1, 1, Module2.TiposProductorMateriaPrimaENUM.Proveedor, 7, "ROMERO HUGO", 2, "", "YV1", 15200D, 15200D - neto, 0D, neto, neto,
+                                    Date.Now, Date.Now, 85D, #3/1/2023#, Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA, "PEREZ", "AB123CD", "", "R-1",
+                                    Module2.TiposCosechadorENUM.PersonalPropio, Integer.MinValue, "", neto * 85D, 0D, 0D, Decimal.MinValue, Date.MinValue, Date.MinValue,
+                                    Module2.TiposCostoCuadrilleroENUM.ITEM_NO_MANTIENE, 0D, 0D, inicial, "", 1, "", mTiposGeneral.TiposControlFacturacionTiquesBasculaENUM.CONTROLA_FACTURACION)
+   End Function
+
+   ''' <summary>
+   ''' The first weighing's final-ticket type; a NULL column is Nulo, as a new one starts.
+   ''' </summary>
+   Private Shared Function TipoTiqueFinal(inicial As Integer) As Integer
+      Using cnn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER)
+         cnn.Open()
+         Using cmd As New SqlCommand("SELECT TIPO_TIQUE_FINAL FROM TIQUES_BASCULA_INICIAL WHERE REGISTRO = @REGISTRO", cnn)
+            cmd.Parameters.AddWithValue("@REGISTRO", inicial)
+            Dim tipo = cmd.ExecuteScalar()
+            Return If(IsDBNull(tipo), 0, CInt(tipo))
+         End Using
+      End Using
+   End Function
+
+   ''' <summary>
+   ''' A supplier with its INYM operator number of type 2, as the supplier form records one.
+   ''' </summary>
+   Friend Shared Sub Proveedor(trs As SqlTransaction, numero As Integer, numero_operador As String)
+      Dim operadores As New DataTable
+      operadores.Columns.Add("TIPO", GetType(Byte))
+      operadores.Columns.Add("NUMERO_OPERADOR", GetType(String))
+      operadores.Rows.Add(CByte(2), numero_operador)
+      oTABLA_PROVEEDORES.INSERT(trs, numero, "ROMERO HUGO", mTiposGeneral.TiposCondicionIvaEmpresasENUM.Monotributo, mTiposGeneral.TiposDocumentoENUM.CUIT, "20333333334", "",
+                                "", "", "", "", "OBERA", "3360", 14S, "ARGENTINA", mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente, "", "", "", False, "", operadores)
+   End Sub
+
+End Class

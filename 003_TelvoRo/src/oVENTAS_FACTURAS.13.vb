@@ -226,7 +226,7 @@ Partial Public Class oVENTAS_FACTURAS
              DtrCOLA_VENTAS_FACTURAS("DPTO").ToString,
              DtrCOLA_VENTAS_FACTURAS("LOCALIDAD").ToString,
              DtrCOLA_VENTAS_FACTURAS("CP").ToString,
-             DtrCOLA_VENTAS_FACTURAS("CODIGO_PROVINCIA"),
+             codigo_provincia,
              DtrCOLA_VENTAS_FACTURAS("MAIL").ToString,
              DtrCOLA_VENTAS_FACTURAS("CONDICION_VENTA"),
              DtrCOLA_VENTAS_FACTURAS("TIPO_CONCEPTO_FE"),

@@ -10,12 +10,12 @@ Imports Xunit
 Public Class VentasTests
 
    ''' <summary>
-   ''' A new database for the company 1, local 1, with these tables made inside one transaction.
+   ''' A new database for the company 1, local 0, with these tables made inside one transaction.
    ''' </summary>
    Friend Shared Sub Base(nombre As String, ParamArray tablas() As Action(Of SqlTransaction))
       BaseDatos.Nueva(nombre)
       mDB.REGISTRO_CUIT = 1
-      mDB.P_NUMERO_LOCAL = 1
+      mDB.P_NUMERO_LOCAL = 0
       BaseDatos.EnTransaccion(Sub(trs)
                                  For Each crear In tablas
                                     crear(trs)
@@ -56,18 +56,18 @@ Public Class VentasTests
                                  registro = oVENTAS_PEDIDOS.INSERT(trs, #3/1/2024#, 1, 15, 7, TiposCondicionIVAClientesENUM.ConsumidorFinal, 96, "20111222", "CLIENTE", "", "", "", "", "POSADAS", "3300", 14S, "", TiposCondicionVentaENUM.Contado, 1, #3/31/2024#,
                                                                    0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, TiposMonedaENUM.PESOS, 1D, "", Integer.MinValue, Nothing, Int32.MinValue, 0, Int32.MinValue, False, ds)
                               End Sub)
-      Assert.Equal(10D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(1, registro, 1))
-      Assert.Equal(1210D, oVENTAS_PEDIDOS.SELECT_IMPORTE_TOTAL(1, registro))
+      Assert.Equal(10D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(0, registro, 1))
+      Assert.Equal(1210D, oVENTAS_PEDIDOS.SELECT_IMPORTE_TOTAL(0, registro))
 
       ds.VENTAS_PEDIDOS_ITEMS(0).CANTIDAD = 12D
       BaseDatos.EnTransaccion(Sub(trs)
-                                 oVENTAS_PEDIDOS.UPDATE(trs, 1, registro, #3/2/2024#, 1, 15, 7, TiposCondicionIVAClientesENUM.ConsumidorFinal, 96, "20111222", "CLIENTE", "", "", "", "", "POSADAS", "3300", 14S, "", TiposCondicionVentaENUM.Contado, 1, #3/31/2024#,
+                                 oVENTAS_PEDIDOS.UPDATE(trs, 0, registro, #3/2/2024#, 1, 15, 7, TiposCondicionIVAClientesENUM.ConsumidorFinal, 96, "20111222", "CLIENTE", "", "", "", "", "POSADAS", "3300", 14S, "", TiposCondicionVentaENUM.Contado, 1, #3/31/2024#,
                                                         0D, 0D, 1200D, 0D, 0D, 252D, 0D, 0D, 0D, 0D, 0D, 0D, 1452D, TiposMonedaENUM.PESOS, 1D, "", Integer.MinValue, Nothing, Int32.MinValue, 0, Int32.MinValue, False, ds)
-                                 oVENTAS_PEDIDOS.UPDATE_ANULAR(trs, 1, registro)
+                                 oVENTAS_PEDIDOS.UPDATE_ANULAR(trs, 0, registro)
                               End Sub)
-      Assert.Equal(12D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(1, registro, 1))
-      Assert.Equal(#3/2/2024#, oVENTAS_PEDIDOS.SELECT_FECHA(1, registro))
-      Assert.True(oVENTAS_PEDIDOS.SELECT_ANULADO(1, registro))
+      Assert.Equal(12D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(0, registro, 1))
+      Assert.Equal(#3/2/2024#, oVENTAS_PEDIDOS.SELECT_FECHA(0, registro))
+      Assert.True(oVENTAS_PEDIDOS.SELECT_ANULADO(0, registro))
    End Sub
 
    <Fact>
@@ -81,34 +81,34 @@ Public Class VentasTests
                                  registro = oVENTAS_PRESUPUESTOS.INSERT(trs, #4/1/2024#, 1, 3, Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "MOSTRADOR", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, 1, #4/30/2024#,
                                                                         0D, 0D, 400D, 0D, 0D, 84D, 0D, 0D, 0D, 0D, 0D, 0D, 484D, TiposMonedaENUM.PESOS, 1D, "OBRA", Integer.MinValue, False, ds)
                               End Sub)
-      Assert.Equal("YERBA", oVENTAS_PRESUPUESTOS.SELECT_ITEMS_DESCRIPCION(1, registro, 1))
+      Assert.Equal("YERBA", oVENTAS_PRESUPUESTOS.SELECT_ITEMS_DESCRIPCION(0, registro, 1))
       Assert.Equal(registro, oVENTAS_PRESUPUESTOS.SELECT_REGISTRO(1, 3, 2024))
 
       BaseDatos.EnTransaccion(Sub(trs)
-                                 oVENTAS_PRESUPUESTOS.UPDATE(trs, 1, registro, #4/2/2024#, 1, 3, Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "MOSTRADOR", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, 1, #4/30/2024#,
+                                 oVENTAS_PRESUPUESTOS.UPDATE(trs, 0, registro, #4/2/2024#, 1, 3, Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "MOSTRADOR", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, 1, #4/30/2024#,
                                                              0D, 0D, 400D, 0D, 0D, 84D, 0D, 0D, 0D, 0D, 0D, 0D, 500D, TiposMonedaENUM.PESOS, 1D, "OBRA NUEVA", Integer.MinValue, False, ds)
                               End Sub)
-      Assert.Equal(500D, oVENTAS_PRESUPUESTOS.SELECT_IMPORTE_TOTAL(1, registro))
-      Assert.Equal("OBRA NUEVA", oVENTAS_PRESUPUESTOS.SELECT_DESCRIPCION(1, registro))
+      Assert.Equal(500D, oVENTAS_PRESUPUESTOS.SELECT_IMPORTE_TOTAL(0, registro))
+      Assert.Equal("OBRA NUEVA", oVENTAS_PRESUPUESTOS.SELECT_DESCRIPCION(0, registro))
 
-      BaseDatos.EnTransaccion(Sub(trs) oVENTAS_PRESUPUESTOS.DELETE(trs, 1, registro))
+      BaseDatos.EnTransaccion(Sub(trs) oVENTAS_PRESUPUESTOS.DELETE(trs, 0, registro))
       Assert.False(oVENTAS_PRESUPUESTOS.EXISTE(1, 3, 2024))
    End Sub
 
    <Fact>
    Public Sub Un_cierre_Z_se_numera_por_local_y_se_contabiliza()
-      Base("ELVEDOR_TEST_CIERRES_Z", Sub(trs) oGT_META_DATOS.CREATE(trs, 1), AddressOf oPUNTOS_VENTAS_CIERRES_Z.CREATE)
+      Base("ELVEDOR_TEST_CIERRES_Z", Sub(trs) oGT_META_DATOS.CREATE(trs, 0), AddressOf oPUNTOS_VENTAS_CIERRES_Z.CREATE)
       Dim registro As Integer
       BaseDatos.EnTransaccion(Sub(trs)
-                                 registro = oPUNTOS_VENTAS_CIERRES_Z.INSERT(trs, 1, TiposComprobanteENUM.TicketFacturaB, TiposAltaCierreZ.Manual, #5/1/2024#, 2, 45, 120, 30, 4, 1, 10, 150, 121, 90, 31, 5, 4, 1,
+                                 registro = oPUNTOS_VENTAS_CIERRES_Z.INSERT(trs, 0, TiposComprobanteENUM.TicketFacturaB, TiposAltaCierreZ.Manual, #5/1/2024#, 2, 45, 120, 30, 4, 1, 10, 150, 121, 90, 31, 5, 4, 1,
                                                                             9680D, 1680D, 0D, 0D, 0D, -242D, -42D, 0D, 0D, 0D, TiposActividadENUM.PorMenorYotras)
-                                 oPUNTOS_VENTAS_CIERRES_Z.UPDATE_FECHA_RESUMEN_DIARIO(trs, 1, registro, #5/2/2024#)
+                                 oPUNTOS_VENTAS_CIERRES_Z.UPDATE_FECHA_RESUMEN_DIARIO(trs, 0, registro, #5/2/2024#)
                               End Sub)
       Assert.Equal(1, registro)
       Assert.Equal(registro, oPUNTOS_VENTAS_CIERRES_Z.SELECT_REGISTRO(2, 45))
-      Assert.Equal(9680D, oPUNTOS_VENTAS_CIERRES_Z.SELECT_IMPORTE_TOTAL_FACTURADO_DF(1, registro))
-      Assert.Equal(120, oPUNTOS_VENTAS_CIERRES_Z.SELECT_NUMERO_ULTIMO_DF_BC(1, registro))
-      Assert.Equal(#5/2/2024#, oPUNTOS_VENTAS_CIERRES_Z.SELECT_FECHA_RESUMEN_DIARIO(CByte(1), registro))
+      Assert.Equal(9680D, oPUNTOS_VENTAS_CIERRES_Z.SELECT_IMPORTE_TOTAL_FACTURADO_DF(0, registro))
+      Assert.Equal(120, oPUNTOS_VENTAS_CIERRES_Z.SELECT_NUMERO_ULTIMO_DF_BC(0, registro))
+      Assert.Equal(#5/2/2024#, oPUNTOS_VENTAS_CIERRES_Z.SELECT_FECHA_RESUMEN_DIARIO(CByte(0), registro))
    End Sub
 
    <Fact>

@@ -220,6 +220,15 @@ Public Module mTiposGeneral
         Otro = 99
     End Enum
 
+    ''' <summary>
+    ''' Kind of a purchase voucher in COMPRAS_FACTURAS.TIPO_COMPROBANTE, whose letter is kept apart in
+    ''' LETRA; numbered like the first series of TiposComprobanteENUM (factura 1, nota de débito 2,
+    ''' nota de crédito 3). Only the credit note is asked for.
+    ''' </summary>
+    Public Enum TiposComprobantesCompraENUM As Short
+        NotaCredito = 3
+    End Enum
+
     Public Enum TiposConceptoCompraENUM As Byte
         ItemVenta = 1
         ConceptoGasto = 2

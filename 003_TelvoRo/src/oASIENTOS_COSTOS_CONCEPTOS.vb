@@ -247,7 +247,7 @@ Public Class oASIENTOS_COSTOS_CONCEPTOS
         Dim cantidad_destinado_manual As Decimal
         Dim cantidad_destinado_resumen_ventas As Decimal
         '-FACTURAS-PROVEEDORES
-        Using sqlcomm As New SqlClient.SqlCommand("SELECT ISNULL(SUM(CANTIDAD), 0) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = " & numero_local & " AND REGISTRO_ASIENTOS_COSTOS_CONCEPTOS = " & registro & " AND TIPO_MOVIMIENTO = " & mTiposGeneral.TiposMovimientosAsientosCostosDestinosENUM.DestinoFacturasOrdenesCompra, trs.Connection, trs)
+        Using sqlcomm As New SqlClient.SqlCommand("SELECT ISNULL(SUM(CANTIDAD), 0) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = " & numero_local & " AND REGISTRO_ASIENTOS_COSTOS_CONCEPTOS = " & registro & " AND TIPO_MOVIMIENTO = " & mTiposGeneral.TiposMovimientosAsientosCostosDestinosENUM.OrdenCompra, trs.Connection, trs)
             Dim SQLDataReader = sqlcomm.ExecuteReader
             SQLDataReader.Read()
             ' For example, two order destinations of 2.5 and 1.5 store 4 in
@@ -257,7 +257,7 @@ Public Class oASIENTOS_COSTOS_CONCEPTOS
         End Using
         '-CARGA MANUAL
         cantidad_destinado_manual = 0
-        Using sqlcomm As New SqlClient.SqlCommand("SELECT ISNULL(SUM(CANTIDAD), 0) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = " & numero_local & " AND REGISTRO_ASIENTOS_COSTOS_CONCEPTOS = " & registro & " AND TIPO_MOVIMIENTO = " & mTiposGeneral.TiposMovimientosAsientosCostosDestinosENUM.DestinoManual, trs.Connection, trs)
+        Using sqlcomm As New SqlClient.SqlCommand("SELECT ISNULL(SUM(CANTIDAD), 0) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = " & numero_local & " AND REGISTRO_ASIENTOS_COSTOS_CONCEPTOS = " & registro & " AND TIPO_MOVIMIENTO = " & mTiposGeneral.TiposMovimientosAsientosCostosDestinosENUM.Manual, trs.Connection, trs)
             Dim SQLDataReader = sqlcomm.ExecuteReader
             SQLDataReader.Read()
             cantidad_destinado_manual = SQLDataReader(0)
@@ -265,7 +265,7 @@ Public Class oASIENTOS_COSTOS_CONCEPTOS
         End Using
         '-RESUMEN-VENTAS
         cantidad_destinado_resumen_ventas = 0
-        Using sqlcomm As New SqlClient.SqlCommand("SELECT ISNULL(SUM(CANTIDAD), 0) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = " & numero_local & " AND REGISTRO_ASIENTOS_COSTOS_CONCEPTOS = " & registro & " AND TIPO_MOVIMIENTO = " & mTiposGeneral.TiposMovimientosAsientosCostosDestinosENUM.DestinoResumenVentas, trs.Connection, trs)
+        Using sqlcomm As New SqlClient.SqlCommand("SELECT ISNULL(SUM(CANTIDAD), 0) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = " & numero_local & " AND REGISTRO_ASIENTOS_COSTOS_CONCEPTOS = " & registro & " AND TIPO_MOVIMIENTO = " & mTiposGeneral.TiposMovimientosAsientosCostosDestinosENUM.CostoMercaderiaVendida, trs.Connection, trs)
             Dim SQLDataReader = sqlcomm.ExecuteReader
             SQLDataReader.Read()
             cantidad_destinado_resumen_ventas = SQLDataReader(0)

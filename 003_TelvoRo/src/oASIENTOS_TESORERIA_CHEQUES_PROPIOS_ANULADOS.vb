@@ -215,7 +215,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS_ANULADOS
                         renglon = dr2("RENGLON_IMPUTACION")
                         dr2.Close()
                     End Using
-                    Dim CmdEstadoConciliacion As New SqlClient.SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & TiposEstadoConciliacionEnum.NoConciliado & " WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & local & " AND REGISTRO = " & regsitro & " AND RENGLON = " & renglon, trs.Connection, trs)
+                    Dim CmdEstadoConciliacion As New SqlClient.SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & TiposEstadoConciliacionEnum.FaltaConciliar & " WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & local & " AND REGISTRO = " & regsitro & " AND RENGLON = " & renglon, trs.Connection, trs)
                     Try
                         Dim intResulNumerCmdEstadoConciliacion As Integer = CmdEstadoConciliacion.ExecuteNonQuery()
                         ' Same rule as in INSERT: exactly one accounting line must change, or the

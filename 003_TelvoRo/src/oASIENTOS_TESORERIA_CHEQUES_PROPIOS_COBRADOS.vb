@@ -82,7 +82,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS
                     rd.Close()
                 End Using
 
-                Dim cmdUPD As New SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & enumASIENTOS_TESORERIA_ESTADO_CONCILIACION.CONCILIADO & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
+                Dim cmdUPD As New SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & TiposEstadoConciliacionEnum.Conciliado & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
                 Try
                     With cmdUPD.Parameters
                         .AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
@@ -139,7 +139,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS
                     rd.Close()
                 End Using
 
-                Dim cmdUPD As New SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & enumASIENTOS_TESORERIA_ESTADO_CONCILIACION.SIN_CONCILIAR & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
+                Dim cmdUPD As New SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & TiposEstadoConciliacionEnum.FaltaConciliar & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
                 Try
                     With cmdUPD.Parameters
                         .AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)

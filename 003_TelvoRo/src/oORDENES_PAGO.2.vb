@@ -269,7 +269,7 @@ Public Class oORDENES_PAGO
             cmd.Parameters.AddWithValue("@NOMBRE", nombre)
             cmd.Parameters.AddWithValue("@TIPO_DOCUMENTO", tipo_documento)
             ' For OtroDocumento no document number is kept, even if one is passed.
-            If tipo_documento <> TiposDocumentoENUM.OtroDocumento Then cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", numero_documento) Else cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", DBNull.Value)
+            If tipo_documento <> TiposDocumentoENUM.SIN_IDENTIFICAR Then cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", numero_documento) Else cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", DBNull.Value)
             cmd.Parameters.AddWithValue("@CALLE", calle)
             cmd.Parameters.AddWithValue("@NUMERO_CASA", numero_casa)
             cmd.Parameters.AddWithValue("@PISO", piso)
@@ -584,7 +584,7 @@ Public Class oORDENES_PAGO
             If numero_proveedor <> Integer.MinValue Then cmd.Parameters.AddWithValue("@NUMERO_PROVEEDOR", numero_proveedor) Else cmd.Parameters.AddWithValue("@NUMERO_PROVEEDOR", DBNull.Value)
             cmd.Parameters.AddWithValue("@NOMBRE", mombre_cliente)
             cmd.Parameters.AddWithValue("@TIPO_DOCUMENTO", tipo_documento)
-            If tipo_documento <> TiposDocumentoENUM.OtroDocumento Then cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", numero_documento) Else cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", DBNull.Value)
+            If tipo_documento <> TiposDocumentoENUM.SIN_IDENTIFICAR Then cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", numero_documento) Else cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", DBNull.Value)
             cmd.Parameters.AddWithValue("@CALLE", calle)
             cmd.Parameters.AddWithValue("@NUMERO_CASA", numero_casa)
             cmd.Parameters.AddWithValue("@PISO", piso)

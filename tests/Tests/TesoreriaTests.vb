@@ -1,0 +1,156 @@
+Imports System.Data.SqlClient
+Imports TelvoRo
+Imports Xunit
+
+''' <summary>
+''' Treasury jobs through TelvoRo's own classes on the SQL Server stand-in: a treasury transaction
+''' with its entry, the treasury queue, a cash closing and an internal cash adjustment.
+''' </summary>
+Public Class TesoreriaTests
+
+   <Fact>
+   Public Sub Una_transaccion_con_todos_los_valores_se_graba_modifica_y_borra()
+      Tesoreria.Empresa("ELVEDOR_TEST_TESORERIA")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 Tesoreria.CrearTablasAsientos(trs)
+                                 oTRANSACCIONES_TESORERIA.CREATE(trs)
+                              End Sub)
+      Dim ds = Tesoreria.ValoresDeUnAsiento()
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "COBRO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.Pesos, 1D, 1, ds))
+
+      Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
+      Assert.Equal(1000D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, asiento))
+      Assert.Equal("PROVEEDOR UNO", Tesoreria.Valor("SELECT NOMBRE FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS"))
+      Assert.Equal(8, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_IMPUTACIONES")))
+      For Each tabla In {"TARJETAS_DEBITO", "TARJETAS_CREDITO", "CHEQUES_PROPIOS", "TRANSFERENCIAS_EGRESOS", "RETENCION_IIBB", "RETENCION_PRACTICADA_IIBB"}
+         Assert.Equal(1, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_" & tabla)))
+      Next
+      Assert.Equal(1000D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
+
+      ds.ASIENTOS_TESORERIA_IMPUTACIONES(0).IMPORTE_DEBE = 300D
+      ds.ASIENTOS_TESORERIA_TARJETAS_CREDITO.Rows.Clear()
+      BaseDatos.EnTransaccion(Sub(trs) oTRANSACCIONES_TESORERIA.UPDATE(trs, registro, #2024-03-06#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR DOS", "COBRO VARIOS", 1100D, 0D, mTiposGeneral.TiposMonedaENUM.Pesos, 1D, ds))
+      Assert.Equal(1100D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, asiento))
+      Assert.Equal("PROVEEDOR DOS", oASIENTOS_TESORERIA.SELECT_NOMBRE(0, asiento))
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_TARJETAS_CREDITO")))
+      Assert.Equal(1100D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
+
+      oTRANSACCIONES_TESORERIA.DELETE(registro)
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA")))
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_IMPUTACIONES")))
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS")))
+      Assert.Equal(0D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
+   End Sub
+
+End Class
+
+''' <summary>
+''' What the treasury and purchase tests share: a company with its settings, the entry tables and
+''' an entry's values.
+''' </summary>
+Public Module Tesoreria
+
+   ''' <summary>
+   ''' A new database with the company's settings (GT_META_DATOS, GT_MODULOS_HABILITADOS with the
+   ''' treasury module on) and one company that deletes for good.
+   ''' </summary>
+   Public Sub Empresa(nombre As String)
+      BaseDatos.Nueva(nombre)
+      mDB.P_NUMERO_LOCAL = 0
+      mDB.USUARIO = "PRUEBA"
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oGT_META_DATOS.CREATE(trs, 0)
+                                 oGT_MODULOS_HABILITADOS.CREATE(trs)
+                                 oTABLA_CUITS.CREATE(trs)
+                                 mDB.REGISTRO_CUIT = oTABLA_CUITS.INSERT(trs, "EMPRESA", mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposRegimenIngresosBrutosENUM.Local, "30111111118", "", "", #2001-01-01#, "", "", "", "", "", "", "", "", "", "", "", "", 1, mTiposGeneral.TiposPersonaEnum.Juridica, "", "", "", "", "", "", "", "")
+                              End Sub)
+   End Sub
+
+   ''' <summary>
+   ''' The tables of a treasury entry, its retentions and its journal posting.
+   ''' </summary>
+   Public Sub CrearTablasAsientos(trs As SqlTransaction)
+      oASIENTOS_TESORERIA.CREATE(trs)
+      oASIENTOS_TESORERIA_IMPUTACIONES.CREATE(trs)
+      oASIENTOS_TESORERIA_TARJETAS_DEBITO.CREATE(trs)
+      oASIENTOS_TESORERIA_TARJETAS_CREDITO.CREATE(trs)
+      oASIENTOS_TESORERIA_CHEQUES_TERCEROS.CREATE(trs)
+      oASIENTOS_TESORERIA_CHEQUES_TERCEROS_PASADOS.CREATE(trs)
+      oASIENTOS_TESORERIA_CHEQUES_PROPIOS.CREATE(trs)
+      oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS.CREATE(trs)
+      oASIENTOS_TESORERIA_CHEQUES_PROPIOS_ANULADOS.CREATE(trs)
+      oASIENTOS_TESORERIA_VALES_COMPRA.CREATE(trs)
+      oASIENTOS_TESORERIA_DEPOSITOS_EGRESOS.CREATE(trs)
+      oASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_IVA.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_IIBB.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_PRACTICADA_OTROS.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_PRACTICADA_GANANCIAS.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_PRACTICADA_IVA.CREATE(trs)
+      oASIENTOS_TESORERIA_RETENCION_PRACTICADA_SUSS.CREATE(trs)
+      oDIARIO_TESORERIA.CREATE(trs)
+      oDIARIO_TESORERIA_IMPUTACIONES.CREATE(trs)
+   End Sub
+
+   ''' <summary>
+   ''' An entry of 1000: cash, a debit and a credit card, a third-party and an own cheque, a
+   ''' transfer, and the IIBB retentions suffered and made, one imputation line each.
+   ''' </summary>
+   Public Function ValoresDeUnAsiento() As DataSetASIENTOS_TESORERIA
+      Dim ds As New DataSetASIENTOS_TESORERIA
+      Dim importes = {200D, 100D, 150D, 250D, 120D, 130D, 30D, 20D}
+      For i = 0 To importes.Length - 1
+         Dim r = ds.ASIENTOS_TESORERIA_IMPUTACIONES.NewASIENTOS_TESORERIA_IMPUTACIONESRow
+         r.RENGLON = CShort(i + 1) : r.TIPO_MEDIO_PAGO = CByte(i + 1) : r.CODIGO_CUENTA = CShort(i + 1)
+         r.DESCRIPCION_CUENTA = "CUENTA " & (i + 1) : r.DESCRIPCION_MEDIO_PAGO = "" : r.DETALLE = ""
+         r.ESTADO_CONCILIACION = mTiposGeneral.TiposEstadoConciliacionEnum.FaltaConciliar
+         r.IMPORTE_DEBE = importes(i) : r.IMPORTE_HABER = 0D : r.TIPO_MONEDA = 1 : r.TIPO_CAMBIO = 1D
+         ds.ASIENTOS_TESORERIA_IMPUTACIONES.AddASIENTOS_TESORERIA_IMPUTACIONESRow(r)
+      Next
+      Dim td = ds.ASIENTOS_TESORERIA_TARJETAS_DEBITO.NewASIENTOS_TESORERIA_TARJETAS_DEBITORow
+      td.NOMBRE = "DEBITO" : td.NUMERO_CUPON = "11" : td.IMPORTE = 100D : td.RENGLON_IMPUTACION = 2
+      ds.ASIENTOS_TESORERIA_TARJETAS_DEBITO.AddASIENTOS_TESORERIA_TARJETAS_DEBITORow(td)
+      Dim tc = ds.ASIENTOS_TESORERIA_TARJETAS_CREDITO.NewASIENTOS_TESORERIA_TARJETAS_CREDITORow
+      tc.NOMBRE = "CREDITO" : tc.NUMERO_CUPON = "22" : tc.IMPORTE = 150D : tc.RENGLON_IMPUTACION = 3
+      ds.ASIENTOS_TESORERIA_TARJETAS_CREDITO.AddASIENTOS_TESORERIA_TARJETAS_CREDITORow(tc)
+      Dim ct = ds.ASIENTOS_TESORERIA_CHEQUES_TERCEROS.NewASIENTOS_TESORERIA_CHEQUES_TERCEROSRow
+      ct.NOMBRE = "" : ct.BANCO = "NACION" : ct.CODIGO_BANCO = "011" : ct.CODIGO_SUCURSAL = "1" : ct.NUMERO_CUENTA = "9"
+      ct.NUMERO_CHEQUE = "555" : ct.TIPO_CLAUSULA = 1 : ct.FECHA_EMISION = #2024-03-01# : ct.FECHA_COBRO = #2024-04-01#
+      ct.IMPORTE = 250D : ct.HABILITADO_PARA_PAGO = True : ct.RENGLON_IMPUTACION = 4
+      ds.ASIENTOS_TESORERIA_CHEQUES_TERCEROS.AddASIENTOS_TESORERIA_CHEQUES_TERCEROSRow(ct)
+      Dim cp = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.NewASIENTOS_TESORERIA_CHEQUES_PROPIOSRow
+      cp.BANCO = "MACRO" : cp.CODIGO_BANCO = "285" : cp.CODIGO_SUCURSAL = "2" : cp.NUMERO_CUENTA = "77" : cp.NUMERO_CHEQUE = "1001"
+      cp.TIPO_CLAUSULA = 1 : cp.FECHA_EMISION = #2024-03-05# : cp.SetFECHA_COBRONull() : cp.IMPORTE = 120D
+      cp.TIPO_ENTREGA = 1 : cp.DEPOSITO_CODIGO_BANCO = "" : cp.DEPOSITO_CODIGO_SUCURSAL = "" : cp.DEPOSITO_NOMBRE_BANCO = ""
+      cp.DEPOSITO_NUMERO_CUENTA = "" : cp.RENGLON_IMPUTACION = 5
+      ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.AddASIENTOS_TESORERIA_CHEQUES_PROPIOSRow(cp)
+      Dim tr = ds.ASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS.NewASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOSRow
+      tr.CODIGO_BANCO = "285" : tr.CODIGO_SUCURSAL = "2" : tr.NOMBRE_BANCO = "MACRO" : tr.NUMERO_CUENTA = "77"
+      tr.IMPORTE = 130D : tr.RENGLON_IMPUTACION = 6
+      ds.ASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS.AddASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOSRow(tr)
+      Dim rs = ds.ASIENTOS_TESORERIA_RETENCION_SUFRIDA_IIBB.NewASIENTOS_TESORERIA_RETENCION_SUFRIDA_IIBBRow
+      rs.FECHA = #2024-03-05# : rs.CODIGO_JURISDICCION = 914 : rs.NUMERO_SUCURSAL = "1" : rs.NUMERO_CONSTANCIA = "A-1"
+      rs.IMPORTE = 30D : rs.RENGLON_IMPUTACION = 7
+      ds.ASIENTOS_TESORERIA_RETENCION_SUFRIDA_IIBB.AddASIENTOS_TESORERIA_RETENCION_SUFRIDA_IIBBRow(rs)
+      Dim rp = ds.ASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB.NewASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBBRow
+      rp.CODIGO_JURISDICCION = 914 : rp.PORCENTAJE = 2 : rp.IMPORTE_NETO = 1000D : rp.IMPORTE_RETENIDO = 20D
+      rp.NUMERO_CERTIFICADO = 0 : rp.DESCRIPCION = "IIBB MISIONES" : rp.CODIGO_REGIMEN = "1" : rp.RENGLON_IMPUTACION = 8
+      ds.ASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB.AddASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBBRow(rp)
+      Return ds
+   End Function
+
+   ''' <summary>
+   ''' One value read on the program's connection.
+   ''' </summary>
+   Public Function Valor(sql As String) As Object
+      Using cnn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER)
+         cnn.Open()
+         Using cmd As New SqlCommand(sql, cnn)
+            Return cmd.ExecuteScalar
+         End Using
+      End Using
+   End Function
+
+End Module

@@ -814,6 +814,7 @@ Partial Public Class oASIENTOS_TESORERIA
       oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS.DELETE(trs, numero_local, registro)
       oASIENTOS_TESORERIA_CHEQUES_PROPIOS_ANULADOS.DELETE(trs, numero_local, registro)
       oASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS.DELETE(trs, numero_local, registro)
+      oASIENTOS_TESORERIA_DEPOSITOS_EGRESOS.DELETE(trs, numero_local, registro)
       oASIENTOS_TESORERIA_RETENCION_IVA.DELETE(trs, numero_local, registro)
       oASIENTOS_TESORERIA_RETENCION_IIBB.DELETE(trs, numero_local, registro)
       oASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB.DELETE(trs, numero_local, registro)

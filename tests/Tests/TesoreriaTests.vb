@@ -17,20 +17,20 @@ Public Class TesoreriaTests
                               End Sub)
       Dim ds = Tesoreria.ValoresDeUnAsiento()
       Dim registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "COBRO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.Pesos, 1D, 1, ds))
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "COBRO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, ds))
 
       Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
       Assert.Equal(1000D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, asiento))
       Assert.Equal("PROVEEDOR UNO", Tesoreria.Valor("SELECT NOMBRE FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS"))
       Assert.Equal(8, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_IMPUTACIONES")))
-      For Each tabla In {"TARJETAS_DEBITO", "TARJETAS_CREDITO", "CHEQUES_PROPIOS", "TRANSFERENCIAS_EGRESOS", "RETENCION_IIBB", "RETENCION_PRACTICADA_IIBB"}
+      For Each tabla In {"TARJETAS_DEBITO", "TARJETAS_CREDITO", "CHEQUES_PROPIOS", "TRANSFERENCIAS_EGRESOS", "DEPOSITOS_EGRESOS", "RETENCION_IIBB", "RETENCION_PRACTICADA_IIBB"}
          Assert.Equal(1, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_" & tabla)))
       Next
       Assert.Equal(1000D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
 
       ds.ASIENTOS_TESORERIA_IMPUTACIONES(0).IMPORTE_DEBE = 300D
       ds.ASIENTOS_TESORERIA_TARJETAS_CREDITO.Rows.Clear()
-      BaseDatos.EnTransaccion(Sub(trs) oTRANSACCIONES_TESORERIA.UPDATE(trs, registro, #2024-03-06#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR DOS", "COBRO VARIOS", 1100D, 0D, mTiposGeneral.TiposMonedaENUM.Pesos, 1D, ds))
+      BaseDatos.EnTransaccion(Sub(trs) oTRANSACCIONES_TESORERIA.UPDATE(trs, registro, #2024-03-06#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR DOS", "COBRO VARIOS", 1100D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, ds))
       Assert.Equal(1100D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, asiento))
       Assert.Equal("PROVEEDOR DOS", oASIENTOS_TESORERIA.SELECT_NOMBRE(0, asiento))
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_TARJETAS_CREDITO")))
@@ -40,7 +40,77 @@ Public Class TesoreriaTests
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA")))
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_IMPUTACIONES")))
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS")))
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_DEPOSITOS_EGRESOS")))
       Assert.Equal(0D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
+   End Sub
+
+   <Fact>
+   Public Sub Un_asiento_en_cola_se_graba_con_sus_tarjetas_se_marca_grabado_y_se_quita()
+      Tesoreria.Empresa("ELVEDOR_TEST_COLA_TESORERIA")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oCOLA_ASIENTOS_TESORERIA.CREATE(trs)
+                                 oCOLA_ASIENTOS_TESORERIA_IMPUTACIONES.CREATE(trs)
+                                 oCOLA_ASIENTOS_TESORERIA_TARJETAS_DEBITO.CREATE(trs)
+                                 oCOLA_ASIENTOS_TESORERIA_TARJETAS_CREDITO.CREATE(trs)
+                                 oCOLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS.CREATE(trs)
+                                 oCOLA_ASIENTOS_TESORERIA_VALES_COMPRA.CREATE(trs)
+                              End Sub)
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oCOLA_ASIENTOS_TESORERIA.INSERT(trs, mTiposGeneral.TiposMovimientosTesoreriaENUM.Ventas, 0, 25, 6, #2024-03-05#, "FACTURA", "B", 1, 25, 3, Integer.MinValue, 99, "0", "CONSUMIDOR FINAL", "VENTA CONTADO", 1000D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, Integer.MinValue, Tesoreria.ValoresDeUnAsiento(), Nothing, Nothing, Nothing, Nothing))
+
+      Assert.Equal(registro, oCOLA_ASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Ventas, 0, 25))
+      Assert.Equal(8, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM COLA_ASIENTOS_TESORERIA_IMPUTACIONES")))
+      Assert.Equal(150D, CDec(Tesoreria.Valor("SELECT IMPORTE FROM COLA_ASIENTOS_TESORERIA_TARJETAS_CREDITO")))
+      Assert.Equal("CONSUMIDOR FINAL", Tesoreria.Valor("SELECT NOMBRE FROM COLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS"))
+
+      BaseDatos.EnTransaccion(Sub(trs) oCOLA_ASIENTOS_TESORERIA.UPDATE_TIPO_ESTADO_COLA(trs, 0, registro, mTiposGeneral.TiposEstadoColaENUM.Grabado))
+      Assert.True(CBool(Tesoreria.Valor("SELECT TIPO_ESTADO_COLA FROM COLA_ASIENTOS_TESORERIA")))
+      BaseDatos.EnTransaccion(Sub(trs) oCOLA_ASIENTOS_TESORERIA.DELETE(trs, 0, registro))
+      Assert.Equal(0, oCOLA_ASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Ventas, 0, 25))
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM COLA_ASIENTOS_TESORERIA_TARJETAS_CREDITO")))
+   End Sub
+
+   <Fact>
+   Public Sub El_cierre_de_caja_numera_el_cierre_y_lo_pone_en_los_asientos_de_la_caja()
+      Tesoreria.Empresa("ELVEDOR_TEST_CIERRE_CAJA")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 Tesoreria.CrearTablasAsientos(trs)
+                                 oTRANSACCIONES_TESORERIA.CREATE(trs)
+                                 oTABLA_CAJAS.CREATE(trs)
+                                 oCIERRES_CAJA.CREATE(trs)
+                                 oTABLA_CAJAS.INSERT(trs, 2, "CAJA 2", 0)
+                              End Sub)
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "INGRESO", "1.1", "X", 1, 1, Integer.MinValue, Integer.MinValue, 99, "0", "VARIOS", "INGRESO", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 2, Tesoreria.ValoresDeUnAsiento()))
+      Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
+      Assert.Equal(2S, oASIENTOS_TESORERIA.SELECT_NUMERO_CAJA(0, asiento))
+
+      Dim numero_cierre = oTABLA_CAJAS.SELECT_NUMERO_CIERRE(2)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oCIERRES_CAJA.INSERT(trs, 0, 2, numero_cierre, #2024-03-05 20:00#)
+                                 oASIENTOS_TESORERIA.UPDATE_NUMERO_CIERRE_CAJA(trs, 0, asiento, numero_cierre)
+                              End Sub)
+      Assert.Equal(2, oTABLA_CAJAS.SELECT_NUMERO_CIERRE(2))
+      Assert.True(oCIERRES_CAJA.EXISTE(0, 2, numero_cierre))
+      Assert.Equal(#2024-03-05 20:00#, oCIERRES_CAJA.SELECT_HORA_CIERRE(2, numero_cierre))
+      Assert.Equal(numero_cierre, oTRANSACCIONES_TESORERIA.SELECT_REGISTRO_TURNO(registro))
+   End Sub
+
+   <Fact>
+   Public Sub Un_ajuste_interno_de_caja_se_graba_modifica_y_borra()
+      Tesoreria.Empresa("ELVEDOR_TEST_AJUSTE_CAJA")
+      BaseDatos.EnTransaccion(Sub(trs) oAJUSTES_CAJA_INTERNO.CREATE(trs))
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oAJUSTES_CAJA_INTERNO.INSERT(trs, 0, #2024-03-05#, "FALTANTE", 11, "CAJA", 0D, 35D, 1D, 2, 1, "ARQUEO"))
+      Assert.Equal(1, registro)
+      Assert.Equal(#2024-03-05#, oAJUSTES_CAJA_INTERNO.SELECT_FECHA(0, registro))
+
+      BaseDatos.EnTransaccion(Sub(trs) oAJUSTES_CAJA_INTERNO.UPDATE(trs, 0, registro, #2024-03-06#, "FALTANTE", 11, "CAJA", 0D, 40D, 1D, 2, 1, "ARQUEO"))
+      Assert.Equal(#2024-03-06#, oAJUSTES_CAJA_INTERNO.SELECT_FECHA(0, registro))
+      Assert.Equal(40D, CDec(Tesoreria.Valor("SELECT IMPORTE_HABER FROM AJUSTES_CAJA_INTERNO")))
+
+      BaseDatos.EnTransaccion(Sub(trs) oAJUSTES_CAJA_INTERNO.DELETE(trs, 0, registro))
+      Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM AJUSTES_CAJA_INTERNO")))
    End Sub
 
 End Class
@@ -96,7 +166,8 @@ Public Module Tesoreria
 
    ''' <summary>
    ''' An entry of 1000: cash, a debit and a credit card, a third-party and an own cheque, a
-   ''' transfer, and the IIBB retentions suffered and made, one imputation line each.
+   ''' transfer (also kept as a deposit), and the IIBB retentions suffered and made, one imputation
+   ''' line each.
    ''' </summary>
    Public Function ValoresDeUnAsiento() As DataSetASIENTOS_TESORERIA
       Dim ds As New DataSetASIENTOS_TESORERIA
@@ -130,6 +201,9 @@ Public Module Tesoreria
       tr.CODIGO_BANCO = "285" : tr.CODIGO_SUCURSAL = "2" : tr.NOMBRE_BANCO = "MACRO" : tr.NUMERO_CUENTA = "77"
       tr.IMPORTE = 130D : tr.RENGLON_IMPUTACION = 6
       ds.ASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOS.AddASIENTOS_TESORERIA_TRANSFERENCIAS_EGRESOSRow(tr)
+      Dim de = ds.ASIENTOS_TESORERIA_DEPOSITOS_EGRESOS.NewASIENTOS_TESORERIA_DEPOSITOS_EGRESOSRow
+      de.ItemArray = tr.ItemArray
+      ds.ASIENTOS_TESORERIA_DEPOSITOS_EGRESOS.AddASIENTOS_TESORERIA_DEPOSITOS_EGRESOSRow(de)
       Dim rs = ds.ASIENTOS_TESORERIA_RETENCION_SUFRIDA_IIBB.NewASIENTOS_TESORERIA_RETENCION_SUFRIDA_IIBBRow
       rs.FECHA = #2024-03-05# : rs.CODIGO_JURISDICCION = 914 : rs.NUMERO_SUCURSAL = "1" : rs.NUMERO_CONSTANCIA = "A-1"
       rs.IMPORTE = 30D : rs.RENGLON_IMPUTACION = 7

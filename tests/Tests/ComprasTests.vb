@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Purchase jobs through TelvoRo's own classes on the SQL Server stand-in: a purchase order, a
-''' cost entry by concept and by destination, and a purchase voucher.
+''' cost entry by concept and by destination, a purchase voucher, a goods receipt against the order
+''' and a payment order over purchase invoices.
 ''' </summary>
 Public Class ComprasTests
 
@@ -81,6 +82,69 @@ Public Class ComprasTests
       Assert.True(oVALES_COMPRA.SELECT_ANULADO(registro))
    End Sub
 
+   <Fact>
+   Public Sub Una_recepcion_contra_la_orden_de_compra_ingresa_el_stock_y_descuenta_lo_pendiente()
+      Compras.Completa("ELVEDOR_TEST_RECEPCION")
+      Dim orden As Integer
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 MaestrosTests.MateriaPrima(trs, "Y1", 40D, #2024-03-01#)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "Y1", 1, -1, -1, #2023-01-01#, Nothing)
+                                 orden = oCOMPRAS_ORDENES_COMPRA.INSERT(trs, #2024-03-05#, 1, 40, 7, "PROVEEDOR UNO", "YERBA", #2024-03-31#, Compras.OrdenDeDiezBolsas())
+                              End Sub)
+      Dim ds As New DataSetCOMPRAS_RECEPCION
+      Dim it = ds.COMPRAS_RECEPCION_ITEMS.NewCOMPRAS_RECEPCION_ITEMSRow
+      it.RENGLON = 1 : it.TIPO_CONCEPTO = mTiposGeneral.TiposConceptoCompraENUM.ItemVenta : it.CODIGO = "Y1" : it.DESCRIPCION = "BOLSA 50 KG"
+      it.CODIGO_BARRAS = "" : it.UNIDAD_MEDIDA = "BOLSA" : it.UNIDAD_MEDIDA_COMPRA = "BOLSA" : it.COEFICIENTE_UNIDAD_MEDIDA = 1D
+      it.CANTIDAD_ACEPTADO = 6D : it.CANTIDAD_RECHAZADO = 0D : it.CANTIDAD_FACTURADO = 0D : it.BULTO = False : it.LETRA_FACTURA = ""
+      it.NUMERO1_FACTURA = Short.MinValue : it.NUMERO2_FACTURA = Integer.MinValue : it.OBSERVACIONES = ""
+      ds.COMPRAS_RECEPCION_ITEMS.AddCOMPRAS_RECEPCION_ITEMSRow(it)
+      Dim oc = ds.COMPRAS_RECEPCION_ORDENES_COMPRA.NewCOMPRAS_RECEPCION_ORDENES_COMPRARow
+      oc.RENGLON = 1 : oc.REGISTRO_ORDEN_COMPRA = orden : oc.RENGLON_ORDEN_COMPRA = 1 : oc.CANTIDAD = 6D
+      ds.COMPRAS_RECEPCION_ORDENES_COMPRA.AddCOMPRAS_RECEPCION_ORDENES_COMPRARow(oc)
+
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oCOMPRAS_RECEPCION.INSERT(trs, 1, mTiposGeneral.TiposComprobanteRecepcionEnum.Remito, #2024-03-08#, #2024-03-08#, "R", 1, 77, 7, mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposDocumentoENUM.CUIT, "20111111112", "PROVEEDOR UNO", "", "", "", "", "", "", Short.MinValue, "", "JUAN", mTiposGeneral.TiposControlFacturacionRemitoENUM.Controlado, ds))
+      Assert.Equal(6D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("Y1", 1, ""))
+      Assert.Equal(4D, oCOMPRAS_ORDENES_COMPRA_ITEMS.SELECT_CANTIDAD_ORDENES("Y1", #2024-03-01#, #2024-04-30#))
+
+      BaseDatos.EnTransaccion(Sub(trs) oCOMPRAS_RECEPCION.DELETE(trs, registro))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("Y1", 1, ""))
+      Assert.Equal(10D, oCOMPRAS_ORDENES_COMPRA_ITEMS.SELECT_CANTIDAD_ORDENES("Y1", #2024-03-01#, #2024-04-30#))
+   End Sub
+
+   <Fact>
+   Public Sub Una_orden_de_pago_cancela_facturas_de_compra_con_su_asiento_de_tesoreria_y_se_borra()
+      Compras.Completa("ELVEDOR_TEST_ORDEN_PAGO")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 Compras.Factura(trs, 1, 1, 1000D, 1210D)
+                                 Compras.Factura(trs, 2, mTiposGeneral.TiposComprobantesCompraENUM.NotaCredito, 100D, 121D)
+                              End Sub)
+      Dim ds As New DataSetORDENES_PAGO
+      For Each f In {New Object() {1, 1210D}, New Object() {2, -121D}}
+         Dim r = ds.ORDENES_PAGO_FACTURAS.NewORDENES_PAGO_FACTURASRow
+         r.REGISTRO_FACTURA = f(0) : r.IMPORTE = f(1) : r.DESCRIPCION = "COMPROBANTE " & f(0)
+         ds.ORDENES_PAGO_FACTURAS.AddORDENES_PAGO_FACTURASRow(r)
+      Next
+      Dim valores As New DataSetASIENTOS_TESORERIA
+      Dim efectivo = valores.ASIENTOS_TESORERIA_IMPUTACIONES.NewASIENTOS_TESORERIA_IMPUTACIONESRow
+      efectivo.RENGLON = 1 : efectivo.TIPO_MEDIO_PAGO = 1 : efectivo.CODIGO_CUENTA = 1 : efectivo.DESCRIPCION_CUENTA = "CAJA"
+      efectivo.DESCRIPCION_MEDIO_PAGO = "EFECTIVO" : efectivo.DETALLE = "" : efectivo.ESTADO_CONCILIACION = 0
+      efectivo.IMPORTE_DEBE = 0D : efectivo.IMPORTE_HABER = 1089D : efectivo.TIPO_MONEDA = 1 : efectivo.TIPO_CAMBIO = 1D
+      valores.ASIENTOS_TESORERIA_IMPUTACIONES.AddASIENTOS_TESORERIA_IMPUTACIONESRow(efectivo)
+
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oORDENES_PAGO.INSERT(trs, Module2.TiposFormaEmisionOrdenPagoENUM.PagoProveedores, #2024-03-10#, 1, 10, "", 7, "PROVEEDOR UNO", mTiposGeneral.TiposDocumentoENUM.CUIT, "20111111112", "", "", "", "", "", "", Nothing, "PAGO", 1089D, 0D, 0D, 0D, 1089D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, Integer.MinValue, Integer.MinValue, ds, valores, Nothing, Nothing, Nothing, "1"))
+      Assert.Equal(1210D, CDec(Tesoreria.Valor("SELECT IMPORTE_PAGADO FROM COMPRAS_FACTURAS WHERE REGISTRO = 1")))
+      Assert.Equal(-121D, CDec(Tesoreria.Valor("SELECT IMPORTE_PAGADO FROM COMPRAS_FACTURAS WHERE REGISTRO = 2")))
+      Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.OrdenPago, 0, registro)
+      Assert.Equal(-1089D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, asiento))
+      Assert.Equal(1000D, oORDENES_PAGO.SELECT_IMPORTE_PAGOS_NETO_FACTRUA_ORDEN_PAGO_RETENCION_GANANCIAS(registro, 0))
+
+      oORDENES_PAGO.DELETE(registro)
+      Assert.Equal(0D, CDec(Tesoreria.Valor("SELECT IMPORTE_PAGADO FROM COMPRAS_FACTURAS WHERE REGISTRO = 1")))
+      Assert.Equal(0, oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.OrdenPago, 0, registro))
+   End Sub
+
 End Class
 
 ''' <summary>
@@ -112,5 +176,30 @@ Public Module Compras
       Next
       Return ds
    End Function
+
+   ''' <summary>
+   ''' A database built by the routine, with the company of Tesoreria.Empresa.
+   ''' </summary>
+   Public Sub Completa(nombre As String)
+      BaseDatos.Completa(nombre)
+      mDB.P_NUMERO_LOCAL = 0
+      mDB.USUARIO = "PRUEBA"
+      BaseDatos.EnTransaccion(Sub(trs) mDB.REGISTRO_CUIT = Tesoreria.Cuit(trs))
+   End Sub
+
+   ''' <summary>
+   ''' A purchase voucher of supplier 7, unpaid; COMPRAS_FACTURAS has no class of its own to write it.
+   ''' </summary>
+   Public Sub Factura(trs As SqlClient.SqlTransaction, registro As Integer, tipo_comprobante As Short, importe_gravado As Decimal, importe_total As Decimal)
+      Using cmd As New SqlClient.SqlCommand("INSERT INTO COMPRAS_FACTURAS (REGISTRO_CUIT, REGISTRO, TIPO_COMPROBANTE, LETRA, NUMERO1, NUMERO2, NUMERO_PROVEEDOR, FECHA, IMPORTE_GRAVADO, IMPORTE_EXENTO, IMPORTE_NO_GRAVADO, IMPORTE_TOTAL, IMPORTE_PAGADO, ANULADO) VALUES (@REGISTRO_CUIT, @REGISTRO, @TIPO_COMPROBANTE, 'A', 1, @REGISTRO, 7, @FECHA, @IMPORTE_GRAVADO, 0, 0, @IMPORTE_TOTAL, 0, 0)", trs.Connection, trs)
+         cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+         cmd.Parameters.AddWithValue("@REGISTRO", registro)
+         cmd.Parameters.AddWithValue("@TIPO_COMPROBANTE", tipo_comprobante)
+         cmd.Parameters.AddWithValue("@FECHA", #2024-03-01#)
+         cmd.Parameters.AddWithValue("@IMPORTE_GRAVADO", importe_gravado)
+         cmd.Parameters.AddWithValue("@IMPORTE_TOTAL", importe_total)
+         cmd.ExecuteNonQuery()
+      End Using
+   End Sub
 
 End Module

@@ -133,9 +133,13 @@ Public Module Tesoreria
                                  oGT_META_DATOS.CREATE(trs, 0)
                                  oGT_MODULOS_HABILITADOS.CREATE(trs)
                                  oTABLA_CUITS.CREATE(trs)
-                                 mDB.REGISTRO_CUIT = oTABLA_CUITS.INSERT(trs, "EMPRESA", mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposRegimenIngresosBrutosENUM.Local, "30111111118", "", "", #2001-01-01#, "", "", "", "", "", "", "", "", "", "", "", "", 1, mTiposGeneral.TiposPersonaEnum.Juridica, "", "", "", "", "", "", "", "")
+                                 mDB.REGISTRO_CUIT = Cuit(trs)
                               End Sub)
    End Sub
+
+   Public Function Cuit(trs As SqlTransaction) As Integer
+      Return oTABLA_CUITS.INSERT(trs, "EMPRESA", mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposRegimenIngresosBrutosENUM.Local, "30111111118", "", "", #2001-01-01#, "", "", "", "", "", "", "", "", "", "", "", "", 1, mTiposGeneral.TiposPersonaEnum.Juridica, "", "", "", "", "", "", "", "")
+   End Function
 
    ''' <summary>
    ''' The tables of a treasury entry, its retentions and its journal posting.

@@ -8,16 +8,9 @@ Public Class TiquesBasculaInternosTests
 
    <Fact>
    Public Sub Un_tique_interno_mueve_el_stock_de_un_almacen_a_otro()
-      BaseDatos.Nueva("ELVEDOR_TEST_TIQUES_INTERNOS")
+      BaseDatos.Completa("ELVEDOR_TEST_TIQUES_INTERNOS")
       mDB.REGISTRO_CUIT = 1
       BaseDatos.EnTransaccion(Sub(trs)
-                                 oGT_META_DATOS.CREATE(trs, 0)
-                                 oASIENTOS_STOCK.CREATE(trs)
-                                 oASIENTOS_STOCK_ITEMS.CREATE(trs)
-                                 oTABLA_ALMACENES.CREATE(trs)
-                                 oTABLA_ITEMS_VENTA.CREATE(trs)
-                                 oTABLA_ITEMS_VENTA_ALMACENES.CREATE(trs)
-                                 oTIQUES_BASCULA_INTERNOS.CREATE(trs)
                                  oTABLA_ALMACENES.INSERT(trs, 1, "SECADERO")
                                  oTABLA_ALMACENES.INSERT(trs, 2, "MOLINO")
                                  MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)

@@ -34,7 +34,7 @@ Class oBuscar_tiques_bascula_inicial
 
                             da.Fill(dt)
 
-                            With frmBuscar_tiques_bruto2
+                            With frmBuscar_tiques_bascula2
 
                                 Dim DTS As New BindingSource
                                 DTS.DataSource = dt
@@ -46,14 +46,14 @@ Class oBuscar_tiques_bascula_inicial
 
                             End With
 
-                            frmBuscar_tiques_bruto2.ShowDialog()
+                            frmBuscar_tiques_bascula2.ShowDialog()
 
-                            If Not frmBuscar_tiques_bruto2.CANCELADO Then
-                                REGISTRO = frmBuscar_tiques_bruto2.PARAMETRO_REGISTRO
+                            If Not frmBuscar_tiques_bascula2.CANCELADO Then
+                                REGISTRO = frmBuscar_tiques_bascula2.PARAMETRO_REGISTRO
                                 busco = True
                             End If
 
-                            frmBuscar_tiques_bruto2.Dispose()
+                            frmBuscar_tiques_bascula2.Dispose()
 
                         End Using
                     End Using

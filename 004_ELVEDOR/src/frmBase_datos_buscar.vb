@@ -61,13 +61,13 @@ Public Class frmBase_datos_buscar
         mDB.ParametrosConexionBaseDatos(txtServidor.Text, txtInstancia.Text, txtLogin_name.Text, txtPassword.Text, txtNombre_base_datos.Text)
 
         cancelado = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         cancelado = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,8 +3,8 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the companies of TABLA_CUITS so Sub Main can pick the one this station works for when
-''' the configured CUIT has no record. The caller reads CANCELADO and PARAMETRO_REGISTRO after the
-''' form is hidden.
+''' the configured CUIT has no record. The caller reads CANCELADO and PARAMETRO_REGISTRO once the
+''' dialog closes.
 ''' </summary>
 Public Class frmBuscarCuit
     Public CANCELADO As Boolean = True
@@ -52,12 +52,12 @@ Public Class frmBuscarCuit
 
         PARAMETRO_REGISTRO = Convert.ToInt32(dg.CurrentRow.Cells("dgcRegistro").Value)
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,8 +3,8 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the warehouses of the current company (TABLA_ALMACENES) for oBuscar_almacen, which sets
-''' PARAMETRO_NUMERO to the warehouse to show first and reads CANCELADO and NUMERO after the form
-''' is hidden.
+''' PARAMETRO_NUMERO to the warehouse to show first and reads CANCELADO and NUMERO once the dialog
+''' closes.
 ''' </summary>
 Public Class frmBuscar_almacenes
     Public CANCELADO As Boolean = True
@@ -57,12 +57,12 @@ Public Class frmBuscar_almacenes
 
         NUMERO = Convert.ToInt16(dg.CurrentRow.Cells("dgcNumero").Value)
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the scales of the current company (TABLA_BASCULAS) to pick one. frmParametros_numero_bascula
-''' and the first weighing read CANCELADO and PARAMETRO_NUMERO_BASCULA after the form is hidden.
+''' and the first weighing read CANCELADO and PARAMETRO_NUMERO_BASCULA once the dialog closes.
 ''' </summary>
 Public Class frmBuscar_bascula
     Public CANCELADO As Boolean = True
@@ -52,12 +52,12 @@ Public Class frmBuscar_bascula
 
         PARAMETRO_NUMERO_BASCULA = Convert.ToInt16(dg.CurrentRow.Cells("dgcNumero").Value)
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the farms of the current company (TABLA_CHACRAS) for mBuscar_chacra, which reads
-''' CANCELADO and NUMERO after the form is hidden.
+''' CANCELADO and NUMERO once the dialog closes.
 ''' </summary>
 Public Class frmBuscar_chacras
     Public CANCELADO As Boolean = True
@@ -52,12 +52,12 @@ Public Class frmBuscar_chacras
 
         NUMERO = Convert.ToInt32(dg.CurrentRow.Cells("dgcNumero").Value)
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the customers of the current company (TABLA_CLIENTES) for oBuscar_cliente, which reads
-''' CANCELADO and NUMERO after the form is hidden.
+''' CANCELADO and NUMERO once the dialog closes.
 ''' </summary>
 Public Class frmBuscar_clientes
     Public CANCELADO As Boolean = True
@@ -52,12 +52,12 @@ Public Class frmBuscar_clientes
 
         NUMERO = Convert.ToInt32(dg.CurrentRow.Cells("dgcNumero").Value)
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the items of the current company (TABLA_ITEMS_VENTA) for oBuscar_materia_prima, which
-''' reads Cancelado and codigo after the form is hidden.
+''' reads Cancelado and codigo once the dialog closes.
 ''' </summary>
 Public Class frmBuscar_materia_prima
     Public Cancelado As Boolean = True
@@ -52,12 +52,12 @@ Public Class frmBuscar_materia_prima
 
         codigo = dg.CurrentRow.Cells("dgcCodigo").Value.ToString
         Cancelado = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         Cancelado = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Imports Fenix_Mensajes_Pantalla_GT
 
 ''' <summary>
 ''' Lists the suppliers of the current company (TABLA_PROVEEDORES) for oBuscar_proveedor, which
-''' reads CANCELADO and NUMERO after the form is hidden.
+''' reads CANCELADO and NUMERO once the dialog closes.
 ''' </summary>
 Public Class frmBuscar_proveedores
     Public CANCELADO As Boolean = True
@@ -52,12 +52,12 @@ Public Class frmBuscar_proveedores
 
         NUMERO = Convert.ToInt32(dg.CurrentRow.Cells("dgcNumero").Value)
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Asks the reason for voiding a ticket or restoring it (first weighings, purchase tickets and
-''' internal tickets). The caller reads CANCELADO and txtObservaciones after the form is hidden.
+''' internal tickets). The caller reads CANCELADO and txtObservaciones once the dialog closes.
 ''' </summary>
 Public Class frmMovimientos_tiques_bascula_anular
 
@@ -11,12 +11,12 @@ Public Class frmMovimientos_tiques_bascula_anular
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdAceptar_Click(sender As Object, e As EventArgs) Handles cmdAceptar.Click
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

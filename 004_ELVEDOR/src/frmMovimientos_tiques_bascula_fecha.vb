@@ -20,13 +20,13 @@ Public Class frmMovimientos_tiques_bascula_fecha
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdAceptar_Click(sender As Object, e As EventArgs) Handles cmdAceptar.Click
         FECHA_TRABAJO = dtpFecha.Value.Date
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

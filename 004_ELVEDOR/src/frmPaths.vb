@@ -26,12 +26,12 @@ Public Class frmPaths
         If lv.SelectedItems.Count = 0 Then Exit Sub
 
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -53,7 +53,7 @@ Public Class frmBuscarCuadrillero
         PARAMETRO_NUMERO = Convert.ToInt32(dg.CurrentRow.Cells("dgcNumero").Value)
         ' The form is hidden rather than closed, so the caller can still read CANCELADO and
         ' PARAMETRO_NUMERO afterwards.
-        Me.Hide()
+        Me.Close()
 
 
     End Sub
@@ -61,7 +61,7 @@ Public Class frmBuscarCuadrillero
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
 
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Filtro()

@@ -352,7 +352,7 @@ Public Class frmBuscar_tiques_bascula1
         CANCELADO = False
 
         ' The form is hidden, not closed, so the caller can still read the public fields.
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -408,7 +408,7 @@ Public Class frmBuscar_tiques_bascula1
     Private Sub cmdCancelar_Click(sender As System.Object, e As System.EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
 
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub txtFecha_desde_KeyPress1(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtFecha_desde.KeyPress

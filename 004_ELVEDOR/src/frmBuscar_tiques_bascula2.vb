@@ -6,12 +6,12 @@ Public Class frmBuscar_tiques_bascula2
         If dg.CurrentRow Is Nothing Then Exit Sub
         CANCELADO = False
         PARAMETRO_REGISTRO = CInt(dg.CurrentRow.Cells("dgcRegistro").Value)
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmBuscar_tiques_neto2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

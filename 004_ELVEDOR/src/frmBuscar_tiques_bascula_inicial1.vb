@@ -60,12 +60,12 @@ Public Class frmBuscar_tiques_bascula_inicial1
 
         CANCELADO = False
         ' Hide rather than Close, so the caller can still read the public fields.
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
     Private Sub txtFecha_desde_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFecha_desde.KeyPress
         KeyPressed(e, KeyPressedENUM.ENT)

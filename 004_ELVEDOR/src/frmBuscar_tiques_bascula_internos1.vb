@@ -161,7 +161,7 @@ Public Class frmBuscar_tiques_bascula_internos1
 
     CANCELADO = False
     ' Hide rather than Close keeps the public fields readable after ShowDialog returns.
-    Me.Hide()
+    Me.Close()
 
   End Sub
 
@@ -209,7 +209,7 @@ Public Class frmBuscar_tiques_bascula_internos1
 
   Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
     CANCELADO = True
-    Me.Hide()
+    Me.Close()
   End Sub
 
   Private Sub txtFecha_desde_KeyPress1(sender As Object, e As KeyPressEventArgs) Handles txtFecha_desde.KeyPress

@@ -338,7 +338,7 @@ Public Class frmMovimientos_basucla_pesaje_inicial
 
                         End Using
 
-                        dg.Rows.Remove(dg.CurrentRow)
+                        bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                         dtRegistros.AcceptChanges()
 
                         strSQL = oTIQUES_BASCULA_INICIAL.SQL & " WHERE TIQUES_BASCULA_INICIAL.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND REGISTRO = " & intREGISTRO
@@ -423,7 +423,7 @@ Public Class frmMovimientos_basucla_pesaje_inicial
 
                 End Using
 
-                dg.Rows.Remove(dg.CurrentRow)
+                bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                 dtRegistros.AcceptChanges()
 
                 strSQL = oTIQUES_BASCULA_INICIAL.SQL & " WHERE TIQUES_BASCULA_INICIAL.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND TIQUES_BASCULA_INICIAL.REGISTRO = " & intREGISTRO
@@ -574,7 +574,7 @@ Public Class frmMovimientos_basucla_pesaje_inicial
 
                 End Using
 
-                dg.Rows.Remove(dg.CurrentRow)
+                bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                 dtRegistros.AcceptChanges()
 
                 Dim strSQL As String = oTIQUES_BASCULA_INICIAL.SQL & " WHERE TIQUES_BASCULA_INICIAL.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND TIQUES_BASCULA_INICIAL.REGISTRO = " & intREGISTRO
@@ -872,7 +872,7 @@ Public Class frmMovimientos_basucla_pesaje_inicial
                     Dim decPORCENTAJE_DESPERDICIO As Decimal = CDec(.txtPorcentaje_desperdicio.Text)
                     Dim decDESPERDICIO As Decimal = mDB.Redondeo((decPESO_ENTRADA - decPESO_SALIDA) * decPORCENTAJE_DESPERDICIO / 100, 0)
                     Dim decNETO As Decimal = decPESO_ENTRADA - decPESO_SALIDA - decDESPERDICIO
-                    If decPESO_ENTRADA > decPESO_SALIDA Then
+                    If decPESO_ENTRADA < decPESO_SALIDA Then
                         decNETO *= -1
                     End If
                     Dim dtFechaCarga As DateTime = DateTime.Now
@@ -950,7 +950,7 @@ Public Class frmMovimientos_basucla_pesaje_inicial
                     Dim intTIQUE_INTERNO_REGISTRO As Integer = oTIQUES_BASCULA_INTERNOS.INSERT(oTRANS, dtFECHA, shoNUMERO_BASCULA, intNUMERO_TIQUE, strCODIGO_MATERIA_PRIMA, bytTIPO_DESTINO, intNUMERO_DESTINO, strNOMBRE_DESTINO, strCODIGO_MATERIA_PRIMA_DESTINO, decPESO_ENTRADA, decPESO_SALIDA, decPORCENTAJE_DESPERDICIO, decNETO, dtFECHA_INICIAL, DateTime.Now, strCONDUCTOR, strDOMINIO, strDOMINIO_ACOPLADO, strNUMERO_REMITO, strOBSERVACIONES_INTERNO, bytTIPO_PROCEDENCIA, intNUMERO_PROCEDENCIA, strNOMBRE_PROCEDENCIA, strNUMERO_LOTE, intNUMERO_PROVEEDOR_STOCK, intREGISTRO_ENTRADA)
                     oTRANS.Commit()
 
-                    dg.Rows.Remove(dg.CurrentRow)
+                    bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                     dtRegistros.AcceptChanges()
 
                     ImagenesDataGridView()
@@ -1211,7 +1211,7 @@ Public Class frmMovimientos_basucla_pesaje_inicial
                     Dim intREGISTRO_TIQUES As Integer = oTIQUES_BASCULA.INSERT(oTRANS, dtFECHA, shoNUMERO_BASCULA, intNUMERO_TIQUE, bytTIPO_PRODUCTOR, intNUMERO_PROVEEDOR, strNOMBRE_PROVEEDOR, bytTIPO_OPERADOR, strNUMERO_OPERADOR, strCODIGO_MATERIA_PRIMA, decPESO_INICIAL, decPESO_SALIDA, decPORCENTAJE_DESPERDICIO, decNETO, decNETO, dtFECHA_INICIAL, DateTime.Now, decPRECIO_PROVEEDOR, dtFECHA_PRECIO_PROVEEDOR, bytTIPO_PRECIO, strCONDUCTOR, strDOMINIO, strDOMINIO_ACOPLADO, strNUMERO_REMITO, bytTIPO_COSECHADOR, intNUMERO_CUADRILLERO, strNOMBRE_CUADRILLERO, decMONTO_PROVEEDOR, Decimal.Zero, Decimal.Zero, decMONTO_CUADRILLERO, dtFECHA_COSTO_CUADRILLERO, dtFECHA_VENCE_COSTO_CUADRILLERO, bytTIPO_COSTO_CUADRILLERO, decCOSTO_CUADRILLERO, Decimal.Zero, intREGISTRO, strOBSERVACIONES, shoNUMERO_ALMACEN, strNUMERO_LOTE, bytTIPO_CONTROL_FACTURACION)
                     oTRANS.Commit()
 
-                    dg.Rows.Remove(dg.CurrentRow)
+                    bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                     dtRegistros.AcceptChanges()
 
                     ImagenesDataGridView()

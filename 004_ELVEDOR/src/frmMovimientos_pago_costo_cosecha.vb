@@ -28,7 +28,7 @@ Public Class frmMovimientos_pago_costo_cosecha
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -45,7 +45,7 @@ Public Class frmMovimientos_pago_costo_cosecha
         End If
 
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

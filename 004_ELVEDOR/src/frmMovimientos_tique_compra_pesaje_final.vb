@@ -342,13 +342,13 @@ Public Class frmMovimientos_tique_compra_pesaje_final
         End If
         ' Set before Hide so the caller sees success as soon as the dialog returns.
         Me.CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles cmdCancelar.Click
         Me.CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub txtNumero_remito_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) _

@@ -180,7 +180,7 @@ Public Class frmMovimientos_tique_interno_inicial_modificar
         ' CANCELADO is set before hiding, and Hide keeps the instance and its controls readable by
         ' the caller.
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -189,7 +189,7 @@ Public Class frmMovimientos_tique_interno_inicial_modificar
         ' Reset explicitly because a hidden instance may be shown again after an earlier Grabar.
         CANCELADO = True
 
-        Me.Hide()
+        Me.Close()
 
     End Sub
 

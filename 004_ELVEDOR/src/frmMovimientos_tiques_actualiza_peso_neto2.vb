@@ -31,12 +31,12 @@ Public Class frmMovimientos_tiques_actualiza_peso_neto2
         End If
         Me.CANCELADO = False
         ' Hide keeps the instance alive so the caller can still read CANCELADO.
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         Me.CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmMovimientos_tiques_actualiza_peso_neto2_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown

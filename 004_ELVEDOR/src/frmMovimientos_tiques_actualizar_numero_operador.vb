@@ -15,7 +15,7 @@ Public Class frmMovimientos_tiques_actualizar_numero_operador
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -23,7 +23,7 @@ Public Class frmMovimientos_tiques_actualizar_numero_operador
     ''' </summary>
     Private Sub cmdGrabar_Click(sender As Object, e As EventArgs) Handles cmdGrabar.Click
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

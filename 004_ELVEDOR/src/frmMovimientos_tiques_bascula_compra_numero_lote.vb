@@ -15,7 +15,7 @@ Public Class frmMovimientos_tiques_bascula_compra_numero_lote
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -23,7 +23,7 @@ Public Class frmMovimientos_tiques_bascula_compra_numero_lote
     ''' </summary>
     Private Sub cmdGrabar_Click(sender As Object, e As EventArgs) Handles cmdGrabar.Click
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

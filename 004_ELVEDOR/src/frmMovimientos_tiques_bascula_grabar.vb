@@ -875,7 +875,7 @@ Public Class frmMovimientos_tiques_bascula_grabar
             ' The only place CANCELADO becomes False.
             Me.CANCELADO = False
             '
-            Me.Hide()
+            Me.Close()
             '
         End If
 

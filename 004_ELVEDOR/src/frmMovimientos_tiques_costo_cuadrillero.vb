@@ -163,7 +163,7 @@ Public Class frmMovimientos_tiques_costo_cuadrillero
 
 		' Hide, not Close, ends ShowDialog without disposing the form, so the caller can still
 		' read the entered values.
-		Me.Hide()
+		Me.Close()
 
 	End Sub
 
@@ -172,7 +172,7 @@ Public Class frmMovimientos_tiques_costo_cuadrillero
 
 		Me.CANCELADO = True
 
-		Me.Hide()
+		Me.Close()
 
 		'-----------------------------------------------------------------------------
 	End Sub

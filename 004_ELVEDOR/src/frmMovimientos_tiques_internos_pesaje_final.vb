@@ -255,13 +255,13 @@ Public Class frmMovimientos_tiques_internos_pesaje_final
         ' Reached only when every check above passes. This is the one path that tells the caller
         ' to save.
         Me.CANCELADO = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         Me.CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub txtNumero_remito_GotFocus(sender As Object, e As EventArgs) Handles txtNumero_remito.GotFocus

@@ -116,14 +116,14 @@ Public Class frmMovimientos_tiques_internos_primer_pesaje
         ' The form is hidden rather than closed, so the caller can still read the entered values
         ' along with this flag.
         Me.CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
 
     Private Sub cmdCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
 
         Me.CANCELADO = True
-        Me.Hide()
+        Me.Close()
 
     End Sub
 

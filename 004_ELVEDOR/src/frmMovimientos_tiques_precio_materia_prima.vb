@@ -105,12 +105,12 @@ Public Class frmMovimientos_tiques_precio_materia_prima
         End Select
         '
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancelar_Click(sender As Object, e As EventArgs) Handles cmdCancelar.Click
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmMovimientos_ventas_facturas_modificar_numero_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown

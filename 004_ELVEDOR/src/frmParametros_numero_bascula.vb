@@ -64,7 +64,7 @@ Public Class frmParametros_numero_bascula
         MessageBox.Show("El registro ha sido grabado.", "ATENCION", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' The caller reads CANCELADO after the form is hidden, so it must be set before Hide.
         CANCELADO = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -72,7 +72,7 @@ Public Class frmParametros_numero_bascula
     Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
 
         CANCELADO = True
-        Me.Hide()
+        Me.Close()
 
     End Sub
 

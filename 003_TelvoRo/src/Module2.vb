@@ -42,7 +42,7 @@ Public Module Module2
         Cliente = 1
         Almacen = 2
         Consumo = 3
-        DEVOLUCION_A_PROVEEDOR = 4
+        DEVOLUCION_A_PROVEEDOR = Consumo
         MATERIA_PRIMA_INGRESADA_AL_CORRAL_DE_FAENA = Consumo
         OTROS = Consumo
         OTRO_DESTINO = Consumo

@@ -69,6 +69,5 @@ Public Class oTIPOS_DESTINO_TIQUE_BASCULA
         INSERT(trs, TiposDestinoTiqueBasculaENUM.Cliente, "CLIENTE")
         INSERT(trs, TiposDestinoTiqueBasculaENUM.Almacen, "ALMACEN")
         INSERT(trs, TiposDestinoTiqueBasculaENUM.Consumo, "CONSUMO")
-        INSERT(trs, TiposDestinoTiqueBasculaENUM.DEVOLUCION_A_PROVEEDOR, "DEVOLUCION A PROVEEDOR")
     End Sub
 End Class

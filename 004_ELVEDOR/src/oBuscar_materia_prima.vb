@@ -23,6 +23,7 @@ Friend Class oBuscar_materia_prima
             .Dispose()
         End With
 
+        CODIGO = RESULTADO
         Return RESULTADO
     End Function
 

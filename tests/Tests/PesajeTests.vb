@@ -240,20 +240,20 @@ Public Class PesajeTests
    End Sub
 
    <Fact>
-   Public Sub El_pesaje_final_interno_graba_el_tique_interno_de_un_almacen_a_otro()
+   Public Sub El_pesaje_final_interno_graba_el_tique_interno_que_saca_del_almacen_para_consumo()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_INTERNO")
       Dim inicial = PrimerPesaje(f)
       Using d = Responder(FECHA, Sub(x)
                                     Control(Of ComboBox)(x, "txtTipo_procedencia").SelectedValue = CByte(Module2.TiposProcedenciaTiqueBasculaENUM.Almacen)
-                                    Control(Of ComboBox)(x, "txtTipo_destino").SelectedValue = CByte(Module2.TiposDestinoTiqueBasculaENUM.Almacen)
-                                    Grabar(x, "txtPeso_final", "5700", "txtNumero_procedencia", "1", "txtNumero_destino", "2")
+                                    Control(Of ComboBox)(x, "txtTipo_destino").SelectedValue = CByte(Module2.TiposDestinoTiqueBasculaENUM.OTRO_DESTINO)
+                                    Grabar(x, "txtPeso_final", "5700", "txtNumero_procedencia", "1")
                                  End Sub)
          Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
          Assert.Empty(d.Mensajes)
       End Using
       Dim tique = Fila("TIQUES_BASCULA_INTERNOS")
-      Assert.Equal({CObj(1S), CByte(2), 9500D, inicial}, {tique("NUMERO_PROCEDENCIA"), tique("NUMERO_DESTINO"), CDec(tique("PESO_NETO")), tique("REGISTRO_TIQUE_BASCULA_INICIAL")})
-      Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 2, ""))
+      Assert.Equal({CObj(1S), DBNull.Value, 9500D, inicial}, {tique("NUMERO_PROCEDENCIA"), tique("NUMERO_DESTINO"), CDec(tique("PESO_NETO")), tique("REGISTRO_TIQUE_BASCULA_INICIAL")})
+      Assert.Equal(-9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
       Assert.Empty(Columna(f, "dgcRegistro"))
       Assert.Single(informes)
    End Sub

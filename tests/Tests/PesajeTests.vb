@@ -21,10 +21,12 @@ Public Class PesajeTests
    ''' <summary>Reports the viewer was opened with.</summary>
    Private ReadOnly informes As New List(Of ReportDocument)
    Private menu As frmMenu
+   Private ReadOnly cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
    ''' <summary>The main window closes, and with it the desk (a default instance the next test makes anew).</summary>
    Public Sub Dispose() Implements IDisposable.Dispose
       menu?.Close()
+      Threading.Thread.CurrentThread.CurrentCulture = cultura
    End Sub
 
    ''' <summary>

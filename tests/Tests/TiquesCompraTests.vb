@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Imports ELVEDOR
 Imports TelvoRo
@@ -6,24 +7,134 @@ Imports Xunit
 Imports Tests.Dialogos
 
 ''' <summary>
-''' A weighing station on a new database: the company YERBATERA SA (two copies of each ticket), its
-''' scale 1 as this station's scale, and the user OPERADOR_A in SUPERVISORES, who sees "Tiques".
+''' The station's purchase tickets and the program's windows (see Preparar in ImpresionTests.vb).
 ''' </summary>
-Friend Module Estacion
+Partial Friend Class Estacion
 
-   Public Sub Preparar(nombre As String)
-      BaseDatos.Completa(nombre)
-      BaseDatos.EnTransaccion(Sub(trs) oTABLA_CUITS.INSERT(trs, "YERBATERA SA", mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposRegimenIngresosBrutosENUM.Local, "30711111114", "", "", Date.Today, "", "SAN MARTIN 100", "", "", "", "", "", "", "", "", "OBERA", "3360", 14, mTiposGeneral.TiposPersonaEnum.Juridica, "", "", "", "", "", "OP-77", "", ""))
-      mDB.REGISTRO_CUIT = oTABLA_CUITS.SELECT_REGISTRO_CUIT("30711111114")
+   ''' <summary>A station (Preparar) with supplier 7 and raw material YV1 kept in warehouse 1.</summary>
+   Public Shared Sub Compras(nombre As String)
+      Preparar(nombre)
       BaseDatos.EnTransaccion(Sub(trs)
-                                 oTABLA_BASCULAS.INSERT(trs, 1, "BASCULA 1", "RUTA 12 KM 4", "OBERA", "MISIONES")
-                                 oSEGURIDAD_USUARIOS.INSERT_SEGURIDAD_USUARIOS(trs, "OPERADOR_A", "", "OPERADOR A", False)
-                                 oSEGURIDAD_USUARIOS_GRUPOS.INSERT(trs, "OPERADOR_A", "SUPERVISORES")
+                                 TiquesBasculaComprasTests.Proveedor(trs, 7, "K-123")
+                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
+                                 oTABLA_ALMACENES.INSERT(trs, 1, "SECADERO")
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
                               End Sub)
-      mDB.USUARIO = "OPERADOR_A"
-      oConfiguracionPATHs.PATH_ACTUAL = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), nombre)).FullName
-      oConfiguracionLocalBascula.Init()
-      oConfiguracionLocalBascula.NUMERO_BASCULA = 1
    End Sub
 
-End Module
+   ''' <summary>A purchase ticket of supplier 7 with YV1 into warehouse 1, as the final weighing records it.</summary>
+   Public Shared Function Tique(fecha As Date, numero As Integer, neto As Decimal) As Integer
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA.INSERT(trs, fecha, 1, numero, Module2.TiposProductorMateriaPrimaENUM.Proveedor, 7, "ROMERO HUGO", 2, "K-123", "YV1", 15200D, 15200D - neto, 0D, neto, neto,
+                                       fecha, fecha, 85D, #3/1/2023#, Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA, "PEREZ", "AB123CD", "", "R-1",
+                                       Module2.TiposCosechadorENUM.PersonalPropio, Integer.MinValue, "", neto * 85D, 0D, 0D, Decimal.MinValue, Date.MinValue, Date.MinValue,
+                                       Module2.TiposCostoCuadrilleroENUM.ITEM_NO_MANTIENE, 0D, 0D, Integer.MinValue, "", 1, "L-1", mTiposGeneral.TiposControlFacturacionTiquesBasculaENUM.CONTROLA_FACTURACION))
+      Return registro
+   End Function
+
+   ''' <summary>The main window (the user's menu), and the list its menu item opens as its child.</summary>
+   Public Shared Function Abrir(ByRef menu As frmMenu, item As String) As Form
+      menu = New frmMenu
+      menu.Show()
+      Opcion(menu, item).PerformClick()
+      Return menu.MdiChildren.Single()
+   End Function
+
+   ''' <summary>The toolbar button or menu item of that name, at any depth.</summary>
+   Public Shared Function Opcion(f As Control, nombre As String) As ToolStripItem
+      Dim items As New List(Of ToolStripItem)
+      For Each ts In f.Controls.Find("ToolStrip1", True).OfType(Of ToolStrip)()
+         items.AddRange(ts.Items.Cast(Of ToolStripItem))
+      Next
+      Dim i = 0
+      While i < items.Count
+         If items(i).Name = nombre Then Return items(i)
+         If TypeOf items(i) Is ToolStripDropDownItem Then items.AddRange(CType(items(i), ToolStripDropDownItem).DropDownItems.Cast(Of ToolStripItem))
+         i += 1
+      End While
+      Return Nothing
+   End Function
+
+   ''' <summary>The registros the list shows, in its order.</summary>
+   Public Shared Function Lista(f As Form) As Integer()
+      Return Control(Of DataGridView)(f, "dg").Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("dgcRegistro").Value)).ToArray()
+   End Function
+
+   ''' <summary>Makes the ticket of that registro the list's current and only selected row.</summary>
+   Public Shared Sub Elegir(f As Form, registro As Integer)
+      Dim dg = Control(Of DataGridView)(f, "dg")
+      Dim fila = dg.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("dgcRegistro").Value) = registro)
+      dg.ClearSelection()
+      dg.CurrentCell = fila.Cells("dgcRegistro")
+      fila.Selected = True
+   End Sub
+
+   ''' <summary>One column of a ticket as stored.</summary>
+   Public Shared Function Columna(tabla As String, registro As Integer, columna_ As String) As Object
+      Using cnn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER)
+         cnn.Open()
+         Using cmd As New SqlCommand("SELECT " & columna_ & " FROM " & tabla & " WHERE REGISTRO = @REGISTRO", cnn)
+            cmd.Parameters.AddWithValue("@REGISTRO", registro)
+            Return cmd.ExecuteScalar()
+         End Using
+      End Using
+   End Function
+
+End Class
+
+''' <summary>
+''' Menu "Tiques" > "Tiques de compra" (frmMovimientos_tiques_bascula_salidas), as OPERADOR_A: each
+''' job on the list, its dialogs answered by Dialogos, and what the list shows afterwards.
+''' </summary>
+Public Class TiquesCompraTests
+   Implements IDisposable
+
+   Private menu As frmMenu
+   ''' <summary>What the next modal dialog gets; message boxes are answered Yes and kept.</summary>
+   Private respuesta As Action(Of Form) = Sub(f) f.Close()
+   Private ReadOnly d As New Dialogos(Sub(f) respuesta(f))
+
+   Public Sub Dispose() Implements IDisposable.Dispose
+      If menu IsNot Nothing Then menu.Dispose()
+      d.Dispose()
+      Estacion.Terminar()
+   End Sub
+
+   <Fact>
+   Public Sub Establece_el_numero_de_operador_INYM_y_el_de_lote()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_NUMEROS")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      respuesta = Sub(o)
+                     Control(Of TextBox)(o, "txtNumero_opeador").Text = "K-999"
+                     Pulsar(o, "cmdGrabar")
+                  End Sub
+      Opcion(f, "EstablecerNúmeroDeOperadorINYMToolStripMenuItem").PerformClick()
+      respuesta = Sub(o)
+                     Control(Of TextBox)(o, "txtNumero_lote").Text = "L-2"
+                     Pulsar(o, "cmdGrabar")
+                  End Sub
+      Opcion(f, "NúmeroDeLoteToolStripMenuItem").PerformClick()
+      Assert.Equal("K-999", oTIQUES_BASCULA.SELECT_NUMERO_OPERADOR(registro))
+      Assert.Equal("L-2", oTIQUES_BASCULA.SELECT_NUMERO_LOTE(registro))
+      Assert.Equal({registro}, Lista(f))
+   End Sub
+
+   <Fact>
+   Public Sub Lista_los_de_hoy_la_semana_el_mes_el_anio_y_la_busqueda()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_LISTA")
+      Dim hoy = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim viejo = Estacion.Tique(#3/15/2023#, 2, 8000D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      Assert.Equal({hoy}, Lista(f))
+      For Each filtro In {"FiltroEstaSemanaToolStripMenuItem", "FiltroEsteMesToolStripMenuItem", "FiltroEsteAñoToolStripMenuItem", "FiltroHoyToolStripMenuItem"}
+         Opcion(f, filtro).PerformClick()
+         Assert.Equal({hoy}, Lista(f))
+      Next
+      respuesta = Sub(b) Aceptar(b, "txtFecha_desde", "01/03/2023", "txtFecha_hasta", "31/03/2023")
+      Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Equal({viejo}, Lista(f))
+      Assert.Empty(d.Mensajes)
+   End Sub
+
+End Class

@@ -109,15 +109,15 @@ Public Class TiquesCompraTests
                      Control(Of TextBox)(o, "txtNumero_opeador").Text = "K-999"
                      Pulsar(o, "cmdGrabar")
                   End Sub
-      Opcion(f, "EstablecerNúmeroDeOperadorINYMToolStripMenuItem").PerformClick()
+      Estacion.Opcion(f, "EstablecerNúmeroDeOperadorINYMToolStripMenuItem").PerformClick()
       respuesta = Sub(o)
                      Control(Of TextBox)(o, "txtNumero_lote").Text = "L-2"
                      Pulsar(o, "cmdGrabar")
                   End Sub
-      Opcion(f, "NúmeroDeLoteToolStripMenuItem").PerformClick()
+      Estacion.Opcion(f, "NúmeroDeLoteToolStripMenuItem").PerformClick()
       Assert.Equal("K-999", oTIQUES_BASCULA.SELECT_NUMERO_OPERADOR(registro))
       Assert.Equal("L-2", oTIQUES_BASCULA.SELECT_NUMERO_LOTE(registro))
-      Assert.Equal({registro}, Lista(f))
+      Assert.Equal({registro}, Estacion.Lista(f))
    End Sub
 
    <Fact>
@@ -126,14 +126,14 @@ Public Class TiquesCompraTests
       Dim hoy = Estacion.Tique(Date.Today, 1, 9500D)
       Dim viejo = Estacion.Tique(#3/15/2023#, 2, 8000D)
       Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
-      Assert.Equal({hoy}, Lista(f))
+      Assert.Equal({hoy}, Estacion.Lista(f))
       For Each filtro In {"FiltroEstaSemanaToolStripMenuItem", "FiltroEsteMesToolStripMenuItem", "FiltroEsteAñoToolStripMenuItem", "FiltroHoyToolStripMenuItem"}
-         Opcion(f, filtro).PerformClick()
-         Assert.Equal({hoy}, Lista(f))
+         Estacion.Opcion(f, filtro).PerformClick()
+         Assert.Equal({hoy}, Estacion.Lista(f))
       Next
       respuesta = Sub(b) Aceptar(b, "txtFecha_desde", "01/03/2023", "txtFecha_hasta", "31/03/2023")
-      Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
-      Assert.Equal({viejo}, Lista(f))
+      Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Equal({viejo}, Estacion.Lista(f))
       Assert.Empty(d.Mensajes)
    End Sub
 

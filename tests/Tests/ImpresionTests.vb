@@ -16,6 +16,8 @@ Public Class ImpresionTests
    ''' <summary>The reports the viewer is opened with, in order; every dialog is closed.</summary>
    Private ReadOnly informes As New List(Of ReportDocument)
 
+   Private menu As frmMenu
+
    Private Function Visor() As Dialogos
       Return New Dialogos(Sub(f)
                              If TypeOf f Is frmReportesViewerTique Then informes.Add(CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(f, "crv").ReportSource, ReportDocument))
@@ -24,6 +26,7 @@ Public Class ImpresionTests
    End Function
 
    Public Sub Dispose() Implements IDisposable.Dispose
+      If menu IsNot Nothing Then menu.Dispose()
       Estacion.Terminar()
    End Sub
 
@@ -31,17 +34,20 @@ Public Class ImpresionTests
       Return rd.DataDefinition.ParameterFields.Single(Function(p) p.Name = nombre).CurrentValue
    End Function
 
+   ''' <summary>The rows of the report's COPIAS table, each as REGISTRO_CUIT, REGISTRO, COPIA.</summary>
+   Private Shared Function Copias(rd As ReportDocument) As Object()()
+      Return CType(rd.Database.Tables("COPIAS").DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) New Object() {r("REGISTRO_CUIT"), r("REGISTRO"), r("COPIA")}).ToArray()
+   End Function
+
    <Fact>
    Public Sub El_informe_de_compra_de_materia_prima_se_abre_con_las_fechas_y_la_empresa()
       Estacion.Preparar("ELVEDOR_TEST_IMPRESION_LISTADO")
       Using Visor()
-         Dim f As New frmListados_movimientos_compras_materia_prima
-         f.Show()
+         Dim f = Estacion.Abrir(menu, "CompraDeMateriaPrimaToolStripMenuItem")
          Control(Of MaskedTextBox)(f, "txtFecha_desde").Text = "01/03/2023"
          Control(Of RadioButton)(f, "optResumido").Checked = True
          Control(Of MaskedTextBox)(f, "txtFecha_hasta").Text = "31/03/2023"
          Pulsar(f, "cmdImprimir")
-         f.Close()
       End Using
       Dim rd = informes.Single()
       Assert.IsType(Of cListados_movimientos_compras_tiques_materia_prima_por_fecha_resumido)(rd)
@@ -50,6 +56,42 @@ Public Class ImpresionTests
       Assert.Equal("YERBATERA SA", Parametro(rd, "NOMBRE_EMPRESA"))
       Assert.Equal("30711111114", Parametro(rd, "CUIT_EMPRESA"))
       Assert.Equal(mDB.REGISTRO_CUIT, Parametro(rd, "REGISTRO_CUIT"))
+   End Sub
+
+   ''' <summary>
+   ''' The three-copy layout: each copy reads the ticket of that registro from the station's database.
+   ''' </summary>
+   <Fact>
+   Public Sub Un_tique_de_compra_se_imprime_en_tres_copias_del_tique_de_la_base()
+      Estacion.Compras("ELVEDOR_TEST_IMPRESION_COMPRA")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Using Visor()
+         oImprimirTique.Imprimir(registro)
+      End Using
+      Dim rd = informes.Single()
+      Assert.IsType(Of crTique_bascula_formato2_triplicado)(rd)
+      Assert.Equal({"TIQUE1", "TIQUE2", "TIQUE3"}, rd.Subreports.Keys)
+      For Each copia In rd.Subreports.Values
+         Assert.Equal({New Object() {mDB.REGISTRO_CUIT, registro, CByte(0)}}, Copias(copia))
+         Assert.Equal(mDB.NOMBRE_BASE_DATOS, copia.DataSourceConnections(0).DatabaseName)
+      Next
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_interno_se_imprime_con_la_empresa_la_bascula_y_las_copias()
+      Estacion.Compras("ELVEDOR_TEST_IMPRESION_INTERNO")
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, Date.Today, 1, 1, "YV1", Module2.TiposDestinoTiqueBasculaENUM.OTRO_DESTINO, 0, "", "YV1", 15200D, 5700D, 0D, 9500D, Date.Now, Date.Now,
+                                                                                   "PEREZ", "AB123CD", "", "R-1", "", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "", 0, 0))
+      Using Visor()
+         oImprimirTiqueInterno.Imprimir(registro)
+      End Using
+      Dim rd = informes.Single()
+      Assert.IsType(Of crTique_bascula_interno)(rd)
+      Assert.Equal({New Object() {mDB.REGISTRO_CUIT, registro, CByte(1)}, New Object() {mDB.REGISTRO_CUIT, registro, CByte(2)}}, Copias(rd))
+      Assert.Equal({CObj(mDB.REGISTRO_CUIT), registro, "YERBATERA SA", "30711111114", "RUTA 12 KM 4", "OBERA - MISIONES"},
+                   {"REGISTRO_CUIT", "REGISTRO", "NOMBRE_EMPRESA", "CUIT_EMPRESA", "DIRECCION", "LOCALIDAD_PROVINCIA"}.Select(Function(n) Parametro(rd, n)))
+      Assert.Equal(mDB.NOMBRE_BASE_DATOS, rd.DataSourceConnections(0).DatabaseName)
    End Sub
 
 End Class

@@ -182,7 +182,7 @@ Public Class frmMovimientos_tiques_internos
 
                         myTransacction.Commit()
 
-                        dg.Rows.Remove(dg.CurrentRow)
+                        bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                         dtREGISTROS.AcceptChanges()
 
                         Dim sql As String = oTIQUES_BASCULA_INTERNOS.SQL & " WHERE TIQUES_BASCULA_INTERNOS.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA_INTERNOS.REGISTRO = @REGISTRO"
@@ -273,12 +273,12 @@ Public Class frmMovimientos_tiques_internos
                     Dim NUMERO_PROVEEDOR As Nullable(Of Integer)
 
                     Dim TIPO_DESTINO As TiposDestinoTiqueBasculaENUM = .txtTipo_destino.SelectedValue
-                    Dim NUMERO_DESTINO As Integer = Integer.Parse(.txtNumero_destino.Text)
+                    Dim NUMERO_DESTINO As Integer = If(TIPO_DESTINO = TiposDestinoTiqueBasculaENUM.OTROS, Integer.MinValue, Integer.Parse(.txtNumero_destino.Text))
                     Dim NOMBRE_DESTINO As String = .txtNombre_destino.Text
                     Dim CODIGO_MATERIA_PRIMA_DESTINO As String = .txtCodigo_materia_prima_destino.Text
 
                     Dim TIPO_PROCEDENCIA As TiposProcedenciaTiqueBasculaENUM = .txtTipo_procedencia.SelectedValue
-                    Dim NUMERO_PROCEDENCIA As Integer = Integer.Parse(.txtNumero_procedencia.Text)
+                    Dim NUMERO_PROCEDENCIA As Integer = If(TIPO_PROCEDENCIA = TiposProcedenciaTiqueBasculaENUM.OTROS, Integer.MinValue, Integer.Parse(.txtNumero_procedencia.Text))
                     Dim NOMBRE_PROCEDENCIA As String = .txtNombre_procedencia.Text
 
                     Dim OBSERVACIONES As String = .txtObservaciones.Text
@@ -457,7 +457,7 @@ Public Class frmMovimientos_tiques_internos
 
                 End Using
 
-                dg.Rows.Remove(dg.SelectedRows.Item(0))
+                bsRegistros.Remove(dg.SelectedRows.Item(0).DataBoundItem)
                 dtREGISTROS.AcceptChanges()
 
             Next
@@ -513,7 +513,7 @@ Public Class frmMovimientos_tiques_internos
 
             End Using
 
-            dg.Rows.Remove(dg.CurrentRow)
+            bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
             dtREGISTROS.AcceptChanges()
 
             Dim SQL As String = oTIQUES_BASCULA_INTERNOS.SQL & " WHERE TIQUES_BASCULA_INTERNOS.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA_INTERNOS.REGISTRO = @REGISTRO"
@@ -576,7 +576,7 @@ Public Class frmMovimientos_tiques_internos
 
             End Using
 
-            dg.Rows.Remove(dg.CurrentRow)
+            bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
             dtREGISTROS.AcceptChanges()
 
             Dim SQL As String = oTIQUES_BASCULA_INTERNOS.SQL & " WHERE TIQUES_BASCULA_INTERNOS.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA_INTERNOS.REGISTRO = @REGISTRO"
@@ -650,7 +650,7 @@ Public Class frmMovimientos_tiques_internos
                     myTransacction.Commit()
                 End Using
 
-                dg.Rows.Remove(dg.CurrentRow)
+                bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
                 dtREGISTROS.AcceptChanges()
 
                 Dim dt As New DataTable

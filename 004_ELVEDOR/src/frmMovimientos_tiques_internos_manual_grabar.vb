@@ -485,9 +485,9 @@ Public Class frmMovimientos_tiques_internos_manual_grabar
             Exit Sub
         End If
 
-        ' Hide, not Close, so the caller can still read the controls after ShowDialog returns.
+        ' Close only hides a form shown with ShowDialog, so the caller can still read the controls.
         CANCELADO = False
-        Hide()
+        Close()
     End Sub
 
     Private Sub txtNumero_remito_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNumero_remito.GotFocus

@@ -1,0 +1,215 @@
+Imports System.Windows.Forms
+Imports CrystalDecisions.CrystalReports.Engine
+Imports ELVEDOR
+Imports TelvoRo
+Imports Xunit
+Imports Tests.Dialogos
+
+''' <summary>
+''' Menu "Tiques" > "Tiques internos" (frmMovimientos_tiques_internos), as OPERADOR_A: each job on
+''' the list, its dialogs answered by Dialogos, and what the list and the stock show afterwards. The
+''' licence refuses today, so tickets recorded through the dialog take the last date it accepts.
+''' </summary>
+Public Class TiquesInternosTests
+   Implements IDisposable
+
+   Private Shared ReadOnly FECHA As Date = oLicenciaGT.CONST_FECHA_VENCE_NO_HK
+
+   Private menu As frmMenu
+   ''' <summary>What the next modal dialog gets (after the answer in progress); message boxes are answered Yes and kept.</summary>
+   Private respuesta As Action(Of Form) = Sub(f) f.Close()
+   Private ReadOnly informes As New List(Of ReportDocument)
+   Private ReadOnly d As New Dialogos(Sub(f)
+                                         If TypeOf f Is frmReportesViewerTique Then
+                                            informes.Add(CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(f, "crv").ReportSource, ReportDocument))
+                                            f.Close()
+                                         Else
+                                            Dim r = respuesta
+                                            f.BeginInvoke(Sub() r(f))
+                                         End If
+                                      End Sub)
+
+   Public Sub Dispose() Implements IDisposable.Dispose
+      If menu IsNot Nothing Then menu.Dispose()
+      d.Dispose()
+      Estacion.Terminar()
+   End Sub
+
+   ''' <summary>The station of Estacion.Compras with YV1 kept by lot in warehouses 1 and 2, raw material YV2 and client 25.</summary>
+   Private Shared Sub Preparar(nombre As String)
+      Estacion.Compras(nombre)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 MaestrosTests.MateriaPrima(trs, "YV2", 40D, #3/1/2023#)
+                                 Call New SqlClient.SqlCommand("UPDATE TABLA_ITEMS_VENTA SET STOCK_POR_LOTE = 1", trs.Connection, trs).ExecuteNonQuery()
+                                 oTABLA_ALMACENES.INSERT(trs, 2, "MOLINO")
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 2, -1, -1, #1/1/2023#, Nothing)
+                                 oTABLA_CLIENTES.INSERT(trs, 25, "ALMACEN SUR", TiposCondicionIVAClientesENUM.ResponsableInscripto, TiposCondicionIIBBClientesEnum.Inscripto, TiposDocumentoENUM.CUIT, "20111222333", "", "AV. MITRE", "100", "", "", "POSADAS", "3300", 14S, "AR",
+                                                        TiposCondicionVentaENUM.CuentaCorriente, "", "", "", 2, 5D, 0D, False, TiposCuentaCorrienteENUM.Habilitado, 50000D, "", "", New DataSetTABLA_CLIENTES().TABLA_CLIENTES_EXCLUSION_IMPUESTOS)
+                              End Sub)
+   End Sub
+
+   ''' <summary>The menu's "Tiques internos".</summary>
+   Private Function Abrir() As Form
+      Return Estacion.Abrir(menu, "TiquesInternosToolStripMenuItem")
+   End Function
+
+   ''' <summary>An internal ticket of 9500 kg of YV1, lot L-1, from warehouse 1 to warehouse 2, as the final weighing records it.</summary>
+   Private Shared Function Tique(fecha As Date, numero As Integer) As Integer
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, fecha, 1, numero, "YV1", Module2.TiposDestinoTiqueBasculaENUM.Almacen, 2, "MOLINO", "YV1", 15200D, 5700D, 0D, 9500D,
+                                       fecha, fecha, "PEREZ", "AB123CD", "", "R-1", "", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "L-1", 7, 0))
+      Return registro
+   End Function
+
+   ''' <summary>Fills the ticket dialog field by field as the user does (combos take their type), leaving each for the next.</summary>
+   Private Shared Sub Llenar(f As Form, ParamArray campos As Object())
+      For i = 0 To campos.Length - 1 Step 2
+         Dim c = Control(Of Control)(f, CStr(campos(i)))
+         If TypeOf c.Parent Is TabPage Then CType(c.Parent.Parent, TabControl).SelectedTab = CType(c.Parent, TabPage)
+         c.Focus()
+         If TypeOf c Is ComboBox Then CType(c, ComboBox).SelectedValue = CByte(campos(i + 1)) Else c.Text = CStr(campos(i + 1))
+      Next
+      Control(Of Button)(f, "cmdGrabar").Focus()
+   End Sub
+
+   ''' <summary>A new ticket's dialog filled as the user does: 9500 kg of YV1, lot L-1, out of warehouse 1, on that date.</summary>
+   Private Shared Sub Nuevo(f As Form, fecha As Date)
+      Llenar(f, "txtFecha", fecha.ToString("dd/MM/yyyy"), "txtNumero_bascula", "1", "txtNumero_tique", "5", "txtCodigo", "YV1",
+             "txtPeso_inicial", "15200", "txtFecha_incial", fecha.ToString("dd/MM/yyyy") & " 08:00", "txtPeso_final", "5700",
+             "txtPorcentaje_desperdicio", "0", "txtFecha_final", fecha.ToString("dd/MM/yyyy") & " 09:00", "txtPeso_neto", "9500", "txtNumero_lote", "L-1",
+             "txtTipo_procedencia", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, "txtNumero_procedencia", "1", "txtNumero_proveedor_stock", "7")
+   End Sub
+
+   ''' <summary>The stored row's value shown in the list's row of that registro.</summary>
+   Private Shared Function Celda(f As Form, registro As Integer, columna As String) As Object
+      Return Control(Of DataGridView)(f, "dg").Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, DataRowView)).Single(Function(r) CInt(r("REGISTRO")) = registro)(columna)
+   End Function
+
+   Private Shared Function Stock(almacen As Short) As Decimal
+      Return oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", almacen, "")
+   End Function
+
+   <Fact>
+   Public Sub Lista_los_de_hoy_y_los_de_la_busqueda()
+      Preparar("ELVEDOR_TEST_INTERNOS_LISTA")
+      Dim hoy = Tique(Date.Today, 1)
+      Dim f = Abrir()
+      Dim viejo = Tique(FECHA, 2)
+      Assert.Equal({hoy}, Estacion.Lista(f))
+      respuesta = Sub(b) Aceptar(b, "txtFecha_desde", "01/10/2023", "txtFecha_hasta", "31/10/2023")
+      Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Equal({viejo}, Estacion.Lista(f))
+      Estacion.Opcion(f, "FiltroHoyToolStripMenuItem").PerformClick()
+      Assert.Equal({hoy}, Estacion.Lista(f))
+      Assert.Empty(d.Mensajes)
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_nuevo_sin_conductor_o_con_fecha_posterior_a_la_licencia_se_rechaza()
+      Preparar("ELVEDOR_TEST_INTERNOS_RECHAZO")
+      Dim f = Abrir()
+      respuesta = Sub(x)
+                     Nuevo(x, Date.Today)
+                     Llenar(x, "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.Almacen, "txtNumero_destino", "2", "txtCodigo_materia_prima_destino", "YV1")
+                     Pulsar(x, "cmdGrabar")
+                     Llenar(x, "txtConductor", "PEREZ")
+                     Pulsar(x, "cmdGrabar")
+                  End Sub
+      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
+      Assert.Equal({"Identifique el conductor.", "La fecha excede la licencia de uso."}, d.Mensajes.Select(Function(m) m.Split(ChrW(13))(0)))
+      Assert.Empty(Estacion.Lista(f))
+      Assert.Equal(0D, Stock(1))
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_nuevo_pasa_el_stock_de_un_almacen_a_otro()
+      Preparar("ELVEDOR_TEST_INTERNOS_NUEVO")
+      Dim f = Abrir()
+      respuesta = Sub(x)
+                     Nuevo(x, FECHA)
+                     Llenar(x, "txtConductor", "PEREZ", "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.Almacen, "txtNumero_destino", "2", "txtCodigo_materia_prima_destino", "YV1")
+                     Pulsar(x, "cmdGrabar")
+                  End Sub
+      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
+      Assert.Equal({"El registro fue grabado."}, d.Mensajes)
+      Dim registro = Estacion.Lista(f).Single()
+      Assert.Equal({CObj("MOLINO"), 9500D, "L-1"}, {Celda(f, registro, "NOMBRE_DESTINO"), CDec(Celda(f, registro, "PESO_NETO")), Celda(f, registro, "NUMERO_LOTE")})
+      Assert.Equal(-9500D, Stock(1))
+      Assert.Equal(9500D, Stock(2))
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_se_modifica_con_procedencia_destino_producto_pesos_y_lote()
+      Preparar("ELVEDOR_TEST_INTERNOS_MODIFICAR")
+      Dim registro = Tique(Date.Today, 1)
+      Dim f = Abrir()
+      respuesta = Sub(x)
+                     Llenar(x, "txtFecha", FECHA.ToString("dd/MM/yyyy"), "txtCodigo", "YV2", "txtPeso_final", "6700", "txtPeso_neto", "8500", "txtNumero_lote", "L-2",
+                            "txtTipo_procedencia", Module2.TiposProcedenciaTiqueBasculaENUM.Proveedor, "txtNumero_procedencia", "7",
+                            "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.Cliente, "txtNumero_destino", "25", "txtCodigo_materia_prima_destino", "YV2")
+                     Pulsar(x, "cmdGrabar")
+                  End Sub
+      Estacion.Opcion(f, "ModificarToolStripButton1").PerformClick()
+      Assert.Equal({"El registro fue grabado."}, d.Mensajes)
+      Assert.Equal({registro}, Estacion.Lista(f))
+      Assert.Equal({CObj(7), 25, "ALMACEN SUR", "YV2", 8500D, "L-2"}, {CInt(Celda(f, registro, "NUMERO_PROCEDENCIA")), CInt(Celda(f, registro, "NUMERO_DESTINO")), Celda(f, registro, "NOMBRE_DESTINO"),
+                                                                    Celda(f, registro, "CODIGO_MATERIA_PRIMA"), CDec(Celda(f, registro, "PESO_NETO")), Celda(f, registro, "NUMERO_LOTE")})
+      ' From a supplier to a client the ticket moves no stock.
+      Assert.Equal(0D, Stock(1))
+      Assert.Equal(0D, Stock(2))
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_se_borra_con_su_stock()
+      Preparar("ELVEDOR_TEST_INTERNOS_BORRAR")
+      Dim registro = Tique(Date.Today, 1)
+      Dim f = Abrir()
+      Estacion.Opcion(f, "BorrarToolStripButton1").PerformClick()
+      Assert.Equal({"Está seguro que desea borrar 1 registros ?", "El registro ha sido borrado."}, d.Mensajes)
+      Assert.Empty(Estacion.Lista(f))
+      Assert.False(oTIQUES_BASCULA_INTERNOS.EXISTE(1, 1))
+      Assert.Equal(0D, Stock(1))
+      Assert.Equal(0D, Stock(2))
+   End Sub
+
+   <Fact>
+   Public Sub Un_tique_nuevo_para_consumo_se_anula_y_se_restablece()
+      Preparar("ELVEDOR_TEST_INTERNOS_ANULAR")
+      Dim f = Abrir()
+      respuesta = Sub(x)
+                     Nuevo(x, FECHA)
+                     Llenar(x, "txtConductor", "PEREZ", "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.OTROS, "txtCodigo_materia_prima_destino", "YV1")
+                     Pulsar(x, "cmdGrabar")
+                  End Sub
+      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
+      Dim registro = Estacion.Lista(f).Single()
+      Assert.Equal(-9500D, Stock(1))
+      respuesta = Sub(x) Aceptar(x, "txtObservaciones", "CAMION EQUIVOCADO")
+      Estacion.Elegir(f, registro)
+      Estacion.Opcion(f, "AnularToolStripMenuItem1").PerformClick()
+      Assert.Equal({CObj(True), 0D}, {Celda(f, registro, "ANULADO"), Stock(1)})
+      Estacion.Elegir(f, registro)
+      Estacion.Opcion(f, "RevertirAnularToolStripMenuItem2").PerformClick()
+      Assert.Equal({CObj(False), -9500D}, {Celda(f, registro, "ANULADO"), Stock(1)})
+      Assert.Equal({"El registro fue grabado.", "Está seguro que desea anular el registro?", "El registro ha sido anulado.",
+                    "Está seguro que desea revertir la anulación del registro?", "La anulación ha sido revertida."}, d.Mensajes)
+   End Sub
+
+   <Fact>
+   Public Sub Establece_el_numero_de_remito_e_imprime_el_tique()
+      Preparar("ELVEDOR_TEST_INTERNOS_REMITO")
+      Dim registro = Tique(Date.Today, 1)
+      Dim f = Abrir()
+      respuesta = Sub(x)
+                     Llenar(x, "txtNumero_remito", "R-77")
+                     Pulsar(x, "cmdGrabar")
+                  End Sub
+      Estacion.Opcion(f, "NúmeroDeRemitoToolStripMenuItem").PerformClick()
+      Assert.Equal("R-77", Celda(f, registro, "NUMERO_REMITO"))
+      Estacion.Elegir(f, registro)
+      Estacion.Opcion(f, "ImprimirToolStripButton").PerformClick()
+      Assert.Equal(registro, informes.Single().Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
+      Assert.Equal({"El registros han sido actualizado."}, d.Mensajes)
+   End Sub
+
+End Class

@@ -288,7 +288,7 @@ Public Class frmMovimientos_tiques_internos
                     If .txtNumero_proveedor_stock.Text <> "" Then
                         NUMERO_PROVEEDOR = Integer.Parse(.txtNumero_proveedor_stock.Text)
                     Else
-                        NUMERO_PROVEEDOR = Integer.MinValue
+                        NUMERO_PROVEEDOR = If(.txtNumero_proveedor_stock.Enabled, 0, Integer.MinValue)
                     End If
 
                     If LICENCIA_VENCIDA(Fecha) Then Exit Sub

@@ -77,7 +77,7 @@ Public Class TiquesInternosTests
       Llenar(f, "txtFecha", fecha.ToString("dd/MM/yyyy"), "txtNumero_bascula", "1", "txtNumero_tique", "5", "txtCodigo", "YV1",
              "txtPeso_inicial", "15200", "txtFecha_incial", fecha.ToString("dd/MM/yyyy") & " 08:00", "txtPeso_final", "5700",
              "txtPorcentaje_desperdicio", "0", "txtFecha_final", fecha.ToString("dd/MM/yyyy") & " 09:00", "txtPeso_neto", "9500", "txtNumero_lote", "L-1",
-             "txtTipo_procedencia", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, "txtNumero_procedencia", "1", "txtNumero_proveedor_stock", "7")
+             "txtTipo_procedencia", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, "txtNumero_procedencia", "1")
    End Sub
 
    ''' <summary>The stored row's value shown in the list's row of that registro.</summary>

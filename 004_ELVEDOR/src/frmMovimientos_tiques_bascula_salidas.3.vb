@@ -235,7 +235,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
 
                     mTransaction.Commit()
 
-                    dg.Rows.Remove(dg.CurrentRow)
+                    bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
 
                     dtREGISTROS.AcceptChanges()
 

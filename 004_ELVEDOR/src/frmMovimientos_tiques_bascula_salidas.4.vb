@@ -81,7 +81,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
 
 
             'Borra el registro del DataGridView
-            dg.Rows.Remove(dg.SelectedRows(0))
+            bsRegistros.Remove(dg.SelectedRows(0).DataBoundItem)
 
             'Acepta los cambios en el DataTable.
             dtREGISTROS.AcceptChanges()
@@ -203,7 +203,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     End Try
 
                     'Borra el registro del DataGridView
-                    dg.Rows.Remove(dg.SelectedRows(0))
+                    bsRegistros.Remove(dg.SelectedRows(0).DataBoundItem)
                     'Carga las modificaciones del registro en el DataTable
                     Dim SQL_ As String = oTIQUES_BASCULA.SQL & " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA.REGISTRO = @REGISTRO"
                     Using DA As New SqlDataAdapter(SQL_, cnTRAPASAR)
@@ -355,7 +355,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     End Try
 
                     'Borra el registro del DataGridView
-                    dg.Rows.Remove(dg.SelectedRows(0))
+                    bsRegistros.Remove(dg.SelectedRows(0).DataBoundItem)
                     'Carga las modificaciones del registro en el DataTable
                     Dim SQL_ As String = oTIQUES_BASCULA.SQL & _
                             " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT" & _
@@ -441,7 +441,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
         End Using
 
         'Borra el registro del DataGridView
-        dg.Rows.Remove(dg.CurrentRow)
+        bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
 
 
         'Acepta los cambios en el DataTable.
@@ -518,7 +518,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
 
 
         'Borra el registro del DataGridView
-        dg.Rows.Remove(dg.CurrentRow)
+        bsRegistros.Remove(dg.CurrentRow.DataBoundItem)
 
 
         'Acepta los cambios en el DataTable.

@@ -144,7 +144,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     ' shows what is now stored.
                     For Each dgvRow As DataGridViewRow In Me.dg.SelectedRows
                         Dim REGISTROO As Integer = CInt(dgvRow.Cells("dgcRegistro").Value)
-                        Me.dg.Rows.Remove(dgvRow)
+                        Me.bsRegistros.Remove(dgvRow.DataBoundItem)
 
                         Dim Str_SQLL As String = oTIQUES_BASCULA.SQL & _
                                                  " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND " & _
@@ -194,7 +194,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                 ' Removing the bound grid row deletes its DataRow. AcceptChanges then drops it
                 ' from the table, so importing the fresh copy with the same key does not clash
                 ' with it.
-                Me.dg.Rows.Remove(Me.dg.CurrentRow)
+                Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
                 Me.dtREGISTROS.AcceptChanges()
 
                 Dim Str_SQLL As String = oTIQUES_BASCULA.SQL & _
@@ -239,7 +239,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
 
                 ' Same reload as for the delivery note: drop the stale row, then read the ticket
                 ' again.
-                Me.dg.Rows.Remove(Me.dg.CurrentRow)
+                Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
                 Me.dtREGISTROS.AcceptChanges()
 
                 Dim Str_SQLL As String = oTIQUES_BASCULA.SQL & _
@@ -290,7 +290,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
 
             ' The stale row is dropped and the ticket read again so its stock state shows as
             ' stored.
-            Me.dg.Rows.Remove(Me.dg.CurrentRow)
+            Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
             Me.dtREGISTROS.AcceptChanges()
 
             Dim Str_SQL As String = oTIQUES_BASCULA.SQL & " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA.REGISTRO = @REGISTRO"
@@ -328,7 +328,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
             End Using
 
             ' Same reload as after deleting the stock entry.
-            Me.dg.Rows.Remove(Me.dg.CurrentRow)
+            Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
             Me.dtREGISTROS.AcceptChanges()
 
             Dim Str_SQL As String = oTIQUES_BASCULA.SQL & " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA.REGISTRO = @REGISTRO"
@@ -368,7 +368,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     End Using
 
                     ' Same reload, so the grid shows the stored lot number.
-                    Me.dg.Rows.Remove(Me.dg.CurrentRow)
+                    Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
                     Me.dtREGISTROS.AcceptChanges()
 
                     Dim Str_SQL As String = oTIQUES_BASCULA.SQL & " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND TIQUES_BASCULA.REGISTRO = @REGISTRO"

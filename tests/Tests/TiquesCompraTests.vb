@@ -110,6 +110,7 @@ Public Class TiquesCompraTests
                      Pulsar(o, "cmdGrabar")
                   End Sub
       Estacion.Opcion(f, "EstablecerNúmeroDeOperadorINYMToolStripMenuItem").PerformClick()
+      Estacion.Elegir(f, registro)
       respuesta = Sub(o)
                      Control(Of TextBox)(o, "txtNumero_lote").Text = "L-2"
                      Pulsar(o, "cmdGrabar")

@@ -100,6 +100,104 @@ Public Class TiquesCompraTests
       Estacion.Terminar()
    End Sub
 
+   ''' <summary>The answer given once the timer's turn is over, for dialogs that open others (searches, messages).</summary>
+   Private Shared Function Luego(r As Action(Of Form)) As Action(Of Form)
+      Return Sub(o) o.BeginInvoke(Sub() r(o))
+   End Function
+
+   ''' <summary>The user selects every row of the list.</summary>
+   Private Shared Sub Todos(f As Form)
+      For Each fila As DataGridViewRow In Control(Of DataGridView)(f, "dg").Rows
+         fila.Selected = True
+      Next
+   End Sub
+
+   <Fact>
+   Public Sub Borra_el_tique()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_BORRAR")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      Estacion.Opcion(f, "BorrarToolStripButton1").PerformClick()
+      Assert.Equal({"Está seguro que desea borrar 1 registros ?", "El registro ha sido borrado."}, d.Mensajes)
+      Assert.Empty(Estacion.Lista(f))
+      Assert.False(oTIQUES_BASCULA.EXISTE(1, 1))
+   End Sub
+
+   <Fact>
+   Public Sub Anula_el_tique_y_revierte_la_anulacion()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_ANULAR")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      respuesta = Sub(o) Aceptar(o, "txtObservaciones", "CAMION EQUIVOCADO")
+      Estacion.Opcion(f, "AnularToolStripMenuItem1").PerformClick()
+      Assert.True(oTIQUES_BASCULA.SELECT_ANULADO(registro))
+      Estacion.Elegir(f, registro)
+      Estacion.Opcion(f, "RevertirAnularToolStripMenuItem2").PerformClick()
+      Assert.False(oTIQUES_BASCULA.SELECT_ANULADO(registro))
+      Assert.Equal({"Está seguro que desea anular el registro?", "El registro ha sido anulado.",
+                    "Está seguro que desea revertir la anulación del registro?", "La anulación ha sido revertida."}, d.Mensajes)
+      Assert.Equal({registro}, Estacion.Lista(f))
+   End Sub
+
+   <Fact>
+   Public Sub Establece_el_precio_y_el_costo_de_cuadrilla_de_los_elegidos()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_PRECIO")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      respuesta = Sub(o)
+                     Control(Of ComboBox)(o, "txtTipo_precio_materia_prima").SelectedValue = CByte(Module2.TiposPrecioMateriaPrimaENUM.PRECIO_PREDETERMINADO_MANUAL)
+                     Aceptar(o, "txtPrecio_materia_prima", "90", "txtFecha_precio_materia_prima", "01/10/2023")
+                  End Sub
+      Estacion.Opcion(f, "ActualizarPrecioMateriaPrimaToolStripMenuItem").PerformClick()
+      Estacion.Elegir(f, registro)
+      respuesta = Sub(o)
+                     Control(Of ComboBox)(o, "txtTipo_costo_cuadrillero").SelectedValue = CByte(Module2.TiposCostoCuadrilleroENUM.Costo)
+                     Aceptar(o, "txtCosto_cuadrillero", "2", "txtFecha_costo_cuadrillero", "01/10/2023", "txtFecha_vence_costo_cuadrillero", "31/12/2030")
+                  End Sub
+      Estacion.Opcion(f, "ActualizarCostoCuadrilleroToolStripMenuItem").PerformClick()
+      Assert.Equal({"Está seguro que desea modificar 1 registros?", "Se han actualizado 1 registros.",
+                    "Está seguro que desea modificar 1 registros?", "Se han actualizado 1 registros."}, d.Mensajes)
+      Assert.Equal({855000D, 2D, 19000D}, {"IMPORTE_TOTAL", "COSTO_CUADRILLERO", "IMPORTE_TOTAL_CUADRILLERO"}.Select(Function(c) CDec(Estacion.Columna("TIQUES_BASCULA", registro, c))))
+      Assert.Equal({registro}, Estacion.Lista(f))
+   End Sub
+
+   <Fact>
+   Public Sub Recalcula_el_peso_neto_II_y_paga_el_servicio_de_cosecha()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_COSECHA")
+      Dim registros = {Estacion.Tique(Date.Today, 1, 9500D), Estacion.Tique(Date.Today, 2, 8000D)}
+      BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("UPDATE TIQUES_BASCULA SET COSTO_CUADRILLERO = 2", trs.Connection, trs).ExecuteNonQuery())
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      Todos(f)
+      respuesta = Sub(o) Aceptar(o, "txtPorcentaje", "90", "txtCantidad_multiplo", "20")
+      Estacion.Opcion(f, "ActualizarPesoNeto2ToolToolStripMenuItem1").PerformClick()
+      Assert.Equal({8560D, 7200D}, registros.Select(Function(r) oTIQUES_BASCULA.SELECT_PESO_NETO2(r)))
+      Todos(f)
+      respuesta = Luego(Sub(o)
+                           Pulsar(o, "cmdGrabar")
+                           Control(Of TextBox)(o, "txtImporte_unitario").Text = "0,5"
+                           Control(Of TextBox)(o, "txtDescripcion").Text = "COSECHA OCTUBRE"
+                           Pulsar(o, "cmdGrabar")
+                        End Sub)
+      Estacion.Opcion(f, "PagoServicioDeCosechaToolStripMenuItem").PerformClick()
+      Assert.Equal({"Importe por kg inválido.", "Proceso concluido."}, d.Mensajes.Skip(2))
+      Assert.Equal({4280D, 3600D}, registros.Select(Function(r) CDec(Estacion.Columna("TIQUES_BASCULA", r, "IMPORTE_PAGADO_CUADRILLERO"))))
+      Assert.Equal(registros, Estacion.Lista(f))
+   End Sub
+
+   <Fact>
+   Public Sub Borra_e_inserta_el_asiento_de_stock()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_STOCK")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      Estacion.Opcion(f, "BorrarAsientoDeStockToolStripMenuItem1").PerformClick()
+      Assert.False(oTIQUES_BASCULA.EXISTE_ASIENTO_STOCK(registro))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Estacion.Elegir(f, registro)
+      Estacion.Opcion(f, "InsertarAsientoDeStockToolStripMenuItem1").PerformClick()
+      Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.Equal({registro}, Estacion.Lista(f))
+   End Sub
+
    <Fact>
    Public Sub Establece_el_numero_de_operador_INYM_y_el_de_lote()
       Estacion.Compras("ELVEDOR_TEST_COMPRA_NUMEROS")

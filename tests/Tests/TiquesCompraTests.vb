@@ -112,6 +112,70 @@ Public Class TiquesCompraTests
       Next
    End Sub
 
+   ''' <summary>Answers the ticket dialog: ticket 01-5 of that date (15200 in, 5700 out, YV1 of supplier 7 at 85, own crew) saved first without
+   ''' a driver, then with this one; the warehouse list is accepted.</summary>
+   Private Shared Function Grabar(fecha As String, conductor As String) As Action(Of Form)
+      Return Sub(o)
+                If o.Name = "frmBuscar_almacenes" Then Aceptar(o) : Exit Sub
+                o.BeginInvoke(Sub()
+                                 Control(Of ComboBox)(o, "txtTipo_productor").SelectedValue = CByte(Module2.TiposProductorMateriaPrimaENUM.Proveedor)
+                                 Control(Of ComboBox)(o, "txtTipo_precio_materia_prima").SelectedValue = CByte(Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA)
+                                 Control(Of ComboBox)(o, "txtTipo_cosechador").SelectedValue = CByte(Module2.TiposCosechadorENUM.PersonalPropio)
+                                 Control(Of ComboBox)(o, "txtTipo_costo_cuadrillero").SelectedValue = CByte(Module2.TiposCostoCuadrilleroENUM.ITEM_NO_MANTIENE)
+                                 Dim campos = {"txtFecha", fecha, "txtNumero_bascula", "01", "txtNumero_tique", "5", "txtCodigo", "YV1", "txtNumero_proveedor", "7",
+                                               "txtConductor", "", "txtPeso_entrada", "15200", "txtFecha_entrada", fecha & " 08:00", "txtPeso_salida", "5700",
+                                               "txtPorcentaje_desperdicio", "0", "txtFecha_salida", fecha & " 09:00", "txtPeso_neto2", "9500",
+                                               "txtPrecio_materia_prima", "85", "txtFecha_precio_materia_prima", "01/03/2023"}
+                                 For i = 0 To campos.Length - 1 Step 2
+                                    Control(Of Control)(o, campos(i)).Text = campos(i + 1)
+                                 Next
+                                 ' The user leaves the net weight box: the form totals the ticket.
+                                 GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Control(Of TextBox)(o, "txtPeso_neto2"), {EventArgs.Empty})
+                                 Pulsar(o, "cmdGrabar")
+                                 Control(Of TextBox)(o, "txtConductor").Text = conductor
+                                 Pulsar(o, "cmdGrabar")
+                              End Sub)
+             End Sub
+   End Function
+
+   <Fact>
+   Public Sub Graba_un_tique_nuevo_dentro_de_la_licencia_y_lo_modifica()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_GRABAR")
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      respuesta = Grabar(Format(Date.Today, "dd/MM/yyyy"), "PEREZ")
+      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
+      Assert.False(oTIQUES_BASCULA.EXISTE(1, 5))
+      ' Refused by the licence, the list leaves the dialog undisposed: the next "Nuevo" shows the same window again.
+      d.Formularios.Clear()
+      respuesta = Grabar(Format(oLicenciaGT.CONST_FECHA_VENCE_NO_HK, "dd/MM/yyyy"), "PEREZ")
+      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
+      Dim registro = oTIQUES_BASCULA.REGISTRO(1, 5)
+      Assert.Equal({registro}, Estacion.Lista(f))
+      Assert.Equal({9500D, 807500D}, {"PESO_NETO1", "IMPORTE_TOTAL"}.Select(Function(c) CDec(Estacion.Columna("TIQUES_BASCULA", registro, c))))
+      Estacion.Elegir(f, registro)
+      respuesta = Grabar(Format(oLicenciaGT.CONST_FECHA_VENCE_NO_HK, "dd/MM/yyyy"), "GOMEZ")
+      Estacion.Opcion(f, "ModificarToolStripButton1").PerformClick()
+      Assert.Equal("GOMEZ", Estacion.Columna("TIQUES_BASCULA", registro, "CONDUCTOR"))
+      Assert.Equal({registro}, Estacion.Lista(f))
+      Assert.Equal(3, d.Mensajes.Where(Function(m) m = "Identifique el conductor.").Count())
+      Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(1))
+      Assert.Equal({"El registro fue grabado.", "El registro fue grabado."}, d.Mensajes.Where(Function(m) m.StartsWith("El registro")))
+   End Sub
+
+   <Fact>
+   Public Sub Imprime_el_tique_en_el_visor()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_IMPRIMIR")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      Dim informe As CrystalDecisions.CrystalReports.Engine.ReportDocument = Nothing
+      respuesta = Sub(o)
+                     informe = CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(o, "crv").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+                     o.Close()
+                  End Sub
+      Estacion.Opcion(f, "ImprimirToolStripButton").PerformClick()
+      Assert.Equal(registro, informe.Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
+   End Sub
+
    <Fact>
    Public Sub Borra_el_tique()
       Estacion.Compras("ELVEDOR_TEST_COMPRA_BORRAR")
@@ -199,10 +263,16 @@ Public Class TiquesCompraTests
    End Sub
 
    <Fact>
-   Public Sub Establece_el_numero_de_operador_INYM_y_el_de_lote()
+   Public Sub Establece_los_numeros_de_remito_de_operador_INYM_y_de_lote()
       Estacion.Compras("ELVEDOR_TEST_COMPRA_NUMEROS")
       Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
       Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      respuesta = Sub(o)
+                     Control(Of TextBox)(o, "txtNumero_remito").Text = "R-7"
+                     Pulsar(o, "cmdGrabar")
+                  End Sub
+      Estacion.Opcion(f, "NúmeroDeRemitoToolStripMenuItem").PerformClick()
+      Estacion.Elegir(f, registro)
       respuesta = Sub(o)
                      Control(Of TextBox)(o, "txtNumero_opeador").Text = "K-999"
                      Pulsar(o, "cmdGrabar")
@@ -214,6 +284,7 @@ Public Class TiquesCompraTests
                      Pulsar(o, "cmdGrabar")
                   End Sub
       Estacion.Opcion(f, "NúmeroDeLoteToolStripMenuItem").PerformClick()
+      Assert.Equal("R-7", oTIQUES_BASCULA.SELECT_NUMERO_REMITO(registro))
       Assert.Equal("K-999", oTIQUES_BASCULA.SELECT_NUMERO_OPERADOR(registro))
       Assert.Equal("L-2", oTIQUES_BASCULA.SELECT_NUMERO_LOTE(registro))
       Assert.Equal({registro}, Estacion.Lista(f))

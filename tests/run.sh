@@ -21,7 +21,7 @@ RUNNER=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2
 status=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll tests/Tests/bin/Debug/net48/Tests.dll; do
   [ -f "$dll" ] || continue
-  mono "$RUNNER" "$dll" -noshadow -xml "${dll%.dll}.xml" || status=1
+  timeout 1800 mono "$RUNNER" "$dll" -noshadow -xml "${dll%.dll}.xml" || status=1
 done
 # The closing line: totals over every test assembly.
 python3 - tests <<'PY'

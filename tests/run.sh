@@ -17,7 +17,7 @@ if [ -z "${DISPLAY:-}" ]; then
   trap 'kill $XVFB_PID 2>/dev/null || true; $STOP bash stubs/stop-sqlserver-standin.sh >/dev/null 2>&1 || true' EXIT
   export DISPLAY=:$DISPLAY_NUM
 fi
-RUNNER=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
+RUNNER=$(ls -d "${NUGET_PACKAGES:-${HOME:-/root}/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
 status=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll tests/Tests/bin/Debug/net48/Tests.dll; do
   [ -f "$dll" ] || continue

@@ -6,6 +6,9 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ELVEDOR.sln -nologo -v:q
 export MONO_IOMAP=all
+# The station runs in Argentine Spanish (dates day-first), as README starts it.
+export LANG=es_AR.UTF-8
+unset LC_ALL
 # Start the stand-in unless one is already running; stop it at the end only if this run started it.
 STOP=
 if (exec 3<>/dev/tcp/127.0.0.1/${STANDIN_PORT:-14330}) 2>/dev/null; then STOP=: ; else bash stubs/start-sqlserver-standin.sh; fi

@@ -141,7 +141,7 @@ Public Class frmBuscar_tiques_bascula_internos1
 
 
     ' DBNull is the blank row, so no product or type condition is added.
-    If txtCodigo_materia_prima.SelectedValue IsNot DBNull.Value Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.CODIGO_MATERIA_PRIMA = " & txtCodigo_materia_prima.SelectedValue.ToString
+    If txtCodigo_materia_prima.SelectedValue IsNot DBNull.Value Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.CODIGO_MATERIA_PRIMA = '" & txtCodigo_materia_prima.SelectedValue.ToString & "'"
     If txtTipo_procedencia.SelectedValue IsNot DBNull.Value Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.TIPO_PROCEDENCIA = " & txtTipo_procedencia.SelectedValue.ToString
 
     If txtNumero_procedencia.Text <> "" Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.NUMERO_PROCEDENCIA = " & txtNumero_procedencia.Text

@@ -346,7 +346,7 @@ Public Class frmMovimientos_tiques_internos_manual_grabar
         ' A new ticket is rejected if the scale and ticket-number pair already exists.
         If PARAMETRO_REGISTRO = 0 Then
 
-            If oTIQUES_BASCULA.EXISTE(Numero_bascula, Numero_tique) Then
+            If oTIQUES_BASCULA_INTERNOS.EXISTE(Numero_bascula, Numero_tique) Then
                 oMessageBox.MostrarError("Número de tique duplicado.", "MOVIMIENTOS > TIQUES DE BASCULA > Grabar tique báscula", "", Nothing)
                 txtNumero_tique.Focus()
                 Exit Sub
@@ -355,7 +355,7 @@ Public Class frmMovimientos_tiques_internos_manual_grabar
         Else
             ' When editing, the pair may already exist only as the record being edited. A REGISTRO
             ' of 0 is treated as no match.
-            If oTIQUES_BASCULA.REGISTRO(Numero_bascula, Numero_tique) <> 0 AndAlso oTIQUES_BASCULA.REGISTRO(Numero_bascula, Numero_tique) <> PARAMETRO_REGISTRO Then
+            If oTIQUES_BASCULA_INTERNOS.REGISTRO(Numero_bascula, Numero_tique) <> 0 AndAlso oTIQUES_BASCULA_INTERNOS.REGISTRO(Numero_bascula, Numero_tique) <> PARAMETRO_REGISTRO Then
                 oMessageBox.MostrarError("Número de tique duplicado.", "MOVIMIENTOS > TIQUES DE BASCULA > Grabar tique báscula", "", Nothing)
                 txtNumero_tique.Focus()
                 Exit Sub

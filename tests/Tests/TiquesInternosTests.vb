@@ -8,12 +8,11 @@ Imports Tests.Dialogos
 ''' <summary>
 ''' Menu "Tiques" > "Tiques internos" (frmMovimientos_tiques_internos), as OPERADOR_A: each job on
 ''' the list, its dialogs answered by Dialogos, and what the list and the stock show afterwards. The
-''' licence refuses today, so tickets recorded through the dialog take the last date it accepts.
+''' licence refuses today's tickets, so the tickets the jobs need are recorded through TelvoRo, and
+''' the saves behind the check are in TiquesBasculaInternosTests.
 ''' </summary>
 Public Class TiquesInternosTests
    Implements IDisposable
-
-   Private Shared ReadOnly FECHA As Date = oLicenciaGT.CONST_FECHA_VENCE_NO_HK
 
    Private menu As frmMenu
    ''' <summary>What the next modal dialog gets (after the answer in progress); message boxes are answered Yes and kept.</summary>
@@ -30,6 +29,10 @@ Public Class TiquesInternosTests
                                       End Sub)
 
    Public Sub Dispose() Implements IDisposable.Dispose
+      ' The list leaves the ticket dialog that the licence refused undisposed, for the next test to get.
+      For Each f In d.Formularios
+         f.Dispose()
+      Next
       If menu IsNot Nothing Then menu.Dispose()
       d.Dispose()
       Estacion.Terminar()
@@ -53,10 +56,11 @@ Public Class TiquesInternosTests
       Return Estacion.Abrir(menu, "TiquesInternosToolStripMenuItem")
    End Function
 
-   ''' <summary>An internal ticket of 9500 kg of YV1, lot L-1, from warehouse 1 to warehouse 2, as the final weighing records it.</summary>
-   Private Shared Function Tique(fecha As Date, numero As Integer) As Integer
+   ''' <summary>An internal ticket of 9500 kg of that product, lot L-1, from warehouse 1 to warehouse 2 (or to consumption), as the final weighing records it.</summary>
+   Private Shared Function Tique(fecha As Date, numero As Integer, Optional codigo As String = "YV1", Optional almacen As Boolean = True) As Integer
       Dim registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, fecha, 1, numero, "YV1", Module2.TiposDestinoTiqueBasculaENUM.Almacen, 2, "MOLINO", "YV1", 15200D, 5700D, 0D, 9500D,
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, fecha, 1, numero, codigo, If(almacen, Module2.TiposDestinoTiqueBasculaENUM.Almacen, Module2.TiposDestinoTiqueBasculaENUM.OTROS),
+                                       If(almacen, 2, Integer.MinValue), If(almacen, "MOLINO", ""), codigo, 15200D, 5700D, 0D, 9500D,
                                        fecha, fecha, "PEREZ", "AB123CD", "", "R-1", "", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "L-1", 7, 0))
       Return registro
    End Function
@@ -90,23 +94,37 @@ Public Class TiquesInternosTests
    End Function
 
    <Fact>
-   Public Sub Lista_los_de_hoy_y_los_de_la_busqueda()
+   Public Sub Lista_los_de_hoy_y_los_de_la_busqueda_por_fechas_o_producto()
       Preparar("ELVEDOR_TEST_INTERNOS_LISTA")
       Dim hoy = Tique(Date.Today, 1)
+      Dim yv2 = Tique(Date.Today, 2, "YV2")
       Dim f = Abrir()
-      Dim viejo = Tique(FECHA, 2)
-      Assert.Equal({hoy}, Estacion.Lista(f))
+      Dim viejo = Tique(#10/16/2023#, 3)
+      Assert.Equal({hoy, yv2}, Estacion.Lista(f))
       respuesta = Sub(b) Aceptar(b, "txtFecha_desde", "01/10/2023", "txtFecha_hasta", "31/10/2023")
       Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
       Assert.Equal({viejo}, Estacion.Lista(f))
+      respuesta = Sub(b)
+                     Control(Of ComboBox)(b, "txtCodigo_materia_prima").SelectedValue = "YV2"
+                     Aceptar(b)
+                  End Sub
+      Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Equal({yv2}, Estacion.Lista(f))
       Estacion.Opcion(f, "FiltroHoyToolStripMenuItem").PerformClick()
-      Assert.Equal({hoy}, Estacion.Lista(f))
+      Assert.Equal({hoy, yv2}, Estacion.Lista(f))
       Assert.Empty(d.Mensajes)
    End Sub
 
+   ''' <summary>
+   ''' The new ticket 01-5 of today: without a driver, then with the number of internal ticket 01-5, then with 01-6,
+   ''' which only a purchase ticket has, so the dialog hands it on and the licence refuses it.
+   ''' </summary>
    <Fact>
-   Public Sub Un_tique_nuevo_sin_conductor_o_con_fecha_posterior_a_la_licencia_se_rechaza()
+   Public Sub Un_tique_nuevo_sin_conductor_con_el_numero_de_otro_tique_interno_o_con_la_fecha_de_hoy_se_rechaza()
       Preparar("ELVEDOR_TEST_INTERNOS_RECHAZO")
+      Dim registro = Tique(Date.Today, 5)
+      Estacion.Tique(Date.Today, 6, 9500D)
+      Dim antes = {Stock(1), Stock(2)}
       Dim f = Abrir()
       respuesta = Sub(x)
                      Nuevo(x, Date.Today)
@@ -114,49 +132,35 @@ Public Class TiquesInternosTests
                      Pulsar(x, "cmdGrabar")
                      Llenar(x, "txtConductor", "PEREZ")
                      Pulsar(x, "cmdGrabar")
-                  End Sub
-      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
-      Assert.Equal({"Identifique el conductor.", "La fecha excede la licencia de uso."}, d.Mensajes.Select(Function(m) m.Split(ChrW(13))(0)))
-      Assert.Empty(Estacion.Lista(f))
-      Assert.Equal(0D, Stock(1))
-   End Sub
-
-   <Fact>
-   Public Sub Un_tique_nuevo_pasa_el_stock_de_un_almacen_a_otro()
-      Preparar("ELVEDOR_TEST_INTERNOS_NUEVO")
-      Dim f = Abrir()
-      respuesta = Sub(x)
-                     Nuevo(x, FECHA)
-                     Llenar(x, "txtConductor", "PEREZ", "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.Almacen, "txtNumero_destino", "2", "txtCodigo_materia_prima_destino", "YV1")
+                     Llenar(x, "txtNumero_tique", "6")
                      Pulsar(x, "cmdGrabar")
                   End Sub
       Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
-      Assert.Equal({"El registro fue grabado."}, d.Mensajes)
-      Dim registro = Estacion.Lista(f).Single()
-      Assert.Equal({CObj("MOLINO"), 9500D, "L-1"}, {Celda(f, registro, "NOMBRE_DESTINO"), CDec(Celda(f, registro, "PESO_NETO")), Celda(f, registro, "NUMERO_LOTE")})
-      Assert.Equal(-9500D, Stock(1))
-      Assert.Equal(9500D, Stock(2))
+      Assert.Equal({"Identifique el conductor.", "Número de tique duplicado.", "La fecha excede la licencia de uso."}, d.Mensajes.Select(Function(m) m.Split(ChrW(13))(0)))
+      Assert.Equal({registro}, Estacion.Lista(f))
+      Assert.False(oTIQUES_BASCULA_INTERNOS.EXISTE(1, 6))
+      Assert.Equal(antes, {Stock(1), Stock(2)})
    End Sub
 
+   ''' <summary>A ticket of today changed from warehouses to a supplier and a client, with product, weights and lot, keeps its date: the licence refuses it.</summary>
    <Fact>
-   Public Sub Un_tique_se_modifica_con_procedencia_destino_producto_pesos_y_lote()
+   Public Sub Un_tique_modificado_con_su_fecha_de_hoy_se_rechaza()
       Preparar("ELVEDOR_TEST_INTERNOS_MODIFICAR")
       Dim registro = Tique(Date.Today, 1)
       Dim f = Abrir()
       respuesta = Sub(x)
-                     Llenar(x, "txtFecha", FECHA.ToString("dd/MM/yyyy"), "txtCodigo", "YV2", "txtPeso_final", "6700", "txtPeso_neto", "8500", "txtNumero_lote", "L-2",
+                     Llenar(x, "txtCodigo", "YV2", "txtPeso_final", "6700", "txtPeso_neto", "8500", "txtNumero_lote", "L-2",
                             "txtTipo_procedencia", Module2.TiposProcedenciaTiqueBasculaENUM.Proveedor, "txtNumero_procedencia", "7",
                             "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.Cliente, "txtNumero_destino", "25", "txtCodigo_materia_prima_destino", "YV2")
                      Pulsar(x, "cmdGrabar")
                   End Sub
       Estacion.Opcion(f, "ModificarToolStripButton1").PerformClick()
-      Assert.Equal({"El registro fue grabado."}, d.Mensajes)
+      Assert.Equal({"La fecha excede la licencia de uso."}, d.Mensajes.Select(Function(m) m.Split(ChrW(13))(0)))
       Assert.Equal({registro}, Estacion.Lista(f))
-      Assert.Equal({CObj(7), 25, "ALMACEN SUR", "YV2", 8500D, "L-2"}, {CInt(Celda(f, registro, "NUMERO_PROCEDENCIA")), CInt(Celda(f, registro, "NUMERO_DESTINO")), Celda(f, registro, "NOMBRE_DESTINO"),
-                                                                    Celda(f, registro, "CODIGO_MATERIA_PRIMA"), CDec(Celda(f, registro, "PESO_NETO")), Celda(f, registro, "NUMERO_LOTE")})
-      ' From a supplier to a client the ticket moves no stock.
-      Assert.Equal(0D, Stock(1))
-      Assert.Equal(0D, Stock(2))
+      Assert.Equal({CObj("YV1"), "L-1", DBNull.Value}, {Estacion.Columna("TIQUES_BASCULA_INTERNOS", registro, "CODIGO_MATERIA_PRIMA"), Estacion.Columna("TIQUES_BASCULA_INTERNOS", registro, "NUMERO_LOTE"),
+                                                       Estacion.Columna("TIQUES_BASCULA_INTERNOS", registro, "F_MODI")})
+      Assert.Equal(-9500D, Stock(1))
+      Assert.Equal(9500D, Stock(2))
    End Sub
 
    <Fact>
@@ -173,16 +177,10 @@ Public Class TiquesInternosTests
    End Sub
 
    <Fact>
-   Public Sub Un_tique_nuevo_para_consumo_se_anula_y_se_restablece()
+   Public Sub Un_tique_para_consumo_se_anula_y_se_restablece()
       Preparar("ELVEDOR_TEST_INTERNOS_ANULAR")
+      Dim registro = Tique(Date.Today, 1, almacen:=False)
       Dim f = Abrir()
-      respuesta = Sub(x)
-                     Nuevo(x, FECHA)
-                     Llenar(x, "txtConductor", "PEREZ", "txtTipo_destino", Module2.TiposDestinoTiqueBasculaENUM.OTROS, "txtCodigo_materia_prima_destino", "YV1")
-                     Pulsar(x, "cmdGrabar")
-                  End Sub
-      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
-      Dim registro = Estacion.Lista(f).Single()
       Assert.Equal(-9500D, Stock(1))
       respuesta = Sub(x) Aceptar(x, "txtObservaciones", "CAMION EQUIVOCADO")
       Estacion.Elegir(f, registro)
@@ -191,7 +189,7 @@ Public Class TiquesInternosTests
       Estacion.Elegir(f, registro)
       Estacion.Opcion(f, "RevertirAnularToolStripMenuItem2").PerformClick()
       Assert.Equal({CObj(False), -9500D}, {Celda(f, registro, "ANULADO"), Stock(1)})
-      Assert.Equal({"El registro fue grabado.", "Está seguro que desea anular el registro?", "El registro ha sido anulado.",
+      Assert.Equal({"Está seguro que desea anular el registro?", "El registro ha sido anulado.",
                     "Está seguro que desea revertir la anulación del registro?", "La anulación ha sido revertida."}, d.Mensajes)
    End Sub
 

@@ -270,7 +270,7 @@ Public Class frmBuscar_tiques_bascula1
         ' These clauses name TIQUES_BASCULA, TABLA_PROVEEDORES and COMPRAS_FACTURAS directly. The
         ' caller's query must join those tables under these names.
         If txtCodigo_materia_prima.SelectedValue IsNot Nothing Then
-            SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.CODIGO_MATERIA_PRIMA = " & txtCodigo_materia_prima.SelectedValue.ToString
+            SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.CODIGO_MATERIA_PRIMA = '" & txtCodigo_materia_prima.SelectedValue.ToString & "'"
         End If
 
         If txtTipo_productor.SelectedValue IsNot DBNull.Value Then

@@ -122,8 +122,8 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                 ' Date.Parse use the current culture and throw on text that does not parse.
                 CANCELADO = False
                 'Selecciona los datos ingresados en el formulario
-                PRECIO_MATERIA_PRIMA = Decimal.Parse(.txtPrecio_materia_prima.Text)
-                FECHA_PRECIO_MATERIA_PRIMA = Date.Parse(.txtFecha_precio_materia_prima.Text)
+                PRECIO_MATERIA_PRIMA = If(.txtPrecio_materia_prima.Text <> "", Decimal.Parse(.txtPrecio_materia_prima.Text), Decimal.MinValue)
+                FECHA_PRECIO_MATERIA_PRIMA = If(.txtFecha_precio_materia_prima.Text <> "  /  /", Date.Parse(.txtFecha_precio_materia_prima.Text), Nothing)
                 TIPO_PRECIO_MATERIA_PRIMA = .txtTipo_precio_materia_prima.SelectedValue
             Else : CANCELADO = True
             End If
@@ -566,7 +566,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
     ''' <summary>
     ''' Rebuilds the status bar totals from every row of dtREGISTROS. Rows still in Deleted state
     ''' would throw on Item access, so callers run AcceptChanges first. CDec throws on DBNull, so
-    ''' PESO_NETO2, IMPORTE_TOTAL and IMPORTE_TOTAL_CUADRILLERO must hold values.
+    ''' PESO_NETO2 must hold a value; a NULL IMPORTE_TOTAL or IMPORTE_TOTAL_CUADRILLERO counts as nothing.
     ''' </summary>
     Private Sub TOTALIZA()
         Dim TOTAL_PESO As Decimal = 0
@@ -577,8 +577,8 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
             ' Reading PESO_NETO2 adds the second net weight column, which is the one shown as
             ' total weight.
             TOTAL_PESO += CDec(ROWX.Item("PESO_NETO2"))
-            TOTAL_IMPORTE_TOTAL += CDec(ROWX.Item("IMPORTE_TOTAL"))
-            TOTAL_IMPORTE_TOTAL_CUADRILLERO += CDec(ROWX.Item("IMPORTE_TOTAL_CUADRILLERO"))
+            If ROWX.Item("IMPORTE_TOTAL") IsNot DBNull.Value Then TOTAL_IMPORTE_TOTAL += CDec(ROWX.Item("IMPORTE_TOTAL"))
+            If ROWX.Item("IMPORTE_TOTAL_CUADRILLERO") IsNot DBNull.Value Then TOTAL_IMPORTE_TOTAL_CUADRILLERO += CDec(ROWX.Item("IMPORTE_TOTAL_CUADRILLERO"))
         Next ROWX
 
         ' The count covers every row left in dtREGISTROS, including voided tickets that were

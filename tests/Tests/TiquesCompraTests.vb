@@ -112,12 +112,13 @@ Public Class TiquesCompraTests
       Next
    End Sub
 
-   ''' <summary>Answers the ticket dialog: ticket 01-5 of that date (15200 in, 5700 out, YV1 of supplier 7 at 85, own crew) saved first without
-   ''' a driver, then with this one; the warehouse list is accepted.</summary>
-   Private Shared Function Grabar(fecha As String, conductor As String) As Action(Of Form)
+   ''' <summary>Answers the dialog of a new ticket: ticket 01-5 of today (15200 in, 5700 out, YV1 of supplier 7 at 85, own crew)
+   ''' saved first without a driver, then with PEREZ; the warehouse list is accepted.</summary>
+   Private Shared Function Grabar() As Action(Of Form)
       Return Sub(o)
                 If o.Name = "frmBuscar_almacenes" Then Aceptar(o) : Exit Sub
                 o.BeginInvoke(Sub()
+                                 Dim fecha = Format(Date.Today, "dd/MM/yyyy")
                                  Control(Of ComboBox)(o, "txtTipo_productor").SelectedValue = CByte(Module2.TiposProductorMateriaPrimaENUM.Proveedor)
                                  Control(Of ComboBox)(o, "txtTipo_precio_materia_prima").SelectedValue = CByte(Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA)
                                  Control(Of ComboBox)(o, "txtTipo_cosechador").SelectedValue = CByte(Module2.TiposCosechadorENUM.PersonalPropio)
@@ -132,34 +133,48 @@ Public Class TiquesCompraTests
                                  ' The user leaves the net weight box: the form totals the ticket.
                                  GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Control(Of TextBox)(o, "txtPeso_neto2"), {EventArgs.Empty})
                                  Pulsar(o, "cmdGrabar")
-                                 Control(Of TextBox)(o, "txtConductor").Text = conductor
+                                 Control(Of TextBox)(o, "txtConductor").Text = "PEREZ"
                                  Pulsar(o, "cmdGrabar")
                               End Sub)
              End Sub
    End Function
 
+   ''' <summary>
+   ''' The licence refuses both saves of the ticket dialog, each with the date the form gives: the recorded ticket of today
+   ''' changed (its driver cleared, then GOMEZ; the lot the setup gave it cleared, YV1 keeps none) and a new ticket of
+   ''' today. Nothing is written. What the saves do behind the check is in TiquesBasculaComprasTests.
+   ''' </summary>
    <Fact>
-   Public Sub Graba_un_tique_nuevo_dentro_de_la_licencia_y_lo_modifica()
+   Public Sub Un_tique_cambiado_y_uno_nuevo_se_rechazan_por_la_licencia()
       Estacion.Compras("ELVEDOR_TEST_COMPRA_GRABAR")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
       Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
-      respuesta = Grabar(Format(Date.Today, "dd/MM/yyyy"), "PEREZ")
+      Dim mostrado = ""
+      respuesta = Sub(o)
+                     If o.Name = "frmBuscar_almacenes" Then Aceptar(o) : Exit Sub
+                     o.BeginInvoke(Sub()
+                                      mostrado = Control(Of MaskedTextBox)(o, "txtFecha").Text & " " & Control(Of TextBox)(o, "txtNumero_tique").Text & " " & Control(Of TextBox)(o, "txtConductor").Text
+                                      Control(Of TextBox)(o, "txtConductor").Text = ""
+                                      Control(Of TextBox)(o, "txtNumero_lote").Text = ""
+                                      Pulsar(o, "cmdGrabar")
+                                      Control(Of TextBox)(o, "txtConductor").Text = "GOMEZ"
+                                      Pulsar(o, "cmdGrabar")
+                                   End Sub)
+                  End Sub
+      Estacion.Opcion(f, "ModificarToolStripButton1").PerformClick()
+      Assert.Equal(Format(Date.Today, "dd/MM/yyyy") & " 00000001 PEREZ", mostrado)
+      Assert.Equal("PEREZ", Estacion.Columna("TIQUES_BASCULA", registro, "CONDUCTOR"))
+      ' Refused by the licence, the list leaves the dialog undisposed: "Nuevo" shows the same window again.
+      d.Formularios.Clear()
+      respuesta = Grabar()
       Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
       Assert.False(oTIQUES_BASCULA.EXISTE(1, 5))
-      ' Refused by the licence, the list leaves the dialog undisposed: the next "Nuevo" shows the same window again.
-      d.Formularios.Clear()
-      respuesta = Grabar(Format(oLicenciaGT.CONST_FECHA_VENCE_NO_HK, "dd/MM/yyyy"), "PEREZ")
-      Estacion.Opcion(f, "NuevoToolStripButton1").PerformClick()
-      Dim registro = oTIQUES_BASCULA.REGISTRO(1, 5)
       Assert.Equal({registro}, Estacion.Lista(f))
-      Assert.Equal({9500D, 807500D}, {"PESO_NETO1", "IMPORTE_TOTAL"}.Select(Function(c) CDec(Estacion.Columna("TIQUES_BASCULA", registro, c))))
-      Estacion.Elegir(f, registro)
-      respuesta = Grabar(Format(oLicenciaGT.CONST_FECHA_VENCE_NO_HK, "dd/MM/yyyy"), "GOMEZ")
-      Estacion.Opcion(f, "ModificarToolStripButton1").PerformClick()
-      Assert.Equal("GOMEZ", Estacion.Columna("TIQUES_BASCULA", registro, "CONDUCTOR"))
-      Assert.Equal({registro}, Estacion.Lista(f))
-      Assert.Equal(3, d.Mensajes.Where(Function(m) m = "Identifique el conductor.").Count())
-      Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(1))
-      Assert.Equal({"El registro fue grabado.", "El registro fue grabado."}, d.Mensajes.Where(Function(m) m.StartsWith("El registro")))
+      Assert.Equal(4, d.Mensajes.Count)
+      Assert.Equal({"Identifique el conductor."}, d.Mensajes.Where(Function(m, i) i Mod 2 = 0).Distinct())
+      Assert.All(d.Mensajes.Where(Function(m, i) i Mod 2 = 1), Sub(m) Assert.StartsWith("La fecha excede la licencia de uso.", m))
+      ' The list leaves the refused dialog undisposed; left to Mono's finalizer, its Dispose stalls the runner's end.
+      d.Formularios.OfType(Of frmMovimientos_tiques_bascula_grabar)().Single().Dispose()
    End Sub
 
    <Fact>
@@ -219,10 +234,31 @@ Public Class TiquesCompraTests
                      Aceptar(o, "txtCosto_cuadrillero", "2", "txtFecha_costo_cuadrillero", "01/10/2023", "txtFecha_vence_costo_cuadrillero", "31/12/2030")
                   End Sub
       Estacion.Opcion(f, "ActualizarCostoCuadrilleroToolStripMenuItem").PerformClick()
-      Assert.Equal({"Está seguro que desea modificar 1 registros?", "Se han actualizado 1 registros.",
-                    "Está seguro que desea modificar 1 registros?", "Se han actualizado 1 registros."}, d.Mensajes)
       Assert.Equal({855000D, 2D, 19000D}, {"IMPORTE_TOTAL", "COSTO_CUADRILLERO", "IMPORTE_TOTAL_CUADRILLERO"}.Select(Function(c) CDec(Estacion.Columna("TIQUES_BASCULA", registro, c))))
       Assert.Equal({registro}, Estacion.Lista(f))
+      ' A price type that takes no price and a crew cost of type "Otro": the dialogs leave price, cost and dates empty.
+      Estacion.Elegir(f, registro)
+      respuesta = Sub(o)
+                     Control(Of ComboBox)(o, "txtTipo_precio_materia_prima").SelectedValue = CByte(Module2.TiposPrecioMateriaPrimaENUM.NO_APLICA)
+                     Aceptar(o)
+                  End Sub
+      Estacion.Opcion(f, "ActualizarPrecioMateriaPrimaToolStripMenuItem").PerformClick()
+      Estacion.Elegir(f, registro)
+      respuesta = Sub(o)
+                     Control(Of ComboBox)(o, "txtTipo_costo_cuadrillero").SelectedValue = CByte(Module2.TiposCostoCuadrilleroENUM.Otro)
+                     Aceptar(o)
+                  End Sub
+      Estacion.Opcion(f, "ActualizarCostoCuadrilleroToolStripMenuItem").PerformClick()
+      Assert.Equal(Enumerable.Repeat({"Está seguro que desea modificar 1 registros?", "Se han actualizado 1 registros."}, 4).SelectMany(Function(m) m), d.Mensajes)
+      Assert.All({"PRECIO_MATERIA_PRIMA", "FECHA_PRECIO_MATERIA_PRIMA", "IMPORTE_TOTAL", "COSTO_CUADRILLERO", "IMPORTE_TOTAL_CUADRILLERO"},
+                 Sub(c) Assert.IsType(Of DBNull)(Estacion.Columna("TIQUES_BASCULA", registro, c)))
+      ' The list totals the NULL amounts as nothing, and opens again from the menu.
+      f.Close()
+      Estacion.Opcion(menu, "TiquesDeCompraToolStripMenuItem1").PerformClick()
+      Dim lista = CType(menu.MdiChildren.Single(), frmMovimientos_tiques_bascula_salidas)
+      Assert.Equal({registro}, Estacion.Lista(lista))
+      Assert.Equal({"TOTAL PESO: 9.500,00", "TOTAL PRODUCTOR: 0,00", "TOTAL CUADRILLERO: 0,00"},
+                   {lista.TotalPesoNeto2ToolStripStatusLabel2.Text, lista.ImporteTotalProductorToolStripStatusLabel3.Text, lista.ImporteTotalCuadrilleroToolStripStatusLabel2.Text})
    End Sub
 
    <Fact>
@@ -295,6 +331,12 @@ Public Class TiquesCompraTests
       Estacion.Compras("ELVEDOR_TEST_COMPRA_LISTA")
       Dim hoy = Estacion.Tique(Date.Today, 1, 9500D)
       Dim viejo = Estacion.Tique(#3/15/2023#, 2, 8000D)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 MaestrosTests.MateriaPrima(trs, "HV10", 85D, #3/1/2023#)
+                                 Dim cmd As New SqlCommand("UPDATE TIQUES_BASCULA SET CODIGO_MATERIA_PRIMA = 'HV10' WHERE REGISTRO = @REGISTRO", trs.Connection, trs)
+                                 cmd.Parameters.AddWithValue("@REGISTRO", viejo)
+                                 cmd.ExecuteNonQuery()
+                              End Sub)
       Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
       Assert.Equal({hoy}, Estacion.Lista(f))
       For Each filtro In {"FiltroEstaSemanaToolStripMenuItem", "FiltroEsteMesToolStripMenuItem", "FiltroEsteAñoToolStripMenuItem", "FiltroHoyToolStripMenuItem"}
@@ -304,6 +346,12 @@ Public Class TiquesCompraTests
       respuesta = Sub(b) Aceptar(b, "txtFecha_desde", "01/03/2023", "txtFecha_hasta", "31/03/2023")
       Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
       Assert.Equal({viejo}, Estacion.Lista(f))
+      respuesta = Sub(b)
+                     Control(Of ComboBox)(b, "txtCodigo_materia_prima").SelectedValue = "YV1"
+                     Aceptar(b)
+                  End Sub
+      Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Equal({hoy}, Estacion.Lista(f))
       Assert.Empty(d.Mensajes)
    End Sub
 

@@ -11,7 +11,7 @@ Module Module1
 
     Public Const CONST_MENSAJE_ERROR_IF_SUGERENCIA As String = "Verifique las conexiones cableadas de su impresora fiscal, las luces de encendido y estado de online y reintente."
 
-    Public FECHA_TRABAJO As Date
+    Public FECHA_TRABAJO As Date = Date.Today
 
     ''' <summary>
     ''' Short.MinValue means this station has no scale number yet; it stays that way if the station

@@ -10,13 +10,13 @@ Imports Tests.Dialogos
 
 ''' <summary>
 ''' "Pesaje" (frmMovimientos_basucla_pesaje_inicial) opened from frmMenu by OPERADOR_A on a station
-''' that asks the ticket date (Estacion). The licence refuses today, so the weighings take the last
-''' date it accepts in the date dialog. Dialogs are answered by Dialogos; the viewer is closed.
+''' that does not ask the ticket date (Estacion), in the culture the process is started with (LANG),
+''' as the program runs. The licence refuses today, so each save of the desk is shown refused, and
+''' what follows it is recorded through TelvoRo as the handler does. Dialogs are answered by
+''' Dialogos; the viewer is closed.
 ''' </summary>
 Public Class PesajeTests
    Implements IDisposable
-
-   Private Shared ReadOnly FECHA As Date = oLicenciaGT.CONST_FECHA_VENCE_NO_HK
 
    ''' <summary>Reports the viewer was opened with.</summary>
    Private ReadOnly informes As New List(Of ReportDocument)
@@ -31,12 +31,13 @@ Public Class PesajeTests
 
    ''' <summary>
    ''' The station with raw material YV1 (kept by lot), supplier 7, crew leader 3 at 2 a kilo for
-   ''' YV1 and supplier 7, warehouses 1 and 2 for YV1, and the menu's "Pesaje" open, in the user's culture.
+   ''' YV1 and supplier 7, warehouses 1 and 2 for YV1, a first weighing of today (YV1, 15200 kg,
+   ''' driver PEREZ) recorded through TelvoRo, and the menu's "Pesaje" open.
    ''' </summary>
    Private Function Abrir(nombre As String) As frmMovimientos_basucla_pesaje_inicial
-      Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("es-AR")
       Estacion.Preparar(nombre)
-      oConfiguracionLocalBascula.PEDIR_FECHA_TIQUE = True
+      ' Preparar puts the thread in es-AR; the program runs in the culture it is started with.
+      Threading.Thread.CurrentThread.CurrentCulture = cultura
       BaseDatos.EnTransaccion(Sub(trs)
                                  MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
                                  Call New SqlCommand("UPDATE TABLA_ITEMS_VENTA SET STOCK_POR_LOTE = 1", trs.Connection, trs).ExecuteNonQuery()
@@ -47,6 +48,7 @@ Public Class PesajeTests
                                  oTABLA_ALMACENES.INSERT(trs, 2, "MOLINO")
                                  oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
                                  oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 2, -1, -1, #1/1/2023#, Nothing)
+                                 oTIQUES_BASCULA_INICIAL.INSERT(trs, Date.Today, 1, "YV1", 15200D, Date.Now, "PEREZ", "AB123CD", "", "R-1", "")
                               End Sub)
       menu = New frmMenu
       menu.Show()
@@ -54,9 +56,14 @@ Public Class PesajeTests
       Return menu.MdiChildren.OfType(Of frmMovimientos_basucla_pesaje_inicial).Single()
    End Function
 
+   ''' <summary>The named toolbar button, menu item or status label of the form.</summary>
+   Private Shared Function Elemento(f As Form, nombre As String) As ToolStripItem
+      Return CType(f.GetType().GetProperty(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripItem)
+   End Function
+
    ''' <summary>Clicks the named toolbar button or menu item of the form.</summary>
    Private Shared Sub Boton(f As Form, nombre As String)
-      CType(f.GetType().GetProperty(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripItem).PerformClick()
+      Elemento(f, nombre).PerformClick()
    End Sub
 
    ''' <summary>Fills the named fields of a dialog and presses its Grabar.</summary>
@@ -68,18 +75,16 @@ Public Class PesajeTests
    End Sub
 
    ''' <summary>
-   ''' Answers the dialogs of a first weighing (the date given, YV1, 15200 kg, driver PEREZ) and
-   ''' then those of the job; the report viewer is kept in informes and closed, any other dialog
-   ''' (searches, reasons) accepted.
+   ''' Answers a first weighing's dialog (YV1, 15800 kg, driver GOMEZ) after keeping the date its
+   ''' status bar shows in fechaDialogo, and then those of the job; the report viewer is kept in
+   ''' informes and closed, any other dialog (searches, reasons) accepted.
    ''' </summary>
-   Private Function Responder(fecha As Date, Optional trabajo As Action(Of Form) = Nothing) As Dialogos
+   Private Function Responder(Optional trabajo As Action(Of Form) = Nothing) As Dialogos
       Return New Dialogos(Sub(f)
                              Select Case f.Name
-                                Case "frmMovimientos_tiques_bascula_fecha"
-                                   Control(Of DateTimePicker)(f, "dtpFecha").Value = fecha
-                                   Aceptar(f)
                                 Case "frmMovimientos_tiques_internos_primer_pesaje"
-                                   Grabar(f, "txtCodigo", "YV1", "txtPeso", "15200", "txtConductor", "PEREZ", "txtDominio", "AB123CD", "txtNumero_remito", "R-1")
+                                   fechaDialogo = Elemento(f, "FechaToolStripStatusLabel2").Text
+                                   Grabar(f, "txtCodigo", "YV1", "txtPeso", "15800", "txtConductor", "GOMEZ", "txtDominio", "AC456EF", "txtNumero_remito", "R-2")
                                 Case "frmReportesViewerTique"
                                    informes.Add(CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(f, "crv").ReportSource, ReportDocument))
                                    f.Close()
@@ -94,13 +99,8 @@ Public Class PesajeTests
                           End Sub)
    End Function
 
-   ''' <summary>A first weighing recorded through the desk; its registro.</summary>
-   Private Function PrimerPesaje(f As Form) As Integer
-      Using Responder(FECHA)
-         Boton(f, "PrimerPesajeToolStripButton3")
-      End Using
-      Return Elegir(f)
-   End Function
+   ''' <summary>The status bar's date of the last first-weighing dialog answered.</summary>
+   Private fechaDialogo As String
 
    ''' <summary>The user clicks the first row of the list; its registro.</summary>
    Private Shared Function Elegir(f As Form) As Integer
@@ -114,13 +114,13 @@ Public Class PesajeTests
       Return Control(Of DataGridView)(f, "dg").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(nombre).Value).ToArray()
    End Function
 
-   ''' <summary>The single row of the table.</summary>
-   Private Shared Function Fila(tabla As String) As DataRow
+   ''' <summary>The rows of the table.</summary>
+   Private Shared Function Filas(tabla As String) As DataRow()
       Dim dt As New DataTable
       Using da As New SqlDataAdapter("SELECT * FROM " & tabla, mDB.CADENA_CONEXION_SQLSERVER)
          da.Fill(dt)
       End Using
-      Return dt.Rows.Cast(Of DataRow).Single()
+      Return dt.Rows.Cast(Of DataRow).ToArray()
    End Function
 
    ''' <summary>Whether the window takes input: Mono's X11 driver keeps that apart from Enabled.</summary>
@@ -132,11 +132,9 @@ Public Class PesajeTests
    <Fact>
    Public Sub La_lista_muestra_los_primeros_pesajes_abiertos_de_hoy_y_sus_filtros_los_demas()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_LISTA")
-      Dim hoy, anterior As Integer
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 hoy = oTIQUES_BASCULA_INICIAL.INSERT(trs, Date.Today, 1, "YV1", 15200D, Date.Now, "PEREZ", "AB123CD", "", "R-1", "")
-                                 anterior = oTIQUES_BASCULA_INICIAL.INSERT(trs, FECHA, 1, "YV1", 9000D, Date.Now, "GOMEZ", "AC456EF", "", "R-2", "")
-                              End Sub)
+      Dim hoy = Elegir(f)
+      Dim anterior As Integer
+      BaseDatos.EnTransaccion(Sub(trs) anterior = oTIQUES_BASCULA_INICIAL.INSERT(trs, #10/16/2023#, 1, "YV1", 9000D, Date.Now, "GOMEZ", "AC456EF", "", "R-2", ""))
       Using d As New Dialogos(Sub(x) Aceptar(x, "txtFecha_desde", "01/10/2023", "txtFecha_hasta", "31/10/2023"))
          Boton(f, "FiltroHoyToolStripMenuItem")
          Assert.Equal({CObj(hoy)}, Columna(f, "dgcRegistro"))
@@ -148,32 +146,60 @@ Public Class PesajeTests
       End Using
    End Sub
 
+   ''' <summary>
+   ''' A new first weighing takes today, which its dialog shows, and a change keeps the ticket's own
+   ''' date (today): the licence refuses both, and nothing is written. What they would write is
+   ''' TiquesBasculaTests' INSERT and UPDATE.
+   ''' </summary>
    <Fact>
-   Public Sub Un_primer_pesaje_se_graba_con_la_fecha_pedida_y_aparece_en_la_lista()
-      Dim f = Abrir("ELVEDOR_TEST_PESAJE_INICIAL")
-      Dim registro = PrimerPesaje(f)
-      Assert.Equal({CObj(registro)}, Columna(f, "dgcRegistro"))
+   Public Sub Un_primer_pesaje_nuevo_o_modificado_se_rechaza_por_la_licencia()
+      Dim f = Abrir("ELVEDOR_TEST_PESAJE_LICENCIA")
+      Dim registro = Elegir(f)
+      Using d = Responder(Sub(x) Grabar(x, "txtPeso", "15800", "txtNumero_remito", "R-9"))
+         Boton(f, "PrimerPesajeToolStripButton3")
+         Assert.Equal("FECHA: " & Format(Date.Today, "dd/MM/yyyy"), fechaDialogo)
+         Boton(f, "ModificarTiqueBrutoToolStripButton1")
+         Assert.Equal(2, d.Mensajes.Where(Function(m) m.StartsWith("La fecha excede la licencia de uso.")).Count())
+         Assert.Equal(2, d.Mensajes.Count)
+      End Using
+      Assert.Single(Filas("TIQUES_BASCULA_INICIAL"))
       Assert.Equal(15200D, oTIQUES_BASCULA_INICIAL.SELECT_PESO(registro))
-      Assert.Equal(FECHA, CDate(Fila("TIQUES_BASCULA_INICIAL")("FECHA")))
+      Assert.Equal("R-1", oTIQUES_BASCULA_INICIAL.SELECT_NUMERO_REMITO(registro))
+      Assert.Equal({CObj(registro)}, Columna(f, "dgcRegistro"))
       ' The dialogs gone, the desk takes the user's input again.
       Assert.True(Habilitada(f.MdiParent))
    End Sub
 
+   ''' <summary>
+   ''' The one place the station asks the date: the date dialog makes the chosen date, the first day
+   ''' past the licence, the date of work, which the first weighing's dialog shows and the licence
+   ''' refuses.
+   ''' </summary>
    <Fact>
-   Public Sub Una_fecha_posterior_a_la_licencia_se_rechaza_con_su_mensaje()
-      Dim f = Abrir("ELVEDOR_TEST_PESAJE_LICENCIA")
-      Using d = Responder(Date.Today)
-         Boton(f, "PrimerPesajeToolStripButton3")
-         Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes.Single())
-      End Using
-      Assert.Empty(Columna(f, "dgcRegistro"))
+   Public Sub La_fecha_pedida_queda_como_fecha_de_trabajo_y_pasada_la_licencia_se_rechaza()
+      Dim f = Abrir("ELVEDOR_TEST_PESAJE_FECHA")
+      Dim trabajo = ELVEDOR.Module1.FECHA_TRABAJO
+      oConfiguracionLocalBascula.PEDIR_FECHA_TIQUE = True
+      Try
+         Using d = Responder(Sub(x)
+                                Control(Of DateTimePicker)(x, "dtpFecha").Value = #11/1/2023#
+                                Aceptar(x)
+                             End Sub)
+            Boton(f, "PrimerPesajeToolStripButton3")
+            Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes.Single())
+         End Using
+         Assert.Equal(#11/1/2023#, ELVEDOR.Module1.FECHA_TRABAJO)
+         Assert.Equal("FECHA: " & Format(#11/1/2023#, "dd/MM/yyyy"), fechaDialogo)
+         Assert.Single(Filas("TIQUES_BASCULA_INICIAL"))
+      Finally
+         ELVEDOR.Module1.FECHA_TRABAJO = trabajo
+      End Try
    End Sub
 
    <Fact>
    Public Sub Un_primer_pesaje_sin_conductor_se_rechaza()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_CONDUCTOR")
       Using d As New Dialogos(Sub(x)
-                                 If x.Name = "frmMovimientos_tiques_bascula_fecha" Then Aceptar(x) : Exit Sub
                                  x.BeginInvoke(Sub()
                                                   Grabar(x, "txtCodigo", "YV1", "txtPeso", "15200")
                                                   Pulsar(x, "cmdCancelar")
@@ -182,27 +208,14 @@ Public Class PesajeTests
          Boton(f, "PrimerPesajeToolStripButton3")
          Assert.Equal({"Identifique el conductor."}, d.Mensajes)
       End Using
-      Assert.Empty(Columna(f, "dgcRegistro"))
-   End Sub
-
-   <Fact>
-   Public Sub Un_primer_pesaje_se_modifica()
-      Dim f = Abrir("ELVEDOR_TEST_PESAJE_MODIFICAR")
-      Dim registro = PrimerPesaje(f)
-      Using d = Responder(FECHA, Sub(x) Grabar(x, "txtPeso", "15800", "txtNumero_remito", "R-9"))
-         Boton(f, "ModificarTiqueBrutoToolStripButton1")
-         Assert.Equal({"El registro ha sido grabado."}, d.Mensajes)
-      End Using
-      Assert.Equal(15800D, oTIQUES_BASCULA_INICIAL.SELECT_PESO(registro))
-      Assert.Equal("R-9", oTIQUES_BASCULA_INICIAL.SELECT_NUMERO_REMITO(registro))
-      Assert.Equal({CObj(registro)}, Columna(f, "dgcRegistro"))
+      Assert.Single(Filas("TIQUES_BASCULA_INICIAL"))
    End Sub
 
    <Fact>
    Public Sub Un_primer_pesaje_se_anula_y_se_restablece()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_ANULAR")
-      Dim registro = PrimerPesaje(f)
-      Using d = Responder(FECHA, Sub(x) Aceptar(x, "txtObservaciones", "CAMION EQUIVOCADO"))
+      Dim registro = Elegir(f)
+      Using d = Responder(Sub(x) Aceptar(x, "txtObservaciones", "CAMION EQUIVOCADO"))
          Boton(f, "AnularTiqueBrutoToolStripButton1")
          Assert.True(oTIQUES_BASCULA_INICIAL.SELECT_ANULADO(registro))
          Assert.Equal({CObj(True)}, Columna(f, "dgcAnulado"))
@@ -216,55 +229,77 @@ Public Class PesajeTests
       Assert.Equal({CObj(False)}, Columna(f, "dgcAnulado"))
    End Sub
 
+   ''' <summary>
+   ''' Both final weighings of today's first weighing are refused by the licence, and nothing is
+   ''' written. The purchase dialog proposes the lot of the first weighing's date (yyyyMM), which it
+   ''' reads from its dd/MM/yyyy text in the station's culture. What the purchase would write is
+   ''' TiquesBasculaComprasTests' INSERT.
+   ''' </summary>
    <Fact>
-   Public Sub El_pesaje_final_de_compra_graba_el_tique_con_precio_costo_de_cuadrilla_lote_almacen_y_stock()
-      Dim f = Abrir("ELVEDOR_TEST_PESAJE_COMPRA")
-      Dim inicial = PrimerPesaje(f)
-      Using d = Responder(FECHA, Sub(x)
-                                    Control(Of ComboBox)(x, "txtTipo_productor").SelectedValue = CByte(Module2.TiposProductorMateriaPrimaENUM.Proveedor)
-                                    Pulsar(x, "cmdBuscarProveedor")
-                                    Control(Of ComboBox)(x, "txtTipo_operador").SelectedValue = CByte(2)
-                                    Control(Of ComboBox)(x, "txtTipo_cosechador").SelectedValue = CByte(Module2.TiposCosechadorENUM.Cuadrilla)
-                                    Pulsar(x, "cmdBuscarCuadrillero")
-                                    Grabar(x, "txtPeso_salida", "5700")
-                                 End Sub)
+   Public Sub Los_pesajes_finales_de_compra_e_interno_se_rechazan_por_la_licencia()
+      Dim f = Abrir("ELVEDOR_TEST_PESAJE_FINAL")
+      Dim inicial = Elegir(f)
+      Dim lote As String = Nothing
+      Using d = Responder(Sub(x)
+                             If x.Name = "frmMovimientos_tique_compra_pesaje_final" Then
+                                lote = Control(Of TextBox)(x, "txtNumero_lote").Text
+                                Control(Of ComboBox)(x, "txtTipo_productor").SelectedValue = CByte(Module2.TiposProductorMateriaPrimaENUM.Proveedor)
+                                Pulsar(x, "cmdBuscarProveedor")
+                                Control(Of ComboBox)(x, "txtTipo_operador").SelectedValue = CByte(2)
+                                Control(Of ComboBox)(x, "txtTipo_cosechador").SelectedValue = CByte(Module2.TiposCosechadorENUM.Cuadrilla)
+                                Pulsar(x, "cmdBuscarCuadrillero")
+                                Grabar(x, "txtPeso_salida", "5700")
+                             Else
+                                Control(Of ComboBox)(x, "txtTipo_procedencia").SelectedValue = CByte(Module2.TiposProcedenciaTiqueBasculaENUM.Almacen)
+                                Control(Of ComboBox)(x, "txtTipo_destino").SelectedValue = CByte(Module2.TiposDestinoTiqueBasculaENUM.OTRO_DESTINO)
+                                Grabar(x, "txtPeso_final", "5700", "txtNumero_procedencia", "1")
+                             End If
+                          End Sub)
          Boton(f, "PesajeFinalTiqueBasculaCompraToolStripButton1")
-         Assert.Equal({"A continuación seleccione el almacén de destino."}, d.Mensajes)
+         Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
+         Assert.Equal("A continuación seleccione el almacén de destino.", d.Mensajes(0))
+         Assert.Equal(3, d.Mensajes.Count)
+         Assert.All(d.Mensajes.Skip(1), Sub(m) Assert.StartsWith("La fecha excede la licencia de uso.", m))
       End Using
-      Dim tique = Fila("TIQUES_BASCULA")
-      Assert.Equal({CObj(7), "ROMERO HUGO", "K-123", 9500D, 85D, 807500D, 3, "CUADRILLA SOSA", 2D, 19000D, "202310", 1S, inicial},
-                   {tique("NUMERO_PROVEEDOR"), tique("NOMBRE"), tique("NUMERO_OPERADOR"), CDec(tique("PESO_NETO1")), tique("PRECIO_MATERIA_PRIMA"), tique("IMPORTE_TOTAL"),
-                    tique("NUMERO_CUADRILLERO"), tique("NOMBRE_CUADRILLERO"), tique("COSTO_CUADRILLERO"), tique("IMPORTE_TOTAL_CUADRILLERO"), tique("NUMERO_LOTE"),
-                    tique("NUMERO_ALMACEN"), tique("REGISTRO_TIQUE_BASCULA_INICIAL")})
-      Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
-      Assert.Empty(Columna(f, "dgcRegistro"))
-      Assert.Equal(tique("REGISTRO"), informes.Single().Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
+      Assert.Equal(Format(Date.Today, "yyyyMM"), lote)
+      Assert.Empty(Filas("TIQUES_BASCULA"))
+      Assert.Empty(Filas("TIQUES_BASCULA_INTERNOS"))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.Equal({CObj(inicial)}, Columna(f, "dgcRegistro"))
+      Assert.Empty(informes)
    End Sub
 
+   ''' <summary>
+   ''' Behind the licence check of the internal final weighing: the handler's
+   ''' oTIQUES_BASCULA_INTERNOS.INSERT, in one transaction, with the desk's first weighing and what
+   ''' its dialog hands on (out of warehouse 1 for consumption, lot of the month). The ticket takes
+   ''' the first weighing's weights, the stock leaves the warehouse, and the first weighing is
+   ''' closed: the desk's list no longer shows it.
+   ''' </summary>
    <Fact>
-   Public Sub El_pesaje_final_interno_graba_el_tique_interno_que_saca_del_almacen_para_consumo()
+   Public Sub Tras_la_licencia_el_pesaje_final_interno_saca_del_almacen_y_cierra_el_primer_pesaje()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_INTERNO")
-      Dim inicial = PrimerPesaje(f)
-      Using d = Responder(FECHA, Sub(x)
-                                    Control(Of ComboBox)(x, "txtTipo_procedencia").SelectedValue = CByte(Module2.TiposProcedenciaTiqueBasculaENUM.Almacen)
-                                    Control(Of ComboBox)(x, "txtTipo_destino").SelectedValue = CByte(Module2.TiposDestinoTiqueBasculaENUM.OTRO_DESTINO)
-                                    Grabar(x, "txtPeso_final", "5700", "txtNumero_procedencia", "1")
-                                 End Sub)
-         Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
-         Assert.Empty(d.Mensajes)
-      End Using
-      Dim tique = Fila("TIQUES_BASCULA_INTERNOS")
-      Assert.Equal({CObj(1S), DBNull.Value, 9500D, inicial}, {tique("NUMERO_PROCEDENCIA"), tique("NUMERO_DESTINO"), CDec(tique("PESO_NETO")), tique("REGISTRO_TIQUE_BASCULA_INICIAL")})
+      Dim inicial = Elegir(f)
+      Dim numero = oTIQUES_BASCULA_INTERNOS.ULTIMO_TIQUE(1) + 1
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA_INTERNOS.INSERT(trs, Date.Today, 1, numero, "YV1", Module2.TiposDestinoTiqueBasculaENUM.OTRO_DESTINO, Integer.MinValue, "", "YV1",
+                                                                        15200D, 5700D, 0D, 9500D, Date.Now, Date.Now, "PEREZ", "AB123CD", "", "R-1", "",
+                                                                        Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", Format(Date.Today, "yyyyMM"), 0, inicial))
+      Dim tique = Filas("TIQUES_BASCULA_INTERNOS").Single()
+      Assert.Equal({CObj(1), 1S, DBNull.Value, 9500D, inicial}, {tique("NUMERO_TIQUE"), tique("NUMERO_PROCEDENCIA"), tique("NUMERO_DESTINO"), CDec(tique("PESO_NETO")), tique("REGISTRO_TIQUE_BASCULA_INICIAL")})
       Assert.Equal(-9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.True(oTIQUES_BASCULA_INTERNOS.EXISTE_REGISTRO_TIQUE_BASCULA_INICIAL(inicial))
+      Using d As New Dialogos()
+         Boton(f, "FiltroHoyToolStripMenuItem")
+         Assert.Equal({"No se encontraron registros."}, d.Mensajes)
+      End Using
       Assert.Empty(Columna(f, "dgcRegistro"))
-      Assert.Single(informes)
    End Sub
 
    <Fact>
    Public Sub Un_primer_pesaje_se_reimprime_en_el_visor()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_IMPRIMIR")
-      Dim registro = PrimerPesaje(f)
-      Using Responder(FECHA)
+      Dim registro = Elegir(f)
+      Using Responder()
          Boton(f, "ImprimirToolStripButton")
       End Using
       Assert.Equal(registro, informes.Single().Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))

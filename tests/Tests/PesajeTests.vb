@@ -158,9 +158,10 @@ Public Class PesajeTests
       Using d = Responder(Sub(x) Grabar(x, "txtPeso", "15800", "txtNumero_remito", "R-9"))
          Boton(f, "PrimerPesajeToolStripButton3")
          Assert.Equal("FECHA: " & Format(Date.Today, "dd/MM/yyyy"), fechaDialogo)
+         Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes.Single())
          Boton(f, "ModificarTiqueBrutoToolStripButton1")
-         Assert.Equal(2, d.Mensajes.Where(Function(m) m.StartsWith("La fecha excede la licencia de uso.")).Count())
          Assert.Equal(2, d.Mensajes.Count)
+         Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(1))
       End Using
       Assert.Single(Filas("TIQUES_BASCULA_INICIAL"))
       Assert.Equal(15200D, oTIQUES_BASCULA_INICIAL.SELECT_PESO(registro))
@@ -182,16 +183,17 @@ Public Class PesajeTests
       oConfiguracionLocalBascula.PEDIR_FECHA_TIQUE = True
       Try
          Using d = Responder(Sub(x)
-                                Control(Of DateTimePicker)(x, "dtpFecha").Value = #11/1/2023#
+                                Control(Of DateTimePicker)(x, "dtpFecha").Value = #10/31/2023#
                                 Aceptar(x)
                              End Sub)
             Boton(f, "PrimerPesajeToolStripButton3")
             Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes.Single())
          End Using
-         Assert.Equal(#11/1/2023#, ELVEDOR.Module1.FECHA_TRABAJO)
-         Assert.Equal("FECHA: " & Format(#11/1/2023#, "dd/MM/yyyy"), fechaDialogo)
+         Assert.Equal(#10/31/2023#, ELVEDOR.Module1.FECHA_TRABAJO)
+         Assert.Equal("FECHA: " & Format(#10/31/2023#, "dd/MM/yyyy"), fechaDialogo)
          Assert.Single(Filas("TIQUES_BASCULA_INICIAL"))
       Finally
+         oConfiguracionLocalBascula.PEDIR_FECHA_TIQUE = False
          ELVEDOR.Module1.FECHA_TRABAJO = trabajo
       End Try
    End Sub
@@ -256,10 +258,12 @@ Public Class PesajeTests
                              End If
                           End Sub)
          Boton(f, "PesajeFinalTiqueBasculaCompraToolStripButton1")
-         Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
+         Assert.Equal(2, d.Mensajes.Count)
          Assert.Equal("A continuación seleccione el almacén de destino.", d.Mensajes(0))
+         Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(1))
+         Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
          Assert.Equal(3, d.Mensajes.Count)
-         Assert.All(d.Mensajes.Skip(1), Sub(m) Assert.StartsWith("La fecha excede la licencia de uso.", m))
+         Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(2))
       End Using
       Assert.Equal(Format(Date.Today, "yyyyMM"), lote)
       Assert.Empty(Filas("TIQUES_BASCULA"))

@@ -54,7 +54,7 @@ Partial Public Class oVENTAS_FACTURAS
       If importe_contado <> 0 Then
         oASIENTOS_TESORERIA.UPDATE(trs, numero_local, registro_asiento_tesorero, mTiposGeneral.TiposMovimientosTesoreriaENUM.Ventas, numero_local, registro, tipo_comprobante, fecha, oTIPOS_COMPROBANTE.SELECT_DESCRIPCION_CORTA(tipo_comprobante), letra, Numero1, numero2, numero_cliente, Integer.MinValue, tipo_documento, numero_documento, nombre, descripcion, importe_pagado, tipo_moneda, cotizacion_moneda, dsASIENTOS_TESORERIA, RetencionSufridaIVA, Nothing, Nothing, Nothing)
       Else
-        oASIENTOS_TESORERIA.DELETE(trs, numero_local, registro, "ACTUALIZA FACTURA CONTADO")
+        oASIENTOS_TESORERIA.DELETE(trs, numero_local, registro_asiento_tesorero, "ACTUALIZA FACTURA CONTADO")
       End If
     Else
       If importe_contado <> 0 Then

@@ -109,6 +109,40 @@ Public Class VentasFacturasTests
       Assert.Equal(0, oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Ventas, 0, registro))
    End Sub
 
+   ''' <summary>
+   ''' A cash invoice changed to current account loses its own treasury entry, and only that one:
+   ''' an earlier treasury transaction with a cheque, whose entry has the invoice's number, stays.
+   ''' </summary>
+   <Fact>
+   Public Sub Una_factura_de_contado_pasada_a_cuenta_corriente_borra_su_asiento_de_tesoreria_y_no_otro()
+      Base("ELVEDOR_TEST_VENTAS_FACTURAS_CC", AddressOf oTRANSACCIONES_TESORERIA.CREATE)
+      Dim transaccion, registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 transaccion = oTRANSACCIONES_TESORERIA.INSERT(trs, #6/1/2024#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "COBRO VARIOS", 1000D, 0D, TiposMonedaENUM.PESOS, 1D, 1, Tesoreria.ValoresDeUnAsiento())
+                                 registro = oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 31, 31,
+                                                                    Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
+                                                                    Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 1210D, 0D, 0D, "", Integer.MinValue,
+                                                                    TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 1210D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
+                                                                    TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(1210D), Nothing, Nothing, "1.0")
+                              End Sub)
+      Dim otro = oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Transaccion, 0, transaccion)
+      Assert.Equal(registro, otro)
+      Assert.NotEqual(0, oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Ventas, 0, registro))
+
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oVENTAS_FACTURAS.UPDATE(trs, 0, registro, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 31, Integer.MinValue,
+                                                         TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.CuentaCorriente, TiposConceptoFacturaVentaENUM.Producto,
+                                                         Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 0D, 0D, 0D, "", Integer.MinValue,
+                                                         TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 0D, 0D, Short.MinValue, Integer.MinValue, 0, Integer.MinValue, Integer.MinValue, 1, 1, registro, 0, Short.MinValue,
+                                                         TiposMonedaENUM.PESOS, 1D, False, Factura(10D), Nothing, New DataSetASIENTOS_TESORERIA, Nothing)
+                              End Sub)
+      Assert.Equal(0, oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Ventas, 0, registro))
+      Assert.Equal(otro, oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Transaccion, 0, transaccion))
+      Assert.Equal(1000D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, otro))
+      Assert.Equal("NACION", Tesoreria.Valor("SELECT BANCO FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS"))
+      Assert.Equal(8, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_IMPUTACIONES")))
+   End Sub
+
    <Fact>
    Public Sub Una_factura_en_cola_se_convierte_en_factura_con_su_cae()
       Base("ELVEDOR_TEST_COLA_VENTAS_FACTURAS", AddressOf oTABLA_CAJAS.CREATE, AddressOf oCOLA_VENTAS_FACTURAS.CREATE, AddressOf oCOLA_VENTAS_FACTURAS_ITEMS.CREATE, AddressOf oCOLA_VENTAS_FACTURAS_IMPUESTOS.CREATE,

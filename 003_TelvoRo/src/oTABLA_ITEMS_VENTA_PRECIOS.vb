@@ -658,7 +658,7 @@ Public Class oTABLA_ITEMS_VENTA_PRECIOS
 
             cnn.Open()
 
-            Using cmm As New SqlClient.SqlCommand("SELECT PORCENTAJE_MARGEN FROM TABLA_ITEMS_VENTA_PRECIOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO AND CODIGO_LISTA_PRECIOS = @CODIGO_LISTA_PRECIOS", cnn)
+            Using cmm As New SqlClient.SqlCommand("SELECT PORCENTAJE_UTILIDADES FROM TABLA_ITEMS_VENTA_PRECIOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO AND CODIGO_LISTA_PRECIOS = @CODIGO_LISTA_PRECIOS", cnn)
                 cmm.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmm.Parameters.AddWithValue("@CODIGO", codigo)
                 cmm.Parameters.AddWithValue("@CODIGO_LISTA_PRECIOS", codigo_lista_precios)

@@ -152,4 +152,28 @@ Public Class VentasTests
       End Using
    End Sub
 
+   ''' <summary>
+   ''' The unattended recalculation prices an item from its cost with the item's own margin on the
+   ''' list (cost 85 at 40 % gives 119), not with the list's default margin of 30 %.
+   ''' </summary>
+   <Fact>
+   Public Sub El_recalculo_desatendido_de_precios_usa_el_margen_propio_del_item()
+      Base("ELVEDOR_TEST_PRECIOS_VENTA", AddressOf oTABLA_CUITS.CREATE, AddressOf oTIPOS_PORCENTAJE_IVA.CREATE, AddressOf oTABLA_LISTAS_PRECIOS.CREATE, AddressOf oTABLA_ITEMS_VENTA.CREATE,
+           AddressOf oTABLA_ITEMS_VENTA_PRECIOS.CREATE, AddressOf oTABLA_ITEMS_VENTA_BULTOS.CREATE)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oTABLA_LISTAS_PRECIOS.INSERT(trs, 2, "MAYORISTA", 30)
+                                 Using cmd As New SqlCommand("UPDATE TABLA_LISTAS_PRECIOS SET PORCENTAJE_MARGEN = 30, PORCENTAJE_DIFERENCIAL = 0", trs.Connection, trs)
+                                    cmd.ExecuteNonQuery()
+                                 End Using
+                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
+                                 oTABLA_ITEMS_VENTA_PRECIOS.INSERT(trs, "YV1", 2, 100D, #3/1/2023#, TiposActualizacionPrecioVentaENUM.Desatendido, 40.0F, 0.0F)
+                              End Sub)
+      Dim listas As New DataTable
+      Using da As New SqlDataAdapter(oTABLA_LISTAS_PRECIOS.SQL, mDB.CADENA_CONEXION_SQLSERVER)
+         da.Fill(listas)
+      End Using
+      BaseDatos.EnTransaccion(Sub(trs) oTABLA_ITEMS_VENTA_PRECIOS.RECALCULO_DESATENDIDO_PRECIOS_VENTA(trs, "YV1", listas))
+      Assert.Equal(119D, oTABLA_ITEMS_VENTA_PRECIOS.SELECT_PRECIO("YV1", 2))
+   End Sub
+
 End Class

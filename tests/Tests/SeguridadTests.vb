@@ -58,8 +58,12 @@ Public Class SeguridadTests
       Assert.Equal(2, intentos)
    End Sub
 
+   ''' <summary>
+   ''' A user without a password, with the policy on, is made to give one: the change dialog
+   ''' refuses an empty one and stays open, then stores the one given.
+   ''' </summary>
    <Fact>
-   Public Sub Sin_contrasenia_obligatoria_el_login_hace_grabar_una_nueva()
+   Public Sub Sin_contrasenia_obligatoria_el_login_rechaza_una_vacia_y_hace_grabar_una_nueva()
       BaseSeguridad("ELVEDOR_TEST_LOGIN3")
       BaseDatos.EnTransaccion(Sub(trs)
                                  oSEGURIDAD_USUARIOS.UPDATE_PASSWORD(trs, "OPERADOR_A", EncriptaPassword(""))
@@ -67,11 +71,24 @@ Public Class SeguridadTests
                                     cmd.ExecuteNonQuery()
                                  End Using
                               End Sub)
+      Dim abierto = False
       Using d As New Dialogos(Sub(f)
-                                 If TypeOf f Is frmLogin Then Aceptar(f, "txtUsuario", "OPERADOR_A", "txtPassword", "") Else Aceptar(f, "txtPassword1", "nueva")
+                                 If TypeOf f Is frmLogin Then
+                                    Aceptar(f, "txtUsuario", "OPERADOR_A", "txtPassword", "")
+                                 Else
+                                    ' The refusal's message is answered once this answer is over.
+                                    f.BeginInvoke(Sub()
+                                                     Aceptar(f, "txtPassword1", "")
+                                                     abierto = f.Visible
+                                                     Aceptar(f, "txtPassword1", "nueva")
+                                                  End Sub)
+                                 End If
                               End Sub)
          Assert.True(oSeguridad.Login())
+         Assert.Equal({"La política de seguridad ha sido modificada y todo usuario debe contar con una contraseña." & vbCrLf & vbCrLf & "Seguidamente se le solicitará ingresar contraseña.",
+                       "Ingrese la nueva contraseña.", "La contraseña ha sido cambiada."}, d.Mensajes)
       End Using
+      Assert.True(abierto)
       Assert.True(SeguridadSQLServerModule1.UsuarioValido("OPERADOR_A", "nueva"))
    End Sub
 

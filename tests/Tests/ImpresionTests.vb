@@ -110,8 +110,6 @@ Partial Friend Class Estacion
    End Sub
 
    Public Shared Sub Preparar(nombre As String)
-      ' The station works in Argentina: its forms read dates as dd/MM/yyyy and amounts with a decimal comma.
-      Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-AR")
       BaseDatos.Completa(nombre)
       BaseDatos.EnTransaccion(Sub(trs) oTABLA_CUITS.INSERT(trs, "YERBATERA SA", mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposRegimenIngresosBrutosENUM.Local, "30711111114", "", "", Date.Today, "", "SAN MARTIN 100", "", "", "", "", "", "", "", "", "OBERA", "3360", 14, mTiposGeneral.TiposPersonaEnum.Juridica, "", "", "", "", "", "OP-77", "", ""))
       mDB.REGISTRO_CUIT = oTABLA_CUITS.SELECT_REGISTRO_CUIT("30711111114")

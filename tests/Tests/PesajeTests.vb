@@ -21,12 +21,10 @@ Public Class PesajeTests
    ''' <summary>Reports the viewer was opened with.</summary>
    Private ReadOnly informes As New List(Of ReportDocument)
    Private menu As frmMenu
-   Private ReadOnly cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
    ''' <summary>The main window closes, and with it the desk (a default instance the next test makes anew).</summary>
    Public Sub Dispose() Implements IDisposable.Dispose
       menu?.Close()
-      Threading.Thread.CurrentThread.CurrentCulture = cultura
    End Sub
 
    ''' <summary>
@@ -36,8 +34,6 @@ Public Class PesajeTests
    ''' </summary>
    Private Function Abrir(nombre As String) As frmMovimientos_basucla_pesaje_inicial
       Estacion.Preparar(nombre)
-      ' Preparar puts the thread in es-AR; the program runs in the culture it is started with.
-      Threading.Thread.CurrentThread.CurrentCulture = cultura
       BaseDatos.EnTransaccion(Sub(trs)
                                  MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
                                  Call New SqlCommand("UPDATE TABLA_ITEMS_VENTA SET STOCK_POR_LOTE = 1", trs.Connection, trs).ExecuteNonQuery()

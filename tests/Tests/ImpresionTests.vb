@@ -27,7 +27,6 @@ Public Class ImpresionTests
 
    Public Sub Dispose() Implements IDisposable.Dispose
       If menu IsNot Nothing Then menu.Dispose()
-      Estacion.Terminar()
    End Sub
 
    Private Shared Function Parametro(rd As ReportDocument, nombre As String) As Object
@@ -101,13 +100,6 @@ End Class
 ''' scale 1 as this station's scale, and the user OPERADOR_A in SUPERVISORES, who sees the "Tiques" menu.
 ''' </summary>
 Partial Friend Class Estacion
-
-   Private Shared cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-
-   ''' <summary>Gives the test thread back the culture it had.</summary>
-   Public Shared Sub Terminar()
-      Threading.Thread.CurrentThread.CurrentCulture = cultura
-   End Sub
 
    Public Shared Sub Preparar(nombre As String)
       BaseDatos.Completa(nombre)

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Globalization
 Imports System.Windows.Forms
 Imports CrystalDecisions.CrystalReports.Engine
 Imports ELVEDOR

@@ -36,29 +36,13 @@ Public Class TiquesBasculaInternosTests
    ''' </summary>
    <Fact>
    Public Sub Un_tique_interno_modificado_de_proveedor_a_cliente_no_mueve_stock()
-      BaseDatos.Completa("ELVEDOR_TEST_TIQUES_INTERNOS_MODIFICAR")
-      mDB.REGISTRO_CUIT = 1
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 oTABLA_ALMACENES.INSERT(trs, 1, "SECADERO")
-                                 oTABLA_ALMACENES.INSERT(trs, 2, "MOLINO")
-                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
-                                 MaestrosTests.MateriaPrima(trs, "YV2", 40D, #3/1/2023#)
-                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
-                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 2, -1, -1, #1/1/2023#, Nothing)
-                                 TiquesBasculaComprasTests.Proveedor(trs, 7, "K-123")
-                                 oTABLA_CLIENTES.INSERT(trs, 25, "ALMACEN SUR", TiposCondicionIVAClientesENUM.ResponsableInscripto, TiposCondicionIIBBClientesEnum.Inscripto, TiposDocumentoENUM.CUIT, "20111222333", "", "AV. MITRE", "100", "", "", "POSADAS", "3300", 14S, "AR",
-                                                        TiposCondicionVentaENUM.CuentaCorriente, "", "", "", 2, 5D, 0D, False, TiposCuentaCorrienteENUM.Habilitado, 50000D, "", "", New DataSetTABLA_CLIENTES().TABLA_CLIENTES_EXCLUSION_IMPUESTOS)
-                              End Sub)
-      Dim inicial = Date.Today.AddHours(8), final = Date.Today.AddHours(9)
-      Dim registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, Date.Today, 1, 1, "YV1", Module2.TiposDestinoTiqueBasculaENUM.Almacen, 2, "MOLINO", "YV1",
-                                                                                   15200D, 5700D, 0D, 9500D, inicial, final, "PEREZ", "AB123CD", "", "R-1", "",
-                                                                                   Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "L-1", 7, 0))
+      TiquesInternosTests.Preparar("ELVEDOR_TEST_TIQUES_INTERNOS_MODIFICAR")
+      Dim registro = TiquesInternosTests.Tique(Date.Today, 1)
       Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 2, ""))
 
       Dim padre = oTIQUES_BASCULA_INTERNOS.SELECT_REGISTRO_TIQUE_BASCULA_INICIAL(registro)
       BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA_INTERNOS.UPDATE(trs, registro, Date.Today, 1, 1, "YV2", Module2.TiposDestinoTiqueBasculaENUM.Cliente, 25, "ALMACEN SUR", "YV2",
-                                                                      15200D, 6700D, 0D, 8500D, inicial, final, "PEREZ", "AB123CD", "", "R-1", "L-2", 7,
+                                                                      15200D, 6700D, 0D, 8500D, Date.Today, Date.Today, "PEREZ", "AB123CD", "", "R-1", "L-2", 7,
                                                                       Module2.TiposProcedenciaTiqueBasculaENUM.Proveedor, 7, "ROMERO HUGO", "", padre))
       Dim columna = Function(c As String) Estacion.Columna("TIQUES_BASCULA_INTERNOS", registro, c)
       Assert.Equal({CObj("YV2"), 1, 7, 1, 25, "ALMACEN SUR", 6700D, 8500D, "L-2", 7},

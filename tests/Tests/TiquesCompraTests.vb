@@ -95,9 +95,12 @@ Public Class TiquesCompraTests
    Private ReadOnly d As New Dialogos(Sub(f) respuesta(f))
 
    Public Sub Dispose() Implements IDisposable.Dispose
+      ' The list leaves the ticket dialog that the licence refused undisposed; left to Mono's finalizer, its Dispose stalls the runner's end.
+      For Each f In d.Formularios
+         f.Dispose()
+      Next
       If menu IsNot Nothing Then menu.Dispose()
       d.Dispose()
-      Estacion.Terminar()
    End Sub
 
    ''' <summary>The answer given once the timer's turn is over, for dialogs that open others (searches, messages).</summary>
@@ -173,8 +176,6 @@ Public Class TiquesCompraTests
       Assert.Equal(4, d.Mensajes.Count)
       Assert.Equal({"Identifique el conductor."}, d.Mensajes.Where(Function(m, i) i Mod 2 = 0).Distinct())
       Assert.All(d.Mensajes.Where(Function(m, i) i Mod 2 = 1), Sub(m) Assert.StartsWith("La fecha excede la licencia de uso.", m))
-      ' The list leaves the refused dialog undisposed; left to Mono's finalizer, its Dispose stalls the runner's end.
-      d.Formularios.OfType(Of frmMovimientos_tiques_bascula_grabar)().Single().Dispose()
    End Sub
 
    <Fact>

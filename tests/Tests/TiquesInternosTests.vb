@@ -35,11 +35,10 @@ Public Class TiquesInternosTests
       Next
       If menu IsNot Nothing Then menu.Dispose()
       d.Dispose()
-      Estacion.Terminar()
    End Sub
 
    ''' <summary>The station of Estacion.Compras with YV1 kept by lot in warehouses 1 and 2, raw material YV2 and client 25.</summary>
-   Private Shared Sub Preparar(nombre As String)
+   Friend Shared Sub Preparar(nombre As String)
       Estacion.Compras(nombre)
       BaseDatos.EnTransaccion(Sub(trs)
                                  MaestrosTests.MateriaPrima(trs, "YV2", 40D, #3/1/2023#)
@@ -57,7 +56,7 @@ Public Class TiquesInternosTests
    End Function
 
    ''' <summary>An internal ticket of 9500 kg of that product, lot L-1, from warehouse 1 to warehouse 2 (or to consumption), as the final weighing records it.</summary>
-   Private Shared Function Tique(fecha As Date, numero As Integer, Optional codigo As String = "YV1", Optional almacen As Boolean = True) As Integer
+   Friend Shared Function Tique(fecha As Date, numero As Integer, Optional codigo As String = "YV1", Optional almacen As Boolean = True) As Integer
       Dim registro As Integer
       BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, fecha, 1, numero, codigo, If(almacen, Module2.TiposDestinoTiqueBasculaENUM.Almacen, Module2.TiposDestinoTiqueBasculaENUM.OTROS),
                                        If(almacen, 2, Integer.MinValue), If(almacen, "MOLINO", ""), codigo, 15200D, 5700D, 0D, 9500D,

@@ -66,17 +66,20 @@ Public Class VentasFacturasTests
       Return ds
    End Function
 
+   ''' <summary>Invoice B 2-31 of 1000 plus 21 % VAT, paid in cash, with 10 YV1 out of warehouse 1; its registro.</summary>
+   Private Shared Function FacturaContado(trs As SqlTransaction) As Integer
+      Return oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 31, 31,
+                                     Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
+                                     Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 1210D, 0D, 0D, "", Integer.MinValue,
+                                     TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 1210D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
+                                     TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(1210D), Nothing, Nothing, "1.0")
+   End Function
+
    <Fact>
    Public Sub Una_factura_se_graba_con_stock_y_tesoreria_cambia_anula_restituye_y_se_borra()
       Base("ELVEDOR_TEST_VENTAS_FACTURAS")
       Dim registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 registro = oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 31, 31,
-                                                                    Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
-                                                                    Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 1210D, 0D, 0D, "", Integer.MinValue,
-                                                                    TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 1210D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
-                                                                    TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(1210D), Nothing, Nothing, "1.0")
-                              End Sub)
+      BaseDatos.EnTransaccion(Sub(trs) registro = FacturaContado(trs))
       Assert.Equal(1210D, oVENTAS_FACTURAS.SELECT_IMPORTE_TOTAL(0, registro))
       Assert.Equal(-10D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
       Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Ventas, 0, registro)
@@ -119,11 +122,7 @@ Public Class VentasFacturasTests
       Dim transaccion, registro As Integer
       BaseDatos.EnTransaccion(Sub(trs)
                                  transaccion = oTRANSACCIONES_TESORERIA.INSERT(trs, #6/1/2024#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "COBRO VARIOS", 1000D, 0D, TiposMonedaENUM.PESOS, 1D, 1, Tesoreria.ValoresDeUnAsiento())
-                                 registro = oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 31, 31,
-                                                                    Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
-                                                                    Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 1210D, 0D, 0D, "", Integer.MinValue,
-                                                                    TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 1210D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
-                                                                    TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(1210D), Nothing, Nothing, "1.0")
+                                 registro = FacturaContado(trs)
                               End Sub)
       Dim otro = oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Transaccion, 0, transaccion)
       Assert.Equal(registro, otro)

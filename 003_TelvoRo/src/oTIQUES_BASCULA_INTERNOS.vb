@@ -1079,9 +1079,9 @@ Public Class oTIQUES_BASCULA_INTERNOS
             Dim SQL As String
 
             SQL = "SELECT ISNULL(REGISTRO_TIQUE_BASCULA_INICIAL, 0) " &
-                  "FROM TIQUES_BASCULA " &
-                  "WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT " &
-                  "AND TIQUES_BASCULA.REGISTRO = @REGISTRO"
+                  "FROM TIQUES_BASCULA_INTERNOS " &
+                  "WHERE TIQUES_BASCULA_INTERNOS.REGISTRO_CUIT = @REGISTRO_CUIT " &
+                  "AND TIQUES_BASCULA_INTERNOS.REGISTRO = @REGISTRO"
 
             Using cmd = New SqlClient.SqlCommand(SQL, cn)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)

@@ -73,7 +73,7 @@ Public Class TiquesBasculaComprasTests
    ''' Ticket 1-1 of supplier 7 into warehouse 1, recorded (registro 0) or rewritten, with the values
    ''' the final weighing form hands on.
    ''' </summary>
-   Private Shared Function Compra(trs As SqlTransaction, registro As Integer, inicial As Integer, neto As Decimal) As Integer
+   Friend Shared Function Compra(trs As SqlTransaction, registro As Integer, inicial As Integer, neto As Decimal) As Integer
       If registro = 0 Then
          Return oTIQUES_BASCULA.INSERT(trs, Date.Today, 1, 1, Module2.TiposProductorMateriaPrimaENUM.Proveedor, 7, "ROMERO HUGO", 2, "", "YV1", 15200D, 15200D - neto, 0D, neto, neto,
                                        Date.Now, Date.Now, 85D, #3/1/2023#, Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA, "PEREZ", "AB123CD", "", "R-1",
@@ -89,7 +89,7 @@ Public Class TiquesBasculaComprasTests
    ''' <summary>
    ''' The first weighing's final-ticket type; a NULL column is Nulo, as a new one starts.
    ''' </summary>
-   Private Shared Function TipoTiqueFinal(inicial As Integer) As Integer
+   Friend Shared Function TipoTiqueFinal(inicial As Integer) As Integer
       Using cnn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER)
          cnn.Open()
          Using cmd As New SqlCommand("SELECT TIPO_TIQUE_FINAL FROM TIQUES_BASCULA_INICIAL WHERE REGISTRO = @REGISTRO", cnn)

@@ -33,11 +33,19 @@ Public Class TiquesBasculaInternosTests
    ''' <summary>
    ''' A ticket changed as Tiques internos > Modificar hands it on after the licence check: from supplier 7 to client 25,
    ''' product YV2 (stock of supplier 7), final weight 6700 and net 8500, lot L-2, in one transaction; it then moves no stock.
+   ''' It keeps its own first weighing, though a purchase ticket with its REGISTRO closes another, and deleting it frees only its own.
    ''' </summary>
    <Fact>
    Public Sub Un_tique_interno_modificado_de_proveedor_a_cliente_no_mueve_stock()
       TiquesInternosTests.Preparar("ELVEDOR_TEST_TIQUES_INTERNOS_MODIFICAR")
-      Dim registro = TiquesInternosTests.Tique(Date.Today, 1)
+      Dim inicial, otra, compra As Integer
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 inicial = oTIQUES_BASCULA_INICIAL.INSERT(trs, Date.Today, 1, "YV1", 15200D, Date.Now, "PEREZ", "AB123CD", "", "R-1", "")
+                                 otra = oTIQUES_BASCULA_INICIAL.INSERT(trs, Date.Today, 1, "YV1", 15500D, Date.Now, "GOMEZ", "AC456EF", "", "R-2", "")
+                                 compra = TiquesBasculaComprasTests.Compra(trs, 0, otra, 9800D)
+                              End Sub)
+      Dim registro = TiquesInternosTests.Tique(Date.Today, 1, inicial:=inicial)
+      Assert.Equal(compra, registro)
       Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 2, ""))
 
       Dim padre = oTIQUES_BASCULA_INTERNOS.SELECT_REGISTRO_TIQUE_BASCULA_INICIAL(registro)
@@ -48,8 +56,13 @@ Public Class TiquesBasculaInternosTests
       Assert.Equal({CObj("YV2"), 1, 7, 1, 25, "ALMACEN SUR", 6700D, 8500D, "L-2", 7},
                    {columna("CODIGO_MATERIA_PRIMA"), CInt(columna("TIPO_PROCEDENCIA")), CInt(columna("NUMERO_PROCEDENCIA")), CInt(columna("TIPO_DESTINO")), CInt(columna("NUMERO_DESTINO")),
                     columna("NOMBRE_DESTINO"), CDec(columna("PESO_FINAL")), CDec(columna("PESO_NETO")), columna("NUMERO_LOTE"), CInt(columna("NUMERO_PROVEEDOR"))})
-      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      Assert.Equal(9800D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
       Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 2, ""))
+      Assert.Equal(inicial, CInt(columna("REGISTRO_TIQUE_BASCULA_INICIAL")))
+
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA_INTERNOS.DELETE(trs, registro))
+      Assert.Equal({CInt(Module2.TiposTiqueBasculaFinalENUM.Nulo), CInt(Module2.TiposTiqueBasculaFinalENUM.Compra)},
+                   {TiquesBasculaComprasTests.TipoTiqueFinal(inicial), TiquesBasculaComprasTests.TipoTiqueFinal(otra)})
    End Sub
 
 End Class

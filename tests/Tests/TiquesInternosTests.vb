@@ -55,12 +55,12 @@ Public Class TiquesInternosTests
       Return Estacion.Abrir(menu, "TiquesInternosToolStripMenuItem")
    End Function
 
-   ''' <summary>An internal ticket of 9500 kg of that product, lot L-1, from warehouse 1 to warehouse 2 (or to consumption), as the final weighing records it.</summary>
-   Friend Shared Function Tique(fecha As Date, numero As Integer, Optional codigo As String = "YV1", Optional almacen As Boolean = True) As Integer
+   ''' <summary>An internal ticket of 9500 kg of that product, lot L-1, from warehouse 1 to warehouse 2 (or to consumption), as the final weighing of that first weighing records it.</summary>
+   Friend Shared Function Tique(fecha As Date, numero As Integer, Optional codigo As String = "YV1", Optional almacen As Boolean = True, Optional inicial As Integer = 0) As Integer
       Dim registro As Integer
       BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, fecha, 1, numero, codigo, If(almacen, Module2.TiposDestinoTiqueBasculaENUM.Almacen, Module2.TiposDestinoTiqueBasculaENUM.OTROS),
                                        If(almacen, 2, Integer.MinValue), If(almacen, "MOLINO", ""), codigo, 15200D, 5700D, 0D, 9500D,
-                                       fecha, fecha, "PEREZ", "AB123CD", "", "R-1", "", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "L-1", 7, 0))
+                                       fecha, fecha, "PEREZ", "AB123CD", "", "R-1", "", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "L-1", 7, inicial))
       Return registro
    End Function
 

@@ -10,6 +10,7 @@ Public Class oConfiguracionLocal
 		XmlConfiguracion = New XmlDocument
 		If System.IO.File.Exists(oConfiguracionPATHs.PATH_ACTUAL & "\CONFIGURACION.XML") Then
 			XmlConfiguracion.Load(oConfiguracionPATHs.PATH_ACTUAL & "\CONFIGURACION.XML")
+			If TypeOf XmlConfiguracion.FirstChild Is XmlDeclaration Then XmlConfiguracion.RemoveChild(XmlConfiguracion.FirstChild)
 		Else
 			XmlConfiguracion.LoadXml(plantilla)
 			Grabar()
@@ -649,7 +650,7 @@ Public Class oConfiguracionLocal
 	   "<PROXY_PASSWORD></PROXY_PASSWORD>" & vbCrLf & vbCrLf &
 	  "<HARDKEY_CONEXION></HARDKEY_CONEXION>" & vbCrLf & vbCrLf &
 	 "<HARDKEY_IP></HARDKEY_IP>" & vbCrLf & vbCrLf &
-	 "<TOOLTIP>True</TOOLTIP>" & vbCrLf & vbCrLf &
+	 "<TOOLTIP>1</TOOLTIP>" & vbCrLf & vbCrLf &
 	 "<INTERFAZ_MDI>True</INTERFAZ_MDI>" & vbCrLf & vbCrLf &
  "<LOAD_MAXIMIZED>True</LOAD_MAXIMIZED>" & vbCrLf & vbCrLf &
    "<FORMS_MAXIMIZED>True</FORMS_MAXIMIZED>" & vbCrLf & vbCrLf &

@@ -109,4 +109,17 @@ Public Class ConfiguracionTests
       Assert.Equal(7S, oConfiguracionLocalEmpresa.NUMERO_CAJA)
    End Sub
 
+   ''' <summary>A file written by Migrar3 (version 3, with an XML declaration) is brought up to date at the next start.</summary>
+   <Fact>
+   Public Sub La_configuracion_de_la_pc_migrada_a_la_version_3_se_actualiza()
+      Dim carpeta = CarpetaNueva()
+      oConfiguracionLocal.Init()
+      oConfiguracionLocal.SERVIDOR_SQLSERVER = "srv"
+      oConfiguracionLocal.Migrar3(carpeta)
+      oConfiguracionLocal.Init()
+      Assert.Equal(30, oConfiguracionLocal.VERSION)
+      Assert.Equal("srv", oConfiguracionLocal.SERVIDOR_SQLSERVER)
+      Assert.Equal("sa", oConfiguracionLocal.LOGIN_NAME_SQLSERVER)
+   End Sub
+
 End Class

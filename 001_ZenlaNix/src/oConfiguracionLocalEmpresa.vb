@@ -1135,7 +1135,7 @@ Public Class oConfiguracionLocalEmpresa
         Get
             Dim valor As Integer
             If Integer.TryParse(XmlConfiguracion.SelectSingleNode("//TIPO_AJUSTE_DIFERENCIA_IMPRESORA_FISCAL").InnerText, valor) = False Then
-                valor = 80
+                valor = 1
             End If
 
             Return valor

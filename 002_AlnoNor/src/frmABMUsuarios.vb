@@ -688,6 +688,7 @@ Public Class frmABMUsuarios
         If txtGrupos.SelectedItems.Count > 0 Then
             GroupBoxPermisos.Enabled = True
         Else
+            GroupBoxPermisos.Enabled = False
             ' Turned off so that clearing the boxes does not write. The call below turns it back
             ' on.
             bActualizar = False
@@ -838,6 +839,7 @@ Public Class frmABMUsuarios
             ' on this tab.
             If txtGrupos.Text = oFORM.txtGrupos.Text Then
                 MessageBox.Show("El grupo autocompletar y el grupo plantilla debe ser distintos.", "ATENCION", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                oFORM.Dispose()
                 Exit Sub
             End If
 

@@ -35,6 +35,7 @@ Public Class oSeguridad
             ' Cancel is checked before the credentials are validated, so cancelling exits with
             ' Login still False.
             If frm.CANCELADO = True Then
+                frm.Dispose()
                 Exit Do
             End If
 

@@ -172,7 +172,7 @@ Public Class oDIARIO_TESORERIA
     Public Shared Function SELECT_MAX_REGISTRO(trs As SqlTransaction) As Integer
 
         Dim ret As Integer
-        Using cmd_SELECT_MAX_REGISTRO_DIARIO_TESORERIA As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM DIARIO_TESORERIA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+        Using cmd_SELECT_MAX_REGISTRO_DIARIO_TESORERIA As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM DIARIO_TESORERIA WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
             cmd_SELECT_MAX_REGISTRO_DIARIO_TESORERIA.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             cmd_SELECT_MAX_REGISTRO_DIARIO_TESORERIA.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
             ret = CInt(cmd_SELECT_MAX_REGISTRO_DIARIO_TESORERIA.ExecuteScalar())
@@ -219,7 +219,7 @@ Public Class oDIARIO_TESORERIA
                 cmd.Parameters.AddWithValue("@TIPO_DOCUMENTO", CShort(tipo_documento))
                 cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", If(numero_documento, ""))
 
-                ret = cmd.ExecuteScalar.ToString
+                ret = Convert.ToString(cmd.ExecuteScalar())
             End Using
         End Using
 

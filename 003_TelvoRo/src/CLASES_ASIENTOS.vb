@@ -61,8 +61,8 @@ Public Class oTIPOS_CONDICION_IVA_CLIENTE
         Return sRet
     End Function
     ''' <summary>
-    ''' Returns 0 when the tipo has no row. No seeded code is stored as 0, so a 0 result can only
-    ''' mean the tipo was not found.
+    ''' Returns 0 when the tipo has no row. Row 6 stores its code 0 as NULL, and that NULL is
+    ''' also returned as 0.
     ''' </summary>
     Public Shared Function SELECT_TIPO_AFIP(ByVal tipo As TiposCondicionIVAClientesENUM) As Byte
         Dim nRet As Byte
@@ -70,7 +70,7 @@ Public Class oTIPOS_CONDICION_IVA_CLIENTE
             cn.Open()
             Using cmd As New SqlClient.SqlCommand("SELECT TIPO_AFIP FROM TIPOS_CONDICION_IVA_CLIENTES WHERE TIPO = " & tipo, cn)
                 Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
-                If dr.Read Then
+                If dr.Read AndAlso Not dr.IsDBNull(0) Then
                     nRet = CType(dr.Item("tipo_afip"), Byte)
                 Else
                     nRet = CType(0, Byte)

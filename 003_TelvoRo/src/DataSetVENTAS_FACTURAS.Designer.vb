@@ -201,7 +201,7 @@ Partial Public Class DataSetVENTAS_FACTURAS
             MyBase.Columns.Add(Me.columnNUMERO_LOTE)
             Me.columnTIPO_ITEM_STOCK = New Global.System.Data.DataColumn("TIPO_ITEM_STOCK", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnTIPO_ITEM_STOCK)
-            Me.columnIMPORTE_NO_GRAVADO.Caption = "IMPORTE_EXENTO"
+            Me.columnIMPORTE_NO_GRAVADO.Caption = "IMPORTE_NO_GRAVADO"
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -60,8 +60,6 @@ Public Class oTABLA_BASCULAS
                            ByVal direccion As String,
                            ByVal localiad As String,
                            ByVal provincia As String)
-    Using cnn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER)
-      cnn.Open()
       ' USUARIO is overwritten with whoever made the latest change, and a number with no row
       ' updates nothing without raising an error.
       Dim strSQL As String = "UPDATE TABLA_BASCULAS " +
@@ -72,7 +70,7 @@ Public Class oTABLA_BASCULAS
                              "F_MODI = @F_MODI, " +
                              "USUARIO = @USUARIO " +
                              "WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO"
-      Using cmd As New SqlClient.SqlCommand(strSQL, cnn)
+      Using cmd As New SqlClient.SqlCommand(strSQL, trs.Connection, trs)
         cmd.Parameters.AddWithValue("@DESCRIPCION", descripcion)
         cmd.Parameters.AddWithValue("@DIRECCION", direccion)
         cmd.Parameters.AddWithValue("@LOCALIDAD", localiad)
@@ -83,7 +81,6 @@ Public Class oTABLA_BASCULAS
         cmd.Parameters.AddWithValue("@NUMERO", numero)
         cmd.ExecuteNonQuery()
       End Using
-    End Using
   End Sub
 
   ''' <summary>
@@ -276,9 +273,7 @@ Public Class oTABLA_CHACRAS
   ''' error.
   ''' </summary>
   Public Shared Sub UPDATE(trs As SqlClient.SqlTransaction, ByVal numero As Integer, ByVal nombre As String)
-    Using cnn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER)
-      cnn.Open()
-      Using cmd As New SqlClient.SqlCommand("UPDATE TABLA_CHACRAS SET NOMBRE = @NOMBRE, F_MODI = @F_MODI, USUARIO = @USUARIO WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO", cnn)
+      Using cmd As New SqlClient.SqlCommand("UPDATE TABLA_CHACRAS SET NOMBRE = @NOMBRE, F_MODI = @F_MODI, USUARIO = @USUARIO WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO", trs.Connection, trs)
         cmd.Parameters.AddWithValue("@NOMBRE", nombre)
         cmd.Parameters.AddWithValue("@F_MODI", Date.Now)
         cmd.Parameters.AddWithValue("@USUARIO", USUARIO)
@@ -286,7 +281,6 @@ Public Class oTABLA_CHACRAS
         cmd.Parameters.AddWithValue("@NUMERO", numero)
         cmd.ExecuteNonQuery()
       End Using
-    End Using
   End Sub
 
 

@@ -68,7 +68,7 @@ Public Class oAJUSTES_CAJA_INTERNO
       ' The next number is one past the highest stored for this company and local. ISNULL turns an
       ' empty set into 0, so the first adjustment gets 1. For example, with 1, 2 and 7 stored, the
       ' new row gets 8. Gaps left by deletes below the maximum are never refilled.
-      sSQL = "SELECT ISNULL(MAX(REGISTRO), 0) FROM AJUSTES_CAJA_INTERNO WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL"
+      sSQL = "SELECT ISNULL(MAX(REGISTRO), 0) FROM AJUSTES_CAJA_INTERNO WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL"
       Using cmd As New SqlClient.SqlCommand(sSQL, trs.Connection, trs)
          cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
          cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)

@@ -70,8 +70,10 @@ Public Class oAPP_PREVENTAS
          cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
          cmd.Parameters.AddWithValue("@NUMERO_DISPOSITIVO", numero_dispositivo)
          cmd.Parameters.AddWithValue("@NUMERO_PREVENTA", numero_preventa)
-         ' A missing row gives Nothing, which CType turns into the enum's 0 value.
-         res = CType(cmd.ExecuteScalar, mAPPTipos.APPDMTiposEstadoRepartoENUM)
+         ' A missing row or a NULL ESTADO gives Nothing, which CType turns into the enum's 0 value.
+         Dim valor As Object = cmd.ExecuteScalar
+         If valor Is DBNull.Value Then valor = Nothing
+         res = CType(valor, mAPPTipos.APPDMTiposEstadoRepartoENUM)
          cmd.ExecuteNonQuery()
       End Using
       Return res

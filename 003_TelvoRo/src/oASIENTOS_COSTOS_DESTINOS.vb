@@ -63,8 +63,10 @@ Public Class oASIENTOS_COSTOS_DESTINOS
         End Using
 
         Using cmd As New SqlCommand("CREATE INDEX IX_ASIENTOS_COSTOS_DESTINOS_REGISTRO_CUIT_REGISTRO_CENTRO_COSTO ON ASIENTOS_COSTOS_DESTINOS (REGISTRO_CUIT ASC, REGISTRO_CENTRO_COSTO ASC)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
         End Using
         Using cmd As New SqlCommand("CREATE INDEX IX_ASIENTOS_COSTOS_DESTINOS_REGISTRO_CUIT_FECHA ON ASIENTOS_COSTOS_DESTINOS (REGISTRO_CUIT ASC, FECHA ASC)", trs.Connection, trs)
+            cmd.ExecuteNonQuery()
         End Using
     End Sub
 
@@ -95,7 +97,7 @@ Public Class oASIENTOS_COSTOS_DESTINOS
         Dim registro As Integer
 
         'Busco el numero de registro
-        Using cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM ASIENTOS_COSTOS_DESTINOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+        Using cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM ASIENTOS_COSTOS_DESTINOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
 

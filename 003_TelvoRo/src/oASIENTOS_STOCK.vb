@@ -293,7 +293,7 @@ Public Class oASIENTOS_STOCK
             ' The time of day is dropped from fecha and it is compared as a yyyyMMdd literal,
             ' which SQL Server reads as midnight. A FECHA with a time later on that same day is
             ' therefore not counted. Annulled movements are excluded through ANULADO = 0.
-            Dim strSQL As String = "Select SUM(CANTIDAD_INGRESO) - SUM(CANTIDAD_EGRESO) FROM ASIENTOS_STOCK_ITEMS INNER JOIN ASIENTOS_STOCK On ASIENTOS_STOCK.REGISTRO_CUIT = ASIENTOS_STOCK_ITEMS.REGISTRO_CUIT And ASIENTOS_STOCK.REGISTRO = ASIENTOS_STOCK_ITEMS.REGISTRO WHERE ASIENTOS_STOCK.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " And ASIENTOS_STOCK.ANULADO = 0 And ASIENTOS_STOCK_ITEMS.CODIGO = " & registro_item & " And ASIENTOS_STOCK.FECHA <= '" & Format(fecha, "yyyyMMdd") & "'"
+            Dim strSQL As String = "Select SUM(CANTIDAD_INGRESO) - SUM(CANTIDAD_EGRESO) FROM ASIENTOS_STOCK_ITEMS INNER JOIN ASIENTOS_STOCK On ASIENTOS_STOCK.REGISTRO_CUIT = ASIENTOS_STOCK_ITEMS.REGISTRO_CUIT And ASIENTOS_STOCK.NUMERO_LOCAL = ASIENTOS_STOCK_ITEMS.NUMERO_LOCAL And ASIENTOS_STOCK.REGISTRO = ASIENTOS_STOCK_ITEMS.REGISTRO WHERE ASIENTOS_STOCK.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " And ASIENTOS_STOCK.ANULADO = 0 And ASIENTOS_STOCK_ITEMS.CODIGO = " & registro_item & " And ASIENTOS_STOCK.FECHA <= '" & Format(fecha, "yyyyMMdd") & "'"
             Using cmd As New SqlClient.SqlCommand(strSQL, cxn)
                 Dim mDR = cmd.ExecuteReader
                 ' SUM(CANTIDAD_INGRESO) - SUM(CANTIDAD_EGRESO) is NULL when no item matches, and
@@ -323,7 +323,7 @@ Public Class oASIENTOS_STOCK
             ' The item code is passed as a parameter because it is a string here, unlike the
             ' Integer code in SELECT_ITEMS_SALDO_FECHA. The warehouse narrows the balance to a
             ' single NUMERO_ALMACEN.
-            Dim strSQL As String = "SELECT SUM(CANTIDAD_INGRESO) - SUM(CANTIDAD_EGRESO) FROM ASIENTOS_STOCK_ITEMS INNER JOIN ASIENTOS_STOCK ON ASIENTOS_STOCK.REGISTRO_CUIT = ASIENTOS_STOCK_ITEMS.REGISTRO_CUIT AND ASIENTOS_STOCK.REGISTRO = ASIENTOS_STOCK_ITEMS.REGISTRO WHERE ASIENTOS_STOCK.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ASIENTOS_STOCK.ANULADO = 0 AND ASIENTOS_STOCK_ITEMS.NUMERO_ALMACEN = " & numero_almacen & " AND ASIENTOS_STOCK_ITEMS.CODIGO = @CODIGO AND ASIENTOS_STOCK.FECHA <= '" & Format(fecha, "yyyyMMdd") & "'"
+            Dim strSQL As String = "SELECT SUM(CANTIDAD_INGRESO) - SUM(CANTIDAD_EGRESO) FROM ASIENTOS_STOCK_ITEMS INNER JOIN ASIENTOS_STOCK ON ASIENTOS_STOCK.REGISTRO_CUIT = ASIENTOS_STOCK_ITEMS.REGISTRO_CUIT AND ASIENTOS_STOCK.NUMERO_LOCAL = ASIENTOS_STOCK_ITEMS.NUMERO_LOCAL AND ASIENTOS_STOCK.REGISTRO = ASIENTOS_STOCK_ITEMS.REGISTRO WHERE ASIENTOS_STOCK.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ASIENTOS_STOCK.ANULADO = 0 AND ASIENTOS_STOCK_ITEMS.NUMERO_ALMACEN = " & numero_almacen & " AND ASIENTOS_STOCK_ITEMS.CODIGO = @CODIGO AND ASIENTOS_STOCK.FECHA <= '" & Format(fecha, "yyyyMMdd") & "'"
             Using cmd As New SqlClient.SqlCommand(strSQL, cxn)
                 cmd.Parameters.AddWithValue("@CODIGO", registro_item)
                 Dim dtrDataReader = cmd.ExecuteReader
@@ -389,7 +389,7 @@ Public Class oASIENTOS_STOCK
 #Region "Select compuestos"
     Public Shared Function SELECT_MAX_REGISTRO(ByVal trs As SqlClient.SqlTransaction) As Integer
         Dim intRegistro As Integer
-        Using cmd As New System.Data.SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM ASIENTOS_STOCK WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & mDB.P_NUMERO_LOCAL, trs.Connection, trs)
+        Using cmd As New System.Data.SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM ASIENTOS_STOCK WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & mDB.P_NUMERO_LOCAL, trs.Connection, trs)
             intRegistro = cmd.ExecuteScalar
         End Using
         Return intRegistro

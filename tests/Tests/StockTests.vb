@@ -61,4 +61,25 @@ Public Class StockTests
       Return ds
    End Function
 
+   <Fact>
+   Public Sub El_saldo_por_almacen_a_una_fecha_no_mezcla_asientos_de_locales_con_el_mismo_registro()
+      BaseDatos.Nueva("ELVEDOR_TEST_STOCK_LOCALES")
+      mDB.REGISTRO_CUIT = 1
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oGT_META_DATOS.CREATE(trs, 0)
+                                 oASIENTOS_STOCK.CREATE(trs)
+                                 oASIENTOS_STOCK_ITEMS.CREATE(trs)
+                              End Sub)
+      Try
+         mDB.P_NUMERO_LOCAL = 0
+         BaseDatos.EnTransaccion(Sub(trs) oASIENTOS_STOCK.INSERT(trs, mTiposGeneral.TiposMovimientosStockENUM.TransaccionStock, 1, Date.Today, "AJUSTE", "", Integer.MinValue, Integer.MinValue, Integer.MinValue, Integer.MinValue, 99, "", "", Integer.MinValue, "LOCAL 0", Short.MinValue, Integer.MinValue, Lineas(100D)))
+         mDB.P_NUMERO_LOCAL = 1
+         BaseDatos.EnTransaccion(Sub(trs) oASIENTOS_STOCK.INSERT(trs, mTiposGeneral.TiposMovimientosStockENUM.TransaccionStock, 1, Date.Today, "AJUSTE", "", Integer.MinValue, Integer.MinValue, Integer.MinValue, Integer.MinValue, 99, "", "", Integer.MinValue, "LOCAL 1", Short.MinValue, Integer.MinValue, Lineas(50D)))
+      Finally
+         mDB.P_NUMERO_LOCAL = 0
+      End Try
+
+      Assert.Equal(150D, oASIENTOS_STOCK.SELECT_ITEMS_SALDO_FECHA_POR_ALMACEN("YV1", 1, Date.Today))
+   End Sub
+
 End Class

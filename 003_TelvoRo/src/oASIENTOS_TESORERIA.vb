@@ -148,12 +148,12 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_TERCEROS
             ' its entry holds the number that endorsement rows match against.
             If rT.IsREGISTRO_INTERNONull Then
 
-                ' A row with no REGISTRO_INTERNO gets the highest one stored for this CUIT and
-                ' local plus one. The value is written back into the row, so the caller's table
+                ' A row with no REGISTRO_INTERNO gets the highest one stored for this CUIT, over
+                ' all its locals, plus one. The value is written back into the row, so the caller's table
                 ' holds it. Earlier rows of this loop are already inserted in the same
                 ' transaction, so later rows see them: with a maximum of 41, two new rows get 42
                 ' and 43. An empty table gives 1 through ISNULL.
-                Using cmd As New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+                Using cmd As New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
 
                     cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                     cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)

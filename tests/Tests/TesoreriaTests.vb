@@ -113,6 +113,21 @@ Public Class TesoreriaTests
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM AJUSTES_CAJA_INTERNO")))
    End Sub
 
+   <Fact>
+   Public Sub Un_cheque_de_tercero_de_un_segundo_local_toma_el_numero_interno_siguiente_de_la_empresa()
+      Tesoreria.Empresa("ELVEDOR_TEST_CHEQUES_LOCALES")
+      BaseDatos.EnTransaccion(Sub(trs) oASIENTOS_TESORERIA_CHEQUES_TERCEROS.CREATE(trs))
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oASIENTOS_TESORERIA_CHEQUES_TERCEROS.INSERT(trs, 0, 1, Tesoreria.ValoresDeUnAsiento().ASIENTOS_TESORERIA_CHEQUES_TERCEROS)
+                                 oASIENTOS_TESORERIA_CHEQUES_TERCEROS.INSERT(trs, 0, 2, Tesoreria.ValoresDeUnAsiento().ASIENTOS_TESORERIA_CHEQUES_TERCEROS)
+                              End Sub)
+      Dim cheques = Tesoreria.ValoresDeUnAsiento().ASIENTOS_TESORERIA_CHEQUES_TERCEROS
+      BaseDatos.EnTransaccion(Sub(trs) oASIENTOS_TESORERIA_CHEQUES_TERCEROS.INSERT(trs, 1, 1, cheques))
+
+      Assert.Equal(3, cheques(0).REGISTRO_INTERNO)
+      Assert.Equal(3, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS")))
+   End Sub
+
 End Class
 
 ''' <summary>

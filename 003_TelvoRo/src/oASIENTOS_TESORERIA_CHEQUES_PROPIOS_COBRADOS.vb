@@ -72,14 +72,15 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS
                         .AddWithValue("@BANCO", r.BANCO)
                         .AddWithValue("@NUMERO_CHEQUE", r.NUMERO_CHEQUE)
                     End With
-                    Dim rd As SqlDataReader = cmdSEL.ExecuteReader
-                    rd.Read()
-                    nro = rd("NUMERO_LOCAL")
-                    reg = rd("REGISTRO")
-                    ren = rd("RENGLON_IMPUTACION")
-                    ' The reader must be closed before cmdUPD runs on the same connection, because
-                    ' that connection allows only one open reader.
-                    rd.Close()
+                    Using rd As SqlDataReader = cmdSEL.ExecuteReader
+                        rd.Read()
+                        nro = rd("NUMERO_LOCAL")
+                        reg = rd("REGISTRO")
+                        ren = rd("RENGLON_IMPUTACION")
+                        ' The reader must be closed before cmdUPD runs on the same connection, because
+                        ' that connection allows only one open reader.
+                        rd.Close()
+                    End Using
                 End Using
 
                 Dim cmdUPD As New SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & TiposEstadoConciliacionEnum.Conciliado & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
@@ -131,12 +132,13 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS
                         .AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                         .AddWithValue("@REGISTRO_INTERNO", r.REGISTRO_INTERNO)
                     End With
-                    Dim rd As SqlDataReader = cmdSEL.ExecuteReader
-                    rd.Read()
-                    nro = rd("NUMERO_LOCAL")
-                    reg = rd("REGISTRO")
-                    ren = rd("RENGLON_IMPUTACION")
-                    rd.Close()
+                    Using rd As SqlDataReader = cmdSEL.ExecuteReader
+                        rd.Read()
+                        nro = rd("NUMERO_LOCAL")
+                        reg = rd("REGISTRO")
+                        ren = rd("RENGLON_IMPUTACION")
+                        rd.Close()
+                    End Using
                 End Using
 
                 Dim cmdUPD As New SqlCommand("UPDATE ASIENTOS_TESORERIA_IMPUTACIONES SET ESTADO_CONCILIACION = " & TiposEstadoConciliacionEnum.FaltaConciliar & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)

@@ -52,7 +52,7 @@ Public Class oASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB
                     ' jurisdiction has none yet. For example, with certificates 1 to 41 already
                     ' stored, the next one is 42. The query runs inside trs, so rows inserted
                     ' earlier in the same transaction are counted.
-                    Using cmd As New SqlCommand("SELECT ISNULL(MAX(NUMERO_CERTIFICADO), 0) FROM ASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND CODIGO_JURISDICCION = @CODIGO_JURISDICCION", trs.Connection, trs)
+                    Using cmd As New SqlCommand("SELECT ISNULL(MAX(NUMERO_CERTIFICADO), 0) FROM ASIENTOS_TESORERIA_RETENCION_PRACTICADA_IIBB WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND CODIGO_JURISDICCION = @CODIGO_JURISDICCION", trs.Connection, trs)
                         cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                         cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
                         cmd.Parameters.AddWithValue("@CODIGO_JURISDICCION", r.CODIGO_JURISDICCION)

@@ -13,6 +13,7 @@ Public Class oBORRADOR_VENTAS_FACTURAS_IMPUESTOS
                            REGISTRO_CUIT INTEGER NOT NULL, 
                            REGISTRO INTEGER NOT NULL, 
                            RENGLON SMALLINT, 
+                           TIPO_DETERMINACION TINYINT, 
                            CODIGO SMALLINT, 
                            DESCRIPCION NVARCHAR(30), 
                            TIPO_IMPUESTO TINYINT, 

@@ -751,7 +751,7 @@ Public Class oCOLA_ASIENTOS_TESORERIA
 
         ' MAX over zero rows gives NULL, and ISNULL turns that into 0, which makes the first
         ' generated number 1.
-        sql1 = "SELECT ISNULL(MAX(REGISTRO), 0) FROM COLA_ASIENTOS_TESORERIA " & _
+        sql1 = "SELECT ISNULL(MAX(REGISTRO), 0) FROM COLA_ASIENTOS_TESORERIA WITH (UPDLOCK, HOLDLOCK) " & _
                "WHERE REGISTRO_CUIT = @REGISTRO_CUIT"
 
         Using cmd1 As New SqlClient.SqlCommand(sql1, trs.Connection, trs)

@@ -60,11 +60,11 @@ Public Class oCOLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS
 
         For Each rowASIENTOS_TESORERIA_CHEQUES_TERCEROS As ASIENTOS_TESORERIA_CHEQUES_TERCEROSRow In dtASIENTOS_TESORERIA_CHQUES_TERCEROS
             ' A row without REGISTRO_INTERNO gets one past the highest value already stored for
-            ' this CUIT and local, and that value is written back into the caller's row. ISNULL
+            ' this CUIT across all locals, and that value is written back into the caller's row. ISNULL
             ' makes the first one 1. Each row is inserted in the same transaction before the next
             ' is numbered. So after a stored maximum of 7, two unnumbered rows get 8 and 9.
             If rowASIENTOS_TESORERIA_CHEQUES_TERCEROS.IsREGISTRO_INTERNONull = True Then
-                Using cmdRegistro_interno As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM COLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+                Using cmdRegistro_interno As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM COLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
                     cmdRegistro_interno.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                     cmdRegistro_interno.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
                     rowASIENTOS_TESORERIA_CHEQUES_TERCEROS.REGISTRO_INTERNO = CInt(cmdRegistro_interno.ExecuteScalar()) + 1

@@ -101,6 +101,7 @@ Public Class oCOLA_VENTAS_FACTURAS_FACTURAS
                            REGISTRO_CUIT = @REGISTRO_CUIT AND 
                            NUMERO_LOCAL = @NUMERO_LOCAL AND 
                            REGISTRO = @REGISTRO AND 
+                           RENGLON = @RENGLON AND 
                            NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND 
                            REGISTRO_FACTURA = @REGISTRO_FACTURA AND 
                            RENGLON_FACTURA = @RENGLON_FACTURA"
@@ -109,6 +110,7 @@ Public Class oCOLA_VENTAS_FACTURAS_FACTURAS
       cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
       cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
       cmd.Parameters.AddWithValue("@REGISTRO", registro)
+      cmd.Parameters.AddWithValue("@RENGLON", renglon)
       cmd.Parameters.AddWithValue("@NUMERO_LOCAL_FACTURA", numero_local_factura)
       cmd.Parameters.AddWithValue("@REGISTRO_FACTURA", registro_factura)
       cmd.Parameters.AddWithValue("@RENGLON_FACTURA", renglon_factura)

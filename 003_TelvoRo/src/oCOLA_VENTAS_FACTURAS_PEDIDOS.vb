@@ -153,8 +153,16 @@ Public Class oCOLA_VENTAS_FACTURAS_PEDIDOS
    Public Shared Sub REVERTIR_IMPUTACION(trs As SqlTransaction, numero_local As Byte, registro As Integer, renglon As Short, registro_pedido As Integer, renglon_pedido As Short)
       Dim cantidad As Decimal
 
-      ' SELECT_CANTIDAD opens its own connection and does not read through trs.
-      cantidad = SELECT_CANTIDAD(numero_local, registro, renglon, registro_pedido, renglon_pedido)
+      ' The stored quantity is read through trs, so changes made earlier in the same transaction are seen.
+      Using SqlComm As New SqlCommand("SELECT CANTIDAD FROM COLA_VENTAS_FACTURAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON AND REGISTRO_PEDIDO = @REGISTRO_PEDIDO AND RENGLON_PEDIDO = @RENGLON_PEDIDO", trs.Connection, trs)
+         SqlComm.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+         SqlComm.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
+         SqlComm.Parameters.AddWithValue("@REGISTRO", registro)
+         SqlComm.Parameters.AddWithValue("@RENGLON", renglon)
+         SqlComm.Parameters.AddWithValue("@REGISTRO_PEDIDO", registro_pedido)
+         SqlComm.Parameters.AddWithValue("@RENGLON_PEDIDO", renglon_pedido)
+         cantidad = SqlComm.ExecuteScalar
+      End Using
       Using SqlComm As New SqlCommand("UPDATE VENTAS_PEDIDOS_ITEMS SET CANTIDAD_IMPUTADO = CANTIDAD_IMPUTADO - @CANTIDAD WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
          SqlComm.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
          SqlComm.Parameters.AddWithValue("@REGISTRO", registro_pedido)

@@ -119,7 +119,7 @@ Public Class oCOMPRAS_FACTURAS_RECEPCION
     Public Shared Sub [DELETE](ByVal trs As SqlTransaction, ByVal registro As Integer, ByVal renglon As Short, ByVal registro_recepcion As Integer, ByVal renglon_recepcion As Short)
 
         '-----------------------------------------------------
-        '---- [1] Verifica que la Factura este sin anular
+        '---- [1] Verifica que la Factura y la Recepcion esten sin anular
         Dim ANULADO As Boolean
         Using cmd_select_anulado As New SqlCommand("SELECT ANULADO FROM COMPRAS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd_select_anulado.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
@@ -131,7 +131,15 @@ Public Class oCOMPRAS_FACTURAS_RECEPCION
             End If
         End Using
 
-        ' Only the invoice's ANULADO decides whether the quantity is reverted here.
+        Using cmd_select_anulado As New SqlCommand("SELECT ANULADO FROM COMPRAS_RECEPCION WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
+            cmd_select_anulado.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+            cmd_select_anulado.Parameters.AddWithValue("@REGISTRO", registro_recepcion)
+            If CType(cmd_select_anulado.ExecuteScalar(), Boolean) = True Then
+                ANULADO = True
+            End If
+        End Using
+
+        ' The quantity is reverted here only when neither the invoice nor the receipt is voided.
         If Not ANULADO Then
             REVERTIR_IMPUTACION_COMPRAS_RECEPCION(trs, registro, renglon, registro_recepcion, renglon_recepcion)
         End If

@@ -92,7 +92,7 @@ Public Class oCOMPRAS_ORDENES_COMPRA
         ' a highest of 41 gives 42. The read runs on trs, so it sees rows already inserted earlier
         ' in the same transaction.
         If REGISTRO Is Nothing Then
-            Using cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM COMPRAS_ORDENES_COMPRA WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+            Using cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM COMPRAS_ORDENES_COMPRA WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                 Dim odr As SqlDataReader = cmd.ExecuteReader()
                 ' MAX over no rows still returns one row holding NULL, so a company's first order

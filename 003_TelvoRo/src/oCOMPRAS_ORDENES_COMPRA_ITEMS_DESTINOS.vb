@@ -7,7 +7,8 @@ Imports System.Data.SqlClient
 Public Class oCOMPRAS_ORDENES_COMPRA_ITEMS_DESTINOS
 
   Public Shared SQL As String = "SELECT " &
-                                "COMPRAS_ORDENES_COMPRA_ITEMS_DESTINOS.*, " &
+                                "COMPRAS_ORDENES_COMPRA_ITEMS_DESTINOS.* " &
+                                "FROM COMPRAS_ORDENES_COMPRA_ITEMS_DESTINOS " &
                                 "INNER JOIN " &
                                 "COMPRAS_ORDENES_COMPRA ON " &
                                 "COMPRAS_ORDENES_COMPRA.REGISTRO_CUIT = COMPRAS_ORDENES_COMPRA_ITEMS_DESTINOS.REGISTRO_CUIT AND " &

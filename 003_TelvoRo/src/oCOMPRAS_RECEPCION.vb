@@ -51,9 +51,13 @@ Public Class oCOMPRAS_RECEPCION
 
     Public Shared Function INSERT(ByRef trs As SqlTransaction, numero_almacen As Short, tipo_comprobante As TiposComprobanteRecepcionEnum, fecha_recepcion As DateTime, fecha As DateTime, letra As String, Numero1 As Integer, numero2 As Integer, numero_proveedor As Integer, condicion_iva As TiposCondicionIvaEmpresasENUM, tipo_documento As TiposDocumentoENUM, numero_documento As String, nombre As String, calle As String, numero_casa As String, piso As String, dpto As String, localidad As String, cp As String, codigo_provincia As Short, descripcion As String, nombre_receptor As String, tipo_control_facturacion As TiposControlFacturacionRemitoENUM, dsCOMPRAS_RECEPCION As DataSetCOMPRAS_RECEPCION) As Integer
         ' Numbering is the current maximum for this REGISTRO_CUIT plus one.
-        ' SELECT_COMPRAS_RECEPCION_MAX_REGISTRO returns 0 when there are none, so the first
-        ' receipt gets 1. The maximum is read on a separate connection, not through trs.
-        Dim registro As Integer = oCOMPRAS_RECEPCION.SELECT_COMPRAS_RECEPCION_MAX_REGISTRO() + 1
+        ' A missing maximum counts as 0, so the first receipt gets 1. The maximum is read
+        ' through trs and locked until the transaction ends.
+        Dim registro As Integer
+        Using cmdMax As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) + 1 FROM COMPRAS_RECEPCION WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+            cmdMax.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+            registro = CInt(cmdMax.ExecuteScalar())
+        End Using
 
         Using cmd As SqlCommand = New SqlCommand("INSERT INTO COMPRAS_RECEPCION (REGISTRO_CUIT, REGISTRO, NUMERO_ALMACEN, FECHA_RECEPCION, TIPO_COMPROBANTE, FECHA, LETRA, NUMERO1, NUMERO2, NUMERO_PROVEEDOR, CONDICION_IVA, TIPO_DOCUMENTO, NUMERO_DOCUMENTO, NOMBRE, CALLE, NUMERO_CASA, PISO, DPTO, LOCALIDAD, CP, CODIGO_PROVINCIA, DESCRIPCION, NOMBRE_RECEPTOR, TIPO_CONTROL_FACTURACION, ANULADO, F_ALTA, USUARIO, FLAG_ARCHIVAR) VALUES (@REGISTRO_CUIT, @REGISTRO, @NUMERO_ALMACEN, @FECHA_RECEPCION, @TIPO_COMPROBANTE, @FECHA, @LETRA, @NUMERO1, @NUMERO2, @NUMERO_PROVEEDOR, @CONDICION_IVA, @TIPO_DOCUMENTO, @NUMERO_DOCUMENTO, @NOMBRE, @CALLE, @NUMERO_CASA, @PISO, @DPTO, @LOCALIDAD, @CP, @CODIGO_PROVINCIA, @DESCRIPCION, @NOMBRE_RECEPTOR, @TIPO_CONTROL_FACTURACION, @ANULADO, @F_ALTA, @USUARIO, @FLAG_ARCHIVAR)", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
@@ -308,6 +312,7 @@ Public Class oCOMPRAS_RECEPCION
                     Using da As SqlDataAdapter = New SqlDataAdapter("SELECT * FROM TABLA_ITEMS_VENTA_BULTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO", trs.Connection)
                         da.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                         da.SelectCommand.Parameters.AddWithValue("@CODIGO", rowCOMPRAS_RECEPCION_ITEMS.CODIGO)
+                        da.SelectCommand.Transaction = trs
                         da.Fill(dt)
                     End Using
                     For Each rowSELECT_ULTIMA_SALIDA As DataRow In dt.Rows

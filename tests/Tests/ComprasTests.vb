@@ -145,6 +145,27 @@ Public Class ComprasTests
       Assert.Equal(0, oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.OrdenPago, 0, registro))
    End Sub
 
+   <Fact>
+   Public Sub Una_recepcion_de_un_bulto_ingresa_el_stock_de_sus_elementos()
+      Compras.Completa("ELVEDOR_TEST_RECEPCION_BULTO")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 MaestrosTests.MateriaPrima(trs, "Y1", 40D, #2024-03-01#)
+                                 MaestrosTests.MateriaPrima(trs, "B5", 200D, #2024-03-01#)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "Y1", 1, -1, -1, #2023-01-01#, Nothing)
+                                 oTABLA_ITEMS_VENTA_BULTOS.INSERT(trs, "B5", "Y1", 5D, 100D)
+                              End Sub)
+      Dim ds As New DataSetCOMPRAS_RECEPCION
+      Dim it = ds.COMPRAS_RECEPCION_ITEMS.NewCOMPRAS_RECEPCION_ITEMSRow
+      it.RENGLON = 1 : it.TIPO_CONCEPTO = mTiposGeneral.TiposConceptoCompraENUM.ItemVenta : it.CODIGO = "B5" : it.DESCRIPCION = "BULTO 5 BOLSAS"
+      it.CODIGO_BARRAS = "" : it.UNIDAD_MEDIDA = "BULTO" : it.UNIDAD_MEDIDA_COMPRA = "BULTO" : it.COEFICIENTE_UNIDAD_MEDIDA = 1D
+      it.CANTIDAD_ACEPTADO = 2D : it.CANTIDAD_RECHAZADO = 0D : it.CANTIDAD_FACTURADO = 0D : it.BULTO = True : it.LETRA_FACTURA = ""
+      it.NUMERO1_FACTURA = Short.MinValue : it.NUMERO2_FACTURA = Integer.MinValue : it.OBSERVACIONES = ""
+      ds.COMPRAS_RECEPCION_ITEMS.AddCOMPRAS_RECEPCION_ITEMSRow(it)
+
+      BaseDatos.EnTransaccion(Sub(trs) oCOMPRAS_RECEPCION.INSERT(trs, 1, mTiposGeneral.TiposComprobanteRecepcionEnum.Remito, #2024-03-08#, #2024-03-08#, "R", 1, 78, 7, mTiposGeneral.TiposCondicionIvaEmpresasENUM.ResponsableInscripto, mTiposGeneral.TiposDocumentoENUM.CUIT, "20111111112", "PROVEEDOR UNO", "", "", "", "", "", "", Short.MinValue, "", "JUAN", mTiposGeneral.TiposControlFacturacionRemitoENUM.Controlado, ds))
+      Assert.Equal(10D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("Y1", 1, ""))
+   End Sub
+
 End Class
 
 ''' <summary>

@@ -285,8 +285,28 @@ Public Class oCOMPRAS_RECEPCION_ORDENES_COMPRA
 
         End Using
 
+        Dim anulado_op As Boolean
 
-        If Not anulado Then
+        Using cmd As New SqlClient.SqlCommand("SELECT ANULADO FROM COMPRAS_ORDENES_COMPRA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", _
+                                              trs.Connection, trs)
+
+            cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+            cmd.Parameters.AddWithValue("@REGISTRO", registro_orden_compra)
+
+            If cmd.ExecuteScalar Then
+
+                anulado_op = True
+
+            Else
+
+                anulado_op = False
+
+            End If
+
+        End Using
+
+
+        If Not (anulado Or anulado_op) Then
 
             ' Revert, update, re-apply: the revert must read the old CANTIDAD before the UPDATE
             ' below replaces it. Example: old 5, new 8, CANTIDAD_REMITIDO 10 becomes 5 after the
@@ -319,7 +339,7 @@ Public Class oCOMPRAS_RECEPCION_ORDENES_COMPRA
 
         ' Uses the same anulado value as the revert, so either both steps run or neither does and
         ' CANTIDAD_REMITIDO is never half adjusted.
-        If Not anulado Then
+        If Not (anulado Or anulado_op) Then
 
             APLICAR_IMPUTACION_COMPRAS_ORDENES_COMPRA(trs, registro_orden_compra, renglon_orden_compra, cantidad)
 
@@ -768,7 +788,7 @@ Public Class oCOMPRAS_RECEPCION_ORDENES_COMPRA
 
                 If cn.State <> ConnectionState.Open Then cn.Open()
 
-                Using cmd As New SqlClient.SqlCommand("SELECT ANULADO FROM ORDENES_COMPRA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", cn)
+                Using cmd As New SqlClient.SqlCommand("SELECT ANULADO FROM COMPRAS_ORDENES_COMPRA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", cn)
 
                     cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                     cmd.Parameters.AddWithValue("@REGISTRO", dr.Item("REGISTRO_ORDEN_COMPRA"))

@@ -46,15 +46,12 @@ Public Class oDM_REPARTOS
                                  ByVal descripcion As String, ByVal ver As String) As Integer
 
       Dim regitro As Integer
-      ' The next number is read on its own connection, outside trs.
-      Using CN As New SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-         CN.Open()
-         ' ISNULL turns an empty company into 0, so its first run is 1. If the highest is 41, the
-         ' new run gets 42.
-         Using CMD As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM DM_REPARTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", CN)
-            CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-            regitro = CInt(CMD.ExecuteScalar()) + 1
-         End Using
+      ' The next number is read inside trs, and the company's range stays locked until trs ends.
+      ' ISNULL turns an empty company into 0, so its first run is 1. If the highest is 41, the
+      ' new run gets 42.
+      Using CMD As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM DM_REPARTOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+         CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+         regitro = CInt(CMD.ExecuteScalar()) + 1
       End Using
 
       Dim sSQL As String
@@ -105,8 +102,8 @@ Public Class oDM_REPARTOS
    End Function
 
    ''' <summary>
-   ''' Rewrites every editable column of one run, matched by company and REGISTRO, and stamps F_ALTA
-   ''' and F_MODI with the current time.
+   ''' Rewrites every editable column of one run, matched by company and REGISTRO, and stamps
+   ''' F_MODI with the current time.
    ''' </summary>
    Public Shared Function UPDATE(ByVal trs As SqlClient.SqlTransaction, ByVal registro As Integer, ByVal fecha As Date, ByVal numero1 As Integer, ByVal numero2 As Integer,
                                  ByVal descripcion As String, ByVal ver As String) As Integer
@@ -118,7 +115,6 @@ Public Class oDM_REPARTOS
       NUMERO1 = @NUMERO1,
       NUMERO2 = @NUMERO2,
       DESCRIPCION = @DESCRIPCION,
-      F_ALTA = @F_ALTA,
       F_MODI = @F_MODI,
       USUARIO = @USUARIO,
       VER = @VER
@@ -134,7 +130,6 @@ Public Class oDM_REPARTOS
          CMD.Parameters.AddWithValue("@NUMERO1", numero1)
          CMD.Parameters.AddWithValue("@NUMERO2", numero2)
          CMD.Parameters.AddWithValue("@DESCRIPCION", descripcion)
-         CMD.Parameters.AddWithValue("@F_ALTA", Date.Now)
          CMD.Parameters.AddWithValue("@F_MODI", Date.Now)
          CMD.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
          CMD.Parameters.AddWithValue("@VER", ver)

@@ -53,12 +53,10 @@ Public Class oDM_TABLA_RUTAS
     End Sub
 
     Public Shared Sub UPDATE(ByVal trs As SqlTransaction, ByVal numero As Short, ByVal descripcion As String)
-        Using cn As New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
             Using comando As New SqlCommand("UPDATE DM_TABLA_RUTAS " & _
                                       "SET DESCRIPCION = @DESCRIPCION, F_MODI = @F_MODI, USUARIO = @USUARIO " & _
                                       "WHERE REGISTRO_CUIT = @REGISTRO_CUIT " & _
-                                      "AND NUMERO = @NUMERO", cn)
+                                      "AND NUMERO = @NUMERO", trs.Connection, trs)
 
                 comando.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 comando.Parameters.AddWithValue("@NUMERO", numero)
@@ -69,7 +67,6 @@ Public Class oDM_TABLA_RUTAS
                 comando.ExecuteNonQuery()
 
             End Using
-        End Using
     End Sub
 
     ''' <summary>

@@ -35,9 +35,9 @@ Public Class oEXTENDED_PROPERTYS
 
       sqlConexion.Open()
 
-      Using sqlComando As New SqlCommand("SELECT VALUE FROM fn_listextendedproperty (NULL, 'schema', 'dbo', 'table', @TABLA, NULL, NULL)", sqlConexion)
+      Using sqlComando As New SqlCommand("SELECT VALUE FROM fn_listextendedproperty (N'VERSION', 'schema', 'dbo', 'table', @TABLA, NULL, NULL)", sqlConexion)
         sqlComando.Parameters.AddWithValue("@TABLA", tabla)
-        SELECT_VERSION = sqlComando.ExecuteScalar.ToString
+        SELECT_VERSION = Convert.ToString(sqlComando.ExecuteScalar)
       End Using
 
     End Using

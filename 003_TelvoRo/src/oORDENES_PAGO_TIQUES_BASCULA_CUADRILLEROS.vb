@@ -58,7 +58,7 @@ Public Class oORDENES_PAGO_TIQUES_BASCULA_CUADRILLEROS
         Using cmd As New SqlClient.SqlCommand("SELECT * FROM ORDENES_PAGO_TIQUES_BASCULA_CUADRILLEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", CStr(mDB.REGISTRO_CUIT))
             cmd.Parameters.AddWithValue("@REGISTRO", CStr(registro))
-            Dim aDr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using aDr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While aDr.Read
                 Dim c As String
                 ' Str always writes a period as the decimal separator, whatever the culture. For
@@ -77,7 +77,7 @@ Public Class oORDENES_PAGO_TIQUES_BASCULA_CUADRILLEROS
                     cmd2.ExecuteNonQuery()
                 End Using
             End While
-            aDr.Close()
+            End Using
         End Using
     End Sub
 
@@ -91,7 +91,7 @@ Public Class oORDENES_PAGO_TIQUES_BASCULA_CUADRILLEROS
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", CStr(mDB.REGISTRO_CUIT))
             cmd.Parameters.AddWithValue("@REGISTRO", CStr(registro))
 
-            Dim aDr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using aDr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While aDr.Read
                 Using cmd2 As New SqlClient.SqlCommand("UPDATE TIQUES_BASCULA SET IMPORTE_PAGADO_CUADRILLERO = IMPORTE_PAGADO_CUADRILLERO - " & Str(aDr.Item("IMPORTE")) & " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
                     cmd2.Parameters.AddWithValue("@REGISTRO_CUIT", CStr(mDB.REGISTRO_CUIT))
@@ -100,7 +100,7 @@ Public Class oORDENES_PAGO_TIQUES_BASCULA_CUADRILLEROS
                 End Using
             End While
 
-            aDr.Close()
+            End Using
         End Using
     End Sub
 

@@ -78,7 +78,7 @@ Public Class oORDENES_PRODUCCION
         ' The next number is read on the caller's transaction, so rows that transaction already
         ' inserted are counted. If the highest REGISTRO for this REGISTRO_CUIT is 41, the new
         ' order gets 42. With no rows MAX returns NULL and numbering starts at 1.
-        Using cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM ORDENES_PRODUCCION WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+        Using cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM ORDENES_PRODUCCION WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             Dim reader As SqlDataReader = cmd.ExecuteReader
             If reader.Read = True Then

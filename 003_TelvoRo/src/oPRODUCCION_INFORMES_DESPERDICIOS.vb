@@ -286,8 +286,8 @@ Public Class oPRODUCCION_INFORMES_DESPERDICIOS
                 If dr.Item(0) IsNot DBNull.Value Then
                     numero1 = dr.Item(0)
                 Else
-                    ' NULL comes back as Integer.MinValue.
-                    numero1 = Integer.MinValue
+                    ' NULL comes back as Short.MinValue, the value INSERT and UPDATE store as NULL.
+                    numero1 = Short.MinValue
                 End If
                 dr.Close()
             End Using
@@ -296,7 +296,7 @@ Public Class oPRODUCCION_INFORMES_DESPERDICIOS
     End Function
 
     ''' <summary>
-    ''' Same rules as SELECT_NUMERO1: the report must exist and NULL returns Integer.MinValue.
+    ''' Like SELECT_NUMERO1, the report must exist; NULL returns Integer.MinValue.
     ''' </summary>
     Public Shared Function SELECT_NUMERO2(registro As Integer) As Integer
         Dim numero2 As Integer

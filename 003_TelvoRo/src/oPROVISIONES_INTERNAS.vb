@@ -459,7 +459,7 @@ Public Class oPROVISIONES_INTERNAS
       Dim punto As Long
       Using cnn As SqlConnection = New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
          cnn.Open()
-         Using cmd As SqlCommand = New SqlCommand("SELECT MAX(NUMERO2) FROM PROVISIONES_INTERNAS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO1 = " & punto_venta & " AND TIPO_COMPROBANTE = " & tipo_comprobante, cnn)
+         Using cmd As SqlCommand = New SqlCommand("SELECT MAX(NUMERO2) FROM PROVISIONES_INTERNAS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO1 = " & punto_venta, cnn)
             Dim dr As SqlDataReader = cmd.ExecuteReader
             If dr.Read() Then
                If Not IsDBNull(dr.Item(0)) Then
@@ -740,7 +740,11 @@ Public Class oPROVISIONES_INTERNAS
          End If
          nombre = dr.Item("NOMBRE").ToString()
          observaciones = dr.Item("OBSERVACIONES").ToString()
-         numero_almacen = dr.Item("NUMERO_ALMACEN")
+         If dr.Item("NUMERO_ALMACEN") IsNot DBNull.Value Then
+            numero_almacen = dr.Item("NUMERO_ALMACEN")
+         Else
+            numero_almacen = Short.MinValue
+         End If
          ' The creation time, not FECHA, decides which warehouse stock records apply.
          f_alta = Convert.ToDateTime(dr.Item("F_ALTA"))
 
@@ -1089,7 +1093,7 @@ Public Class oPROVISIONES_INTERNAS
                                                                                             dr.CANTIDAD, costo * dr.CANTIDAD)
                   oPROVISIONES_INTERNAS_ITEMS.UPDATE_REGISTRO_ASIENTOS_COSTOS_CONCEPTOS(trs, registro, dr.RENGLON, dr.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS)
                Else
-                  oASIENTOS_COSTOS_CONCEPTOS.UPDATE(trs, P_NUMERO_LOCAL, dr.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS, mTiposGeneral.TiposMovimientosAsientosCostosConceptosENUM.RemitoDeConsumo,
+                  oASIENTOS_COSTOS_CONCEPTOS.UPDATE(trs, P_NUMERO_LOCAL, dr.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS, mTiposGeneral.TiposMovimientosAsientosCostosConceptosENUM.ProvisionInterna,
                                                                                             fecha, "X", numero1, numero2, "PI", Integer.MinValue, "ALMACEN", registro_cuenta_costo,
                                                                                             mTiposGeneral.TiposConceptoCostoENUM.ItemVenta, dr.CODIGO, dr.DESCRIPCION, dr.UNIDAD_MEDIDA, dr.CANTIDAD,
                                                                                             costo * dr.CANTIDAD)
@@ -1296,7 +1300,12 @@ Public Class oPROVISIONES_INTERNAS
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
 
-            numero_unidad_negocio = cmd.ExecuteScalar
+            Dim valor As Object = cmd.ExecuteScalar
+            If IsDBNull(valor) Then
+               numero_unidad_negocio = 0
+            Else
+               numero_unidad_negocio = valor
+            End If
 
          End Using
       End Using
@@ -1330,7 +1339,12 @@ Public Class oPROVISIONES_INTERNAS
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
 
-            numero_establecimiento = cmd.ExecuteScalar
+            Dim valor As Object = cmd.ExecuteScalar
+            If IsDBNull(valor) Then
+               numero_establecimiento = Short.MinValue
+            Else
+               numero_establecimiento = valor
+            End If
 
          End Using
       End Using

@@ -88,4 +88,19 @@ Public Class ProduccionStockTests
                               End Sub)
    End Sub
 
+   <Fact>
+   Public Sub Una_provision_interna_sin_almacen_de_origen_se_graba()
+      Almacenes("ELVEDOR_TEST_PROVISIONES_INTERNAS_SIN_ALMACEN")
+      Dim ds As New DataSetPROVISIONES_INTERNAS
+      Dim item = ds.ITEMS.NewITEMSRow
+      item.RENGLON = 1 : item.CODIGO = "MP1" : item.DESCRIPCION = "YERBA VERDE" : item.UNIDAD_MEDIDA = "KG" : item.NUMERO_LOTE = "" : item.NUMERO_PROVEEDOR = 0
+      item.CANTIDAD = 4D : item.PRECIO_NETO_COMPRA = 85D : item.FECHA_PRECIO_COMPRA = #3/1/2023# : item.BULTO = False
+      ds.ITEMS.AddITEMSRow(item)
+
+      BaseDatos.EnTransaccion(Sub(trs) oPROVISIONES_INTERNAS.INSERT(trs, mTiposGeneral.TiposFormaEmisionProvisionInternaENUM.Manual, Date.Today, 1, 10,
+                                                                    mTiposGeneral.TiposDestinoProvisionInternaENUM.Almacen, 2, "DEPOSITO", "", Short.MinValue, 0, Short.MinValue, False, ds))
+      Assert.Equal(1, oPROVISIONES_INTERNAS.SELECT_REGISTRO(1, 10))
+      Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+   End Sub
+
 End Class

@@ -70,12 +70,16 @@ Public Class oPROVISIONES_RODADOS
                                 ByVal observaciones As String,
                                 ByVal dsPROVISIONES_RODADOS As DataSetPROVISIONES_RODADOS) As Integer
     ' The new REGISTRO is one above the current maximum for this REGISTRO_CUIT. With 41 as the
-    ' highest, this document gets 42; with no rows yet, it gets 1. The maximum is read on a
-    ' separate connection, not through trs.
+    ' highest, this document gets 42; with no rows yet, it gets 1. The maximum is read through
+    ' trs with an update lock that is held until the transaction ends.
     Dim cmd_sql As String
     '---------------------------------------------------------------------------
     'Obtengo
-    Dim registro As Integer = SELECT_MAX_REGISTRO() + 1
+    Dim registro As Integer
+    Using cmd_max As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM PROVISIONES_RODADOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+      cmd_max.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+      registro = CInt(cmd_max.ExecuteScalar) + 1
+    End Using
     '---------------------------------------------------------------------------
     cmd_sql = "INSERT INTO PROVISIONES_RODADOS (REGISTRO_CUIT, REGISTRO, TIPO_FORMA_EMISION, FECHA, NUMERO1, NUMERO2, TIPO_PROVEEDOR, NUMERO_RODADO, DOMINIO_RODADO, DESCRIPCION_RODADO, KM_ACTUAL, NUMERO_ALMACEN, NUMERO_UNIDAD_NEGOCIO, NUMERO_ESTABLECIMIENTO,  OBSERVACIONES, ANULADO, BORRADO, F_ALTA, USUARIO) VALUES (@REGISTRO_CUIT, @REGISTRO, @TIPO_FORMA_EMISION, @FECHA, @NUMERO1, @NUMERO2, @TIPO_PROVEEDOR, @NUMERO_RODADO, @DOMINIO_RODADO, @DESCRIPCION_RODADO, @KM_ACTUAL, @NUMERO_ALMACEN, @NUMERO_UNIDAD_NEGOCIO, @NUMERO_ESTABLECIMIENTO, @OBSERVACIONES, @ANULADO, @BORRADO, @F_ALTA, @USUARIO)"
     Using cmd As New SqlCommand(cmd_sql, trs.Connection, trs)
@@ -186,7 +190,11 @@ Public Class oPROVISIONES_RODADOS
       End If
       cmd.Parameters.AddWithValue("@DOMINIO_RODADO", dominio_rodado)
       cmd.Parameters.AddWithValue("@DESCRIPCION_RODADO", descripcion_rodado)
-      cmd.Parameters.AddWithValue("@KM_ACTUAL", km_actual)
+      If km_actual <> Decimal.MinValue Then
+        cmd.Parameters.AddWithValue("@KM_ACTUAL", km_actual)
+      Else
+        cmd.Parameters.AddWithValue("@KM_ACTUAL", DBNull.Value)
+      End If
       cmd.Parameters.AddWithValue("@NUMERO_ALMACEN", numero_almacen)
       If numero_unidad_negocio <> 0 Then
         cmd.Parameters.AddWithValue("@NUMERO_UNIDAD_NEGOCIO", numero_unidad_negocio)
@@ -365,7 +373,7 @@ Public Class oPROVISIONES_RODADOS
   End Function
 
   ''' <summary>
-  ''' Returns 0 when this CUIT has no rows, which lets INSERT start numbering at 1.
+  ''' Returns 0 when this CUIT has no rows.
   ''' </summary>
   Public Shared Function SELECT_MAX_REGISTRO() As Integer
     Dim MAX As Integer
@@ -394,10 +402,9 @@ Public Class oPROVISIONES_RODADOS
 
     Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
       cn.Open()
-      Using cmd As New SqlCommand("SELECT ISNULL(MAX(NUMERO2), 0) FROM PROVISIONES_RODADOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO1 = @NUMERO1 AND TIPO_COMPROBANTE = @TIPO_COMPROBANTE", cn)
+      Using cmd As New SqlCommand("SELECT ISNULL(MAX(NUMERO2), 0) FROM PROVISIONES_RODADOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO1 = @NUMERO1", cn)
         cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
         cmd.Parameters.AddWithValue("@NUMERO1", punto_venta)
-        cmd.Parameters.AddWithValue("@TIPO_COMPROBANTE", tipo_comprobante)
         Maxima_Numeracion = CInt(cmd.ExecuteScalar)
       End Using
     End Using
@@ -644,7 +651,7 @@ Public Class oPROVISIONES_RODADOS
       End Using
 
 
-      Using CMD_SELECT_ITEMS As New SqlDataAdapter("SELECT * FROM ITEMS WHERE REGISTRO_CUIT = @REGISTRO_CUIT And REGISTRO = @REGISTRO", trs.Connection)
+      Using CMD_SELECT_ITEMS As New SqlDataAdapter("SELECT * FROM PROVISIONES_RODADOS_ITEMS WHERE REGISTRO_CUIT = @REGISTRO_CUIT And REGISTRO = @REGISTRO", trs.Connection)
         CMD_SELECT_ITEMS.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
         CMD_SELECT_ITEMS.SelectCommand.Parameters.AddWithValue("@REGISTRO", registro)
         CMD_SELECT_ITEMS.SelectCommand.Transaction = trs
@@ -994,7 +1001,7 @@ Public Class oPROVISIONES_RODADOS
                                                                                            precio_costo * RowITEM.CANTIDAD)
             oPROVISIONES_RODADOS_ITEMS.UPDATE_REGISTRO_ASIENTOS_COSTOS_CONCEPTOS(trs, registro, RowITEM.RENGLON, RowITEM.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS)
           Else
-            oASIENTOS_COSTOS_CONCEPTOS.UPDATE(trs, mDB.P_NUMERO_LOCAL, RowITEM.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS, mTiposGeneral.TiposMovimientosAsientosCostosConceptosENUM.RemitoDeConsumo,
+            oASIENTOS_COSTOS_CONCEPTOS.UPDATE(trs, mDB.P_NUMERO_LOCAL, RowITEM.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS, mTiposGeneral.TiposMovimientosAsientosCostosConceptosENUM.ProvisionRodados,
                                               Fecha,
                                               "X",
                                               Numero1,
@@ -1221,7 +1228,9 @@ Public Class oPROVISIONES_RODADOS
                                       REGISTRO = @REGISTRO", cn)
         cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
         cmd.Parameters.AddWithValue("@REGISTRO", registro)
-        Return cmd.ExecuteScalar
+        Dim valor As Object = cmd.ExecuteScalar
+        If valor Is DBNull.Value Then Return 0
+        Return valor
       End Using
     End Using
   End Function
@@ -1258,7 +1267,9 @@ Public Class oPROVISIONES_RODADOS
                                       REGISTRO = @REGISTRO", cn)
         cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
         cmd.Parameters.AddWithValue("@REGISTRO", registro)
-        Return cmd.ExecuteScalar
+        Dim valor As Object = cmd.ExecuteScalar
+        If valor Is DBNull.Value Then Return Short.MinValue
+        Return valor
       End Using
     End Using
   End Function

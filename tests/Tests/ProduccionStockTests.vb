@@ -103,4 +103,28 @@ Public Class ProduccionStockTests
       Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
    End Sub
 
+   <Fact>
+   Public Sub Una_provision_de_rodados_modificada_sin_kilometraje_lo_deja_vacio()
+      Almacenes("ELVEDOR_TEST_PROVISIONES_RODADOS_SIN_KM")
+      Dim ds As New DataSetPROVISIONES_RODADOS
+      Dim item = ds.ITEMS.NewITEMSRow
+      item.RENGLON = 1 : item.CODIGO = "MP1" : item.DESCRIPCION = "YERBA VERDE" : item.UNIDAD_MEDIDA = "KG" : item.CANTIDAD = 2D
+      item.CANTIDAD_ANTERIOR = Decimal.MinValue : item.KM_ANTERIOR = Decimal.MinValue : item.PRECIO_NETO_COMPRA = 85D : item.FECHA_PRECIO_COMPRA = #3/1/2023# : item.BULTO = False
+      ds.ITEMS.AddITEMSRow(item)
+
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oPROVISIONES_RODADOS.INSERT(trs, mTiposGeneral.TiposFormaEmisionProvisionRodadosENUM.Manual, Date.Today, 1, 3,
+                                                                   mTiposGeneral.TiposProveedorProvisionRodadosENUM.AlmacenInterno, 5, "AB123CD", "CAMION", 120000D, 1, 0, Short.MinValue, "", ds))
+      BaseDatos.EnTransaccion(Sub(trs) oPROVISIONES_RODADOS.UPDATE(trs, registro, mTiposGeneral.TiposFormaEmisionProvisionRodadosENUM.Manual, Date.Today, 1, 3,
+                                                                   mTiposGeneral.TiposProveedorProvisionRodadosENUM.AlmacenInterno, 5, "AB123CD", "CAMION", Decimal.MinValue, 1, 0, Short.MinValue, "", ds))
+      Using cnn As New SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER)
+         cnn.Open()
+         Using cmd As New SqlClient.SqlCommand("SELECT KM_ACTUAL FROM PROVISIONES_RODADOS WHERE REGISTRO_CUIT = 1 AND REGISTRO = @REGISTRO", cnn)
+            cmd.Parameters.AddWithValue("@REGISTRO", registro)
+            Assert.Equal(DBNull.Value, cmd.ExecuteScalar)
+         End Using
+      End Using
+      Assert.Equal(-2D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
+   End Sub
+
 End Class

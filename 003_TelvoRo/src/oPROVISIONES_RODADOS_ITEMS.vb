@@ -44,11 +44,16 @@ Public Class oPROVISIONES_RODADOS_ITEMS
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
 
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
-            dr.Read()
-            numero_rodado = dr.Item("NUMERO_RODADO")
-            km_actual = dr.Item("KM_ACTUAL")
-            dr.Close()
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+                dr.Read()
+                numero_rodado = dr.Item("NUMERO_RODADO")
+                If dr.Item("KM_ACTUAL") IsNot DBNull.Value Then
+                    km_actual = dr.Item("KM_ACTUAL")
+                Else
+                    km_actual = Decimal.MinValue
+                End If
+                dr.Close()
+            End Using
         End Using
 
         Dim sql As String
@@ -130,11 +135,15 @@ Public Class oPROVISIONES_RODADOS_ITEMS
         Using cmd As New SqlClient.SqlCommand("SELECT * FROM PROVISIONES_RODADOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             dr.Read()
             numero_rodado = dr.Item("NUMERO_RODADO")
-            km_actual = dr.Item("KM_ACTUAL")
-            dr.Close()
+            If dr.Item("KM_ACTUAL") IsNot DBNull.Value Then
+                km_actual = dr.Item("KM_ACTUAL")
+            Else
+                km_actual = Decimal.MinValue
+            End If
+            End Using
         End Using
 
         Using SDA As New SqlClient.SqlDataAdapter("SELECT * FROM PROVISIONES_RODADOS_ITEMS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection)

@@ -14,7 +14,7 @@ Public Class oPUNTOS_VENTAS_CIERRES_Z
     Public Shared ReadOnly Property SQL() As String
         Get
             Return "SELECT *, " & _
-                        "CASE WHEN ABS(IMPORTE_TOTAL_IVA_DF + IMPORTE_TOTAL_IVA_NC - IMPORTE_TOTAL_IVA_DF_S + IMPORTE_TOTAL_IVA_NC_S) > 1 THEN 1 ELSE 0 END AS ERROR_IVA, " & _
+                        "CASE WHEN ABS(IMPORTE_TOTAL_IVA_DF + IMPORTE_TOTAL_IVA_NC - IMPORTE_TOTAL_IVA_DF_S - IMPORTE_TOTAL_IVA_NC_S) > 1 THEN 1 ELSE 0 END AS ERROR_IVA, " & _
                         "RIGHT('000' + LTRIM(STR(NUMERO_LOCAL)), 3) + LTRIM(STR(REGISTRO)) AS CLAVE_UNICA, " & _
                         "CASE WHEN NOT PUNTOS_VENTAS_CIERRES_Z.FECHA_RESUMEN_DIARIO IS NULL THEN 1 ELSE 0 END AS CONTABILIZADO, " & _
                         "TIPOS_ALTA_CIERRE_Z.DESCRIPCION AS DESCRIPCION_TIPO_ALTA, " & _
@@ -137,12 +137,12 @@ Public Class oPUNTOS_VENTAS_CIERRES_Z
 
         Dim registro As Int32
 
-        ' REGISTRO is numbered per company and per P_NUMERO_LOCAL, starting at 1 because ISNULL
+        ' REGISTRO is numbered per company and per numero_local, starting at 1 because ISNULL
         ' turns an empty MAX into 0. The number is read inside the caller's transaction so that
         ' the read and the insert commit or roll back together.
         Dim sql As String = "SELECT ISNULL(MAX(REGISTRO), 0) " & _
                             "FROM PUNTOS_VENTAS_CIERRES_Z " & _
-                            "WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL = " & P_NUMERO_LOCAL
+                            "WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL = " & numero_local
         Using cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, trs.Connection, trs)
             ' The value computed here becomes the third part of the primary key and is what this
             ' function returns. Later UPDATE, DELETE and SELECT calls need it together with
@@ -339,15 +339,31 @@ Public Class oPUNTOS_VENTAS_CIERRES_Z
             Else
                 cmd.Parameters.AddWithValue("@CANTIDAD_DF", DBNull.Value)
             End If
-            cmd.Parameters.AddWithValue("@CANTIDAD_DF_BC", cantidad_df_bc)
-            cmd.Parameters.AddWithValue("@CANTIDAD_DF_A", cantidad_df_a)
+            If cantidad_df_bc <> Integer.MinValue Then
+                cmd.Parameters.AddWithValue("@CANTIDAD_DF_BC", cantidad_df_bc)
+            Else
+                cmd.Parameters.AddWithValue("@CANTIDAD_DF_BC", DBNull.Value)
+            End If
+            If cantidad_df_a <> Integer.MinValue Then
+                cmd.Parameters.AddWithValue("@CANTIDAD_DF_A", cantidad_df_a)
+            Else
+                cmd.Parameters.AddWithValue("@CANTIDAD_DF_A", DBNull.Value)
+            End If
             If cantidad_nc <> Integer.MinValue Then
                 cmd.Parameters.AddWithValue("@CANTIDAD_NC", cantidad_nc)
             Else
                 cmd.Parameters.AddWithValue("@CANTIDAD_NC", DBNull.Value)
             End If
-            cmd.Parameters.AddWithValue("@CANTIDAD_NC_BC", cantidad_nc_bc)
-            cmd.Parameters.AddWithValue("@CANTIDAD_NC_A", cantidad_nc_a)
+            If cantidad_nc_bc <> Integer.MinValue Then
+                cmd.Parameters.AddWithValue("@CANTIDAD_NC_BC", cantidad_nc_bc)
+            Else
+                cmd.Parameters.AddWithValue("@CANTIDAD_NC_BC", DBNull.Value)
+            End If
+            If cantidad_nc_a <> Integer.MinValue Then
+                cmd.Parameters.AddWithValue("@CANTIDAD_NC_A", cantidad_nc_a)
+            Else
+                cmd.Parameters.AddWithValue("@CANTIDAD_NC_A", DBNull.Value)
+            End If
             cmd.Parameters.AddWithValue("@IMPORTE_TOTAL_FACTURADO_DF", importe_total_facturado_df)
             cmd.Parameters.AddWithValue("@IMPORTE_TOTAL_IVA_DF", importe_total_iva_df)
             cmd.Parameters.AddWithValue("@IMPORTE_TOTAL_TRIBUTOS_DF", importe_total_tributos_df)

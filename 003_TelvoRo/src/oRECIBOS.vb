@@ -549,6 +549,7 @@ Public Class oRECIBOS
         '-------------------------------------------------------------------------------------------
         Using cmd As New SqlClient.SqlCommand("" & _
             "UPDATE RECIBOS SET " & _
+            "TIPO_FORMA_EMISION = @TIPO_FORMA_EMISION, " & _
             "FECHA = @FECHA, " & _
             "NUMERO1 = @NUMERO1, " & _
             "NUMERO2 = @NUMERO2, " & _

@@ -185,8 +185,9 @@ Public Class oRECIBOS_FACTURAS
         Dim salida As Decimal
         Using cn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cn.Open()
-            Using cmd As New SqlClient.SqlCommand("SELECT IMPORTE FROM RECIBOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND REGISTRO_FACTURA = @REGISTRO_FACTURA", cn)
+            Using cmd As New SqlClient.SqlCommand("SELECT IMPORTE FROM RECIBOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO AND NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND REGISTRO_FACTURA = @REGISTRO_FACTURA", cn)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+                cmd.Parameters.AddWithValue("@REGISTRO", registro)
                 cmd.Parameters.AddWithValue("@NUMERO_LOCAL_FACTURA", numero_local_factura)
                 cmd.Parameters.AddWithValue("@REGISTRO_FACTURA", registro_factura)
                 Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader

@@ -58,7 +58,7 @@ Public Class oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA
         Using cmd As New SqlClient.SqlCommand("SELECT * FROM RECIBOS_IMPUTACIONES_PAGOS_A_CUENTA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 ' CDec throws on a NULL importe, so the loop stops before sending that update.
                 Dim imp As Decimal = CDec(dr.Item("importe"))
@@ -71,6 +71,7 @@ Public Class oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA
                 End Using
             End While
             dr.Close()
+            End Using
         End Using
     End Sub
 
@@ -155,7 +156,7 @@ Public Class oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA
         Using cmd As New SqlClient.SqlCommand("SELECT * FROM RECIBOS_IMPUTACIONES_PAGOS_A_CUENTA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 Dim imp As Decimal = CDec(dr.Item("importe"))
                 ' Runs while the reader is still open on the same connection, so multiple active
@@ -168,6 +169,7 @@ Public Class oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA
                 End Using
             End While
             dr.Close()
+            End Using
 
         End Using
     End Sub

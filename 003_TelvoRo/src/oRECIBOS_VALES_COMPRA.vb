@@ -70,7 +70,7 @@ Public Class oRECIBOS_VALES_COMPRA
       Using cm As New SqlCommand("SELECT * FROM RECIBOS_VALES_COMPRA WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND REGISTRO = " & registro, trs.Connection, trs)
          ' The reader stays open while UPDATEs run on the same connection. That requires multiple
          ' active result sets to be enabled on the connection.
-         Dim dr As SqlDataReader = cm.ExecuteReader
+         Using dr As SqlDataReader = cm.ExecuteReader
 
          Do While dr.Read
             ' Str always writes a period as the decimal separator, so the amount reads as a SQL
@@ -79,7 +79,7 @@ Public Class oRECIBOS_VALES_COMPRA
                cmVales_Compra.ExecuteNonQuery()
             End Using
          Loop
-         dr.Close()
+         End Using
       End Using
    End Sub
 
@@ -89,14 +89,14 @@ Public Class oRECIBOS_VALES_COMPRA
    ''' </summary>
    Public Shared Sub REVERTIR_IMPUTACIONES(ByVal trs As SqlTransaction, ByVal registro As Integer)
       Using cm As New SqlCommand("SELECT * FROM RECIBOS_VALES_COMPRA WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND REGISTRO = " & registro, trs.Connection, trs)
-         Dim dr As SqlDataReader = cm.ExecuteReader
+         Using dr As SqlDataReader = cm.ExecuteReader
 
          Do While dr.Read
             Using cmVales_Compra As New SqlCommand("UPDATE VALES_COMPRA SET IMPORTE_PAGADO = IMPORTE_PAGADO - " & Str(dr("IMPORTE")) & " WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND REGISTRO = " & dr("REGISTRO_VALES_COMPRA").ToString, trs.Connection, trs)
                cmVales_Compra.ExecuteNonQuery()
             End Using
          Loop
-         dr.Close()
+         End Using
       End Using
    End Sub
 

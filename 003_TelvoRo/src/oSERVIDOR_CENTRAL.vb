@@ -11,15 +11,15 @@ Public Class oSERVIDOR_CENTRAL
     ''' </summary>
     Public Shared Function TratarDeAbrirConexion() As Boolean
 
-        Using trsSC As New SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
-            Try
+        Try
+            Using trsSC As New SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
                 trsSC.Open()
 
                 TratarDeAbrirConexion = True
 
-            Catch ex As Exception
-                TratarDeAbrirConexion = False
-            End Try
-        End Using
+            End Using
+        Catch ex As Exception
+            TratarDeAbrirConexion = False
+        End Try
     End Function
 End Class

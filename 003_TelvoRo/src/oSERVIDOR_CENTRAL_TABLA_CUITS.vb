@@ -1046,7 +1046,7 @@ Public Class oSERVIDOR_CENTRAL_TABLA_CUITS
                         ' PersistKeySet keeps the imported private key in the key store instead of
                         ' deleting it when the certificate object is released. The password comes
                         ' from the SELECT_FE_PASSWORD_CERTIFICADO_X509 lookup shown in the call.
-                        oX509Certificado_Output.Import(lstByt_Certificado, oTABLA_CUITS.SELECT_FE_PASSWORD_CERTIFICADO_X509(mDB.REGISTRO_CUIT), X509KeyStorageFlags.PersistKeySet)
+                        oX509Certificado_Output.Import(lstByt_Certificado, SELECT_FE_PASSWORD_CERTIFICADO_X509(registro), X509KeyStorageFlags.PersistKeySet)
                     Else
                         Return Nothing
                     End If

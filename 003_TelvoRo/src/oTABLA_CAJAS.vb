@@ -153,16 +153,13 @@ Public Class oTABLA_CAJAS
                                ByVal numero As Int16, _
                                ByVal descripcion As String, _
                                ByVal numero_local As Byte)
-        Using cn2 As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn2.Open()
-
             Using cmd2 As New SqlClient.SqlCommand("UPDATE TABLA_CAJAS SET " & _
                                                   "DESCRIPCION = @DESCRIPCION, " & _
                                                   "NUMERO_LOCAL = @NUMERO_LOCAL, " & _
                                                   "F_MODI = @F_MODI, " & _
                                                   "USUARIO = @USUARIO " & _
                                                   "WHERE REGISTRO_CUIT = @REGISTRO_CUIT" & _
-                                                  " AND NUMERO = @NUMERO", cn2)
+                                                  " AND NUMERO = @NUMERO", trs.Connection, trs)
 
                 cmd2.Parameters.AddWithValue("@DESCRIPCION", descripcion)
                 cmd2.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
@@ -172,7 +169,6 @@ Public Class oTABLA_CAJAS
                 cmd2.Parameters.AddWithValue("@NUMERO", numero)
                 cmd2.ExecuteNonQuery()
             End Using
-        End Using
     End Sub
 
 
@@ -239,7 +235,7 @@ Public Class oTABLA_CAJAS
                                 "AND NUMERO = @NUMERO", cn)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmd.Parameters.AddWithValue("@NUMERO", numero)
-                numero_cierre = CShort(cmd.ExecuteScalar)
+                numero_cierre = CInt(cmd.ExecuteScalar)
             End Using
         End Using
         Return numero_cierre

@@ -128,6 +128,18 @@ Public Class TesoreriaTests
       Assert.Equal(3, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS")))
    End Sub
 
+   <Fact>
+   Public Sub El_numero_de_cierre_de_una_caja_sigue_despues_de_32767()
+      Tesoreria.Empresa("ELVEDOR_TEST_CAJA_CIERRE_ALTO")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oTABLA_CAJAS.CREATE(trs)
+                                 oTABLA_CAJAS.INSERT(trs, 2, "CAJA 2", 0)
+                                 Call New SqlCommand("UPDATE TABLA_CAJAS SET NUMERO_CIERRE = 32767", trs.Connection, trs).ExecuteNonQuery()
+                                 oTABLA_CAJAS.UPDATE_CONTADOR_MAS_UNO(trs, 2)
+                              End Sub)
+      Assert.Equal(32768, oTABLA_CAJAS.SELECT_NUMERO_CIERRE(2))
+   End Sub
+
 End Class
 
 ''' <summary>

@@ -1040,8 +1040,7 @@ Public Class oTABLA_CLIENTES
 
     ''' <summary>
     ''' Unpaid remainder of purchase vouchers, IMPORTE - IMPORTE_PAGADO, with unit 0 meaning every
-    ''' unit. Unlike the invoice and receipt queries, this one filters on neither TIPO_MONEDA nor
-    ''' ANULADO.
+    ''' unit. Unlike the invoice and receipt queries, this one does not filter on TIPO_MONEDA.
     ''' </summary>
     Public Shared Function SELECT_SALDO_DEUDA_VALES(ByVal numero_cliente As Integer, ByVal numero_unidad_negocio As Byte, ByVal fecha_desde As Date, ByVal fecha_hasta As Date) As Decimal
 
@@ -1053,7 +1052,7 @@ Public Class oTABLA_CLIENTES
         Dim WHERE_NUMERO_UNIDAD_NEGOCIO As String = "1 = 1"
         If numero_unidad_negocio <> Nothing Then WHERE_NUMERO_UNIDAD_NEGOCIO = "NUMERO_UNIDAD_NEGOCIO = " & numero_unidad_negocio
 
-        Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE - IMPORTE_PAGADO), 0) FROM VALES_COMPRA WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero_cliente & " AND REGISTRO_PRIMITIVO IS NULL AND " & WHERE_FECHA & " AND " & WHERE_NUMERO_UNIDAD_NEGOCIO
+        Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE - IMPORTE_PAGADO), 0) FROM VALES_COMPRA WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero_cliente & " AND ANULADO = 0 AND REGISTRO_PRIMITIVO IS NULL AND " & WHERE_FECHA & " AND " & WHERE_NUMERO_UNIDAD_NEGOCIO
 
         Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cn.Open()

@@ -9,11 +9,11 @@ Public Class oTABLA_CONCEPTOS_GASTOS
     ''' This is the listing and search query. The LEFT JOINs keep concepts whose rate type or cost
     ''' account is NULL or has no match; the joined columns then come back NULL. The cost account is
     ''' matched on REGISTRO_CUIT and its REGISTRO, not its CODIGO. TEXTO_BUSCAR joins code and
-    ''' description: STR right-aligns to ten characters and LTRIM strips the padding, so code 15
+    ''' description: LTRIM strips any leading spaces from the text code, so code 15
     ''' with description Fletes gives "15 Fletes". A NULL DESCRIPCION makes TEXTO_BUSCAR NULL.
     ''' </summary>
     Public Const SQL As String = "SELECT TABLA_CONCEPTOS_GASTOS.*, " + _
-                                    "LTRIM(STR(TABLA_CONCEPTOS_GASTOS.CODIGO)) + ' ' + TABLA_CONCEPTOS_GASTOS.DESCRIPCION AS TEXTO_BUSCAR, " + _
+                                    "LTRIM(TABLA_CONCEPTOS_GASTOS.CODIGO) + ' ' + TABLA_CONCEPTOS_GASTOS.DESCRIPCION AS TEXTO_BUSCAR, " + _
                                     "TABLA_CUENTAS_COSTOS.CODIGO AS CODIGO_CUENTAS_COSTOS, " + _
                                     "TABLA_CUENTAS_COSTOS.DESCRIPCION AS DESCRIPCION_CUENTA_COSTO, " + _
                                     "TIPOS_PORCENTAJE_IVA.DESCRIPCION AS DESCRIPCION_TIPO_PORCENTAJE_IVA " + _

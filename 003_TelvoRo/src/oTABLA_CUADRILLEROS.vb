@@ -160,10 +160,10 @@ Public Class oTABLA_CUADRILLEROS
         Using cnn As New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cnn.Open()
             Using cmd As New SqlCommand("SELECT NUMERO_DOCUMENTO FROM TABLA_CUADRILLEROS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO = " & numero, cnn)
-                ' When no row matches, ExecuteScalar returns Nothing and ToString throws. A NULL
-                ' document gives "". SELECT_CUIT reads the same column but returns "" for a
+                ' When no row matches, ExecuteScalar returns Nothing and "" is returned. A NULL
+                ' document gives "". SELECT_CUIT reads the same column and also returns "" for a
                 ' missing worker.
-                Return cmd.ExecuteScalar.ToString
+                Return If(cmd.ExecuteScalar, "").ToString
             End Using
         End Using
     End Function

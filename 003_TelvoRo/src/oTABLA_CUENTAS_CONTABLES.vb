@@ -4,13 +4,13 @@ Public Class oTABLA_CUENTAS_CONTABLES
 
     ''' <summary>
     ''' There is no WHERE clause, so this returns accounts of every company unless the caller adds a
-    ''' REGISTRO_CUIT filter. STR right-aligns the number in ten characters and LTRIM strips the
-    ''' padding. For example, code 1101 with description Caja gives "1101 Caja". A NULL description
+    ''' REGISTRO_CUIT filter. LTRIM and RTRIM strip surrounding spaces from the code text. For
+    ''' example, code 1101 with description Caja gives "1101 Caja". A NULL description
     ''' makes TEXTO_BUSCAR NULL.
     ''' </summary>
     Public Shared SQL As String = vbCrLf & _
                                  "                                 SELECT TABLA_CUENTAS_CONTABLES.*, " & vbCrLf & _
-                                 "                                 LTRIM(STR(TABLA_CUENTAS_CONTABLES.CODIGO)) + ' ' + TABLA_CUENTAS_CONTABLES.DESCRIPCION AS TEXTO_BUSCAR" & vbCrLf & _
+                                 "                                 LTRIM(RTRIM(TABLA_CUENTAS_CONTABLES.CODIGO)) + ' ' + TABLA_CUENTAS_CONTABLES.DESCRIPCION AS TEXTO_BUSCAR" & vbCrLf & _
                                  "                                 FROM TABLA_CUENTAS_CONTABLES"
 
     Public Shared Sub CREATE(ByVal trs As SqlTransaction)
@@ -49,14 +49,11 @@ Public Class oTABLA_CUENTAS_CONTABLES
     End Sub
 
     Public Shared Sub UPDATE(ByVal trs As SqlTransaction, ByVal codigo As String, ByVal descripcion As String)
-        Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
-
             Using cmd As New SqlCommand("UPDATE TABLA_CUENTAS_CONTABLES SET " & _
                                         "DESCRIPCION = @DESCRIPCION, " & _
                                         "F_MODI = @F_MODI, " & _
                                         "USUARIO = @USUARIO " & _
-                                        "WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO", cn)
+                                        "WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO", trs.Connection, trs)
                 ' USUARIO is overwritten with whoever edits, so the creating user is no longer
                 ' kept. F_ALTA is left untouched.
                 cmd.Parameters.AddWithValue("@DESCRIPCION", descripcion)
@@ -66,7 +63,6 @@ Public Class oTABLA_CUENTAS_CONTABLES
                 cmd.Parameters.AddWithValue("@CODIGO", codigo)
                 cmd.ExecuteNonQuery()
             End Using
-        End Using
     End Sub
 
     Public Shared Sub DELETE(ByVal codigo As String)

@@ -82,10 +82,6 @@ Public Class oTABLA_CUENTAS_TESORERIA
     ''' </summary>
     Public Shared Sub UPDATE(ByVal trs As SqlClient.SqlTransaction, ByVal codigo As Integer, ByVal descripcion As String, ByVal tipo As mTiposGeneral.TiposCuentaTesoreriaENUM, ByVal codigo_imputacion As String, ByVal arquea_pago As Boolean, ByVal tipo_moneda As mTiposGeneral.TiposMonedaENUM)
 
-        Using cnn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER)
-
-            cnn.Open()
-
             Using cmd As New SqlClient.SqlCommand("UPDATE TABLA_CUENTAS_TESORERIA SET " & _
                                                   "DESCRIPCION = @DESCRIPCION, " & _
                                                   "TIPO = @TIPO, " & _
@@ -95,7 +91,7 @@ Public Class oTABLA_CUENTAS_TESORERIA
                                                   "F_MODI = @F_MODI, " & _
                                                   "USUARIO = @USUARIO " & _
                                                   "WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND " & _
-                                                  "CODIGO = " & codigo, cnn)
+                                                  "CODIGO = " & codigo, trs.Connection, trs)
 
                 cmd.Parameters.AddWithValue("@DESCRIPCION", descripcion)
                 cmd.Parameters.AddWithValue("@TIPO", tipo)
@@ -107,8 +103,6 @@ Public Class oTABLA_CUENTAS_TESORERIA
 
                 cmd.ExecuteNonQuery()
             End Using
-
-        End Using
 
     End Sub
 

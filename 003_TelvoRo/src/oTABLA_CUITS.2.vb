@@ -44,10 +44,10 @@ Partial Public Class oTABLA_CUITS
 
             Using cm As New SqlCommand("UPDATE TABLA_CUITS SET FE_MAIL_SMTP_MAIL = @FE_MAIL_SMTP_MAIL, FE_MAIL_SMTP_USER_NAME = @FE_MAIL_SMTP_USER_NAME, FE_MAIL_SMTP_PASSWORD = @FE_MAIL_SMTP_PASSWORD, FE_MAIL_SMTP_HOST = @FE_MAIL_SMTP_HOST, FE_MAIL_SMTP_PORT = @FE_MAIL_SMTP_PORT, FE_MAIL_SMTP_ENABLE_SSL = @FE_MAIL_SMTP_ENABLE_SSL, FE_MAIL_SMTP_MENSAJE_SUBJECT = @FE_MAIL_SMTP_MENSAJE_SUBJECT, FE_MAIL_SMTP_MENSAJE_BODY = @FE_MAIL_SMTP_MENSAJE_BODY WHERE REGISTRO = " & registro, cn)
 
-                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_MAIL", mail)
-                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_USER_NAME", user_name)
-                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_PASSWORD", password)
-                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_HOST", host)
+                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_MAIL", If(CObj(mail), DBNull.Value))
+                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_USER_NAME", If(CObj(user_name), DBNull.Value))
+                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_PASSWORD", If(CObj(password), DBNull.Value))
+                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_HOST", If(CObj(host), DBNull.Value))
 
                 ' Integer.MinValue is the caller's marker for "no port" and is saved as NULL; any
                 ' other value, including 0 or a negative, is saved as given.
@@ -59,8 +59,8 @@ Partial Public Class oTABLA_CUITS
 
 
                 cm.Parameters.AddWithValue("@FE_MAIL_SMTP_ENABLE_SSL", enabled_ssl)
-                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_MENSAJE_SUBJECT", subject)
-                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_MENSAJE_BODY", body)
+                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_MENSAJE_SUBJECT", If(CObj(subject), DBNull.Value))
+                cm.Parameters.AddWithValue("@FE_MAIL_SMTP_MENSAJE_BODY", If(CObj(body), DBNull.Value))
 
 
                 cm.ExecuteNonQuery()

@@ -418,7 +418,9 @@ Partial Public Class oTABLA_CUITS
         Using Cn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             Cn.Open()
             Using cmd As New SqlClient.SqlCommand("SELECT NUMERO_INSCRIPCION_RPC FROM TABLA_CUITS WHERE REGISTRO = " & registro, Cn)
-                Return cmd.ExecuteScalar
+                Dim valor As Object = cmd.ExecuteScalar
+                If IsDBNull(valor) Then Return ""
+                Return valor
             End Using
         End Using
     End Function

@@ -305,7 +305,7 @@ Partial Public Class oTABLA_CUITS
                         ' reader is still open. PersistKeySet keeps the imported private key in
                         ' the key store after the returned object is released, so signing can use
                         ' it later.
-                        returnValue.Import(Certificado, SELECT_FE_PASSWORD_CERTIFICADO_X509(mDB.REGISTRO_CUIT), System.Security.Cryptography.X509Certificates.X509KeyStorageFlags.PersistKeySet)
+                        returnValue.Import(Certificado, SELECT_FE_PASSWORD_CERTIFICADO_X509(registro), System.Security.Cryptography.X509Certificates.X509KeyStorageFlags.PersistKeySet)
                     Else
                         returnValue = Nothing
                     End If

@@ -41,7 +41,7 @@ Partial Public Class oTABLA_CUITS
                                         "WHERE REGISTRO = @REGISTRO", cn)
                 cmd.Parameters.AddWithValue("@REGISTRO", registro)
 
-                If fecha_contable IsNot String.Empty Then
+                If Not String.IsNullOrEmpty(fecha_contable) Then
                     cmd.Parameters.AddWithValue("@FECHA_CONTABLE", fecha_contable)
                 Else
                     cmd.Parameters.AddWithValue("@FECHA_CONTABLE", DBNull.Value)

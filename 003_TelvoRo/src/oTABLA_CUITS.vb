@@ -59,7 +59,7 @@ Partial Public Class oTABLA_CUITS
         ' transaction plus one. For example, with rows 1, 2 and 5 the new profile gets 6. A
         ' REGISTRO given by the caller is used as it is, and a duplicate fails on PK_TABLA_CUITS.
         If REGISTRO Is Nothing Then
-            Using cmd1 As New SqlCommand("SELECT MAX(REGISTRO) FROM TABLA_CUITS", trs.Connection, trs)
+            Using cmd1 As New SqlCommand("SELECT MAX(REGISTRO) FROM TABLA_CUITS WITH (UPDLOCK, HOLDLOCK)", trs.Connection, trs)
                 Dim reader1 As SqlDataReader = cmd1.ExecuteReader()
                 If reader1.Read Then
                     ' MAX without GROUP BY returns one row even on an empty table, with a NULL

@@ -42,19 +42,16 @@ Public Class oTABLA_ESTABLECIMIENTOS
     ''' edits last, so the creator is not kept.
     ''' </summary>
     Public Shared Sub UPDATE(ByVal trs As SqlTransaction, ByVal numero As Short, ByVal descripcion As String)
-        Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
             Using cmd As New SqlCommand("UPDATE TABLA_ESTABLECIMIENTOS " & _
                                         "SET DESCRIPCION = @DESCRIPCION, " & _
                                         "F_MODI = @F_MODI, " & _
                                         "USUARIO = @USUARIO " & _
-                                        "WHERE NUMERO = " & numero, cn)
+                                        "WHERE NUMERO = " & numero, trs.Connection, trs)
                 cmd.Parameters.AddWithValue("@DESCRIPCION", descripcion)
                 cmd.Parameters.AddWithValue("@F_MODI", DateTime.Now)
                 cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
                 cmd.ExecuteNonQuery()
             End Using
-        End Using
     End Sub
     ''' <summary>
     ''' Deletes nothing when numero is absent. Nothing here stops removal of the last branch or of

@@ -277,8 +277,11 @@ Public Class oTABLA_FAMILIAS_ITEMS
             cn.Open()
             Using cmdl As New SqlCommand("SELECT CODIGO_ACTIVIDAD1 FROM TABLA_FAMILIAS_ITEMS WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND CODIGO = " & codigo, cn)
                 Dim dr = cmdl.ExecuteReader()
-                dr.Read()
-                SELECT_CODIGO_ACTIVIDAD1 = dr(0).ToString
+                If dr.Read Then
+                    SELECT_CODIGO_ACTIVIDAD1 = dr(0).ToString
+                Else
+                    SELECT_CODIGO_ACTIVIDAD1 = String.Empty
+                End If
                 dr.Close()
             End Using
         End Using
@@ -291,8 +294,11 @@ Public Class oTABLA_FAMILIAS_ITEMS
             cn.Open()
             Using cmdl As New SqlCommand("SELECT CODIGO_ACTIVIDAD2 FROM TABLA_FAMILIAS_ITEMS WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND CODIGO = '" & codigo & "'", cn)
                 Dim dr = cmdl.ExecuteReader()
-                dr.Read()
-                SELECT_CODIGO_ACTIVIDAD2 = dr(0).ToString
+                If dr.Read Then
+                    SELECT_CODIGO_ACTIVIDAD2 = dr(0).ToString
+                Else
+                    SELECT_CODIGO_ACTIVIDAD2 = String.Empty
+                End If
                 dr.Close()
             End Using
         End Using

@@ -25,7 +25,7 @@ Public Class oTABLA_IMPUESTOS_VENTAS_OTROS
                                   TABLA_IMPUESTOS_VENTAS.REGISTRO_CUIT = TABLA_IMPUESTOS_VENTAS_OTROS.REGISTRO_CUIT AND 
                                   TABLA_IMPUESTOS_VENTAS.CODIGO = TABLA_IMPUESTOS_VENTAS_OTROS.CODIGO 
                                   LEFT JOIN TIPOS_PROVINCIA ON 
-                                  TIPOS_PROVINCIA.CODIGO = TABLA_IMPUESTOS_VENTAS_OTROS.CODIGO"
+                                  TIPOS_PROVINCIA.CODIGO = TABLA_IMPUESTOS_VENTAS.TIPO_JURISDICCION_IIBB"
 
     '--------------------------------------------------------------
     ' Crea la tabla tabla_impuestos_ventas_otros

@@ -725,7 +725,7 @@ Public Class oTABLA_ITEMS_VENTA
         ' CODIGO_BARRAS, this lookup cannot use the barcode index.
         Using cmd As New SqlClient.SqlCommand("SELECT CODIGO FROM (SELECT * FROM TABLA_ITEMS_VENTA WHERE ISNUMERIC(CODIGO_BARRAS) = 1 AND LEN(CODIGO_BARRAS) <= 6) AS T WHERE " & _
                                               "REGISTRO_CUIT = @REGISTRO_CUIT AND " & _
-                                              "LTRIM(STR(CONVERT(BIGINT, CODIGO_BARRAS))) = @CODIGO_BARRAS", cnn)
+                                              "LTRIM(STR(TRY_CONVERT(BIGINT, CODIGO_BARRAS))) = @CODIGO_BARRAS", cnn)
           cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
           cmd.Parameters.AddWithValue("@CODIGO_BARRAS", codigo_barras)
 
@@ -2049,6 +2049,7 @@ Public Class oTABLA_ITEMS_VENTA
             ' A NULL PORCENTAJE_COSTO makes CDec throw here and aborts the whole invoice, even
             ' though the percentage used for the cost is read again inside UPDATE_PRECIO_COMPRA.
             Dim porcentaje_costo As Decimal = CDec(drTItem("PORCENTAJE_COSTO"))
+            drTItem.Close()
 
             ' An invoice dated before the item's current cost date does not overwrite the newer
             ' price. The same date passes, so re-running the same invoice writes the same values

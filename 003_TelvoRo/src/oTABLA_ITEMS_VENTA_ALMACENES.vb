@@ -256,7 +256,11 @@ Public Class oTABLA_ITEMS_VENTA_ALMACENES
                 cmd.Parameters.AddWithValue("@NUMERO_ALMACEN", numero_almacen)
                 Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
                 If dr.Read() Then
-                    SELECT_STOCK_MINIMO = CDec(dr(0))
+                    If Not dr(0) Is DBNull.Value Then
+                        SELECT_STOCK_MINIMO = CDec(dr(0))
+                    Else
+                        SELECT_STOCK_MINIMO = -1
+                    End If
                 Else
                     SELECT_STOCK_MINIMO = Nothing
                 End If
@@ -284,7 +288,11 @@ Public Class oTABLA_ITEMS_VENTA_ALMACENES
                 cmd.Parameters.AddWithValue("@NUMERO_ALMACEN", numero_almacen)
                 Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
                 If dr.Read() Then
-                    SELECT_STOCK_MAXIMO = CDec(dr(0))
+                    If Not dr(0) Is DBNull.Value Then
+                        SELECT_STOCK_MAXIMO = CDec(dr(0))
+                    Else
+                        SELECT_STOCK_MAXIMO = -1
+                    End If
                 Else
                     SELECT_STOCK_MAXIMO = Nothing
                 End If

@@ -75,8 +75,8 @@ Public Class oTABLA_ITEMS_VENTA_CUADRILLEROS
             cmd.Parameters.AddWithValue("@COSTO", costo)
             ' FECHA_COSTO and FECHA_VENCE_COSTO are DATE columns, so SQL Server drops the time
             ' part of both values.
-            cmd.Parameters.AddWithValue("@FECHA_COSTO", fecha_precio)
-            cmd.Parameters.AddWithValue("@FECHA_VENCE_COSTO", fecha_vence_costo)
+            cmd.Parameters.AddWithValue("@FECHA_COSTO", If(fecha_precio = Date.MinValue, CObj(DBNull.Value), fecha_precio))
+            cmd.Parameters.AddWithValue("@FECHA_VENCE_COSTO", If(fecha_vence_costo = Date.MinValue, CObj(DBNull.Value), fecha_vence_costo))
             ' The timestamp comes from the client clock, not the server.
             cmd.Parameters.AddWithValue("@F_ALTA", DateTime.Now)
             cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
@@ -114,8 +114,8 @@ Public Class oTABLA_ITEMS_VENTA_CUADRILLEROS
             cmd.Parameters.AddWithValue("@NUMERO_PROVEEDOR", numero_proveedor)
             cmd.Parameters.AddWithValue("@NUMERO_CUADRILLERO", numero_cuadrillero)
             cmd.Parameters.AddWithValue("@COSTO", costo)
-            cmd.Parameters.AddWithValue("@FECHA_COSTO", fecha_costo)
-            cmd.Parameters.AddWithValue("@FECHA_VENCE_COSTO", fecha_vence_costo)
+            cmd.Parameters.AddWithValue("@FECHA_COSTO", If(fecha_costo = Date.MinValue, CObj(DBNull.Value), fecha_costo))
+            cmd.Parameters.AddWithValue("@FECHA_VENCE_COSTO", If(fecha_vence_costo = Date.MinValue, CObj(DBNull.Value), fecha_vence_costo))
             cmd.Parameters.AddWithValue("@F_MODI", DateTime.Now)
             cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
 

@@ -60,9 +60,9 @@ Public Class oTABLA_ITEMS_VENTA_PROVEEDORES
             cmd.Parameters.AddWithValue("@NUMERO_PROVEEDOR", numero_proveedor)
             cmd.Parameters.AddWithValue("@PRECIO", precio)
             ' fecha_precio is sent with the DATETIME parameter type, which starts in 1753.
-            ' DateTime.MinValue, which SELECT_FECHA_PRECIO returns for a missing date, raises
-            ' an overflow here instead of storing NULL.
-            cmd.Parameters.AddWithValue("@FECHA_PRECIO", fecha_precio)
+            ' DateTime.MinValue, which SELECT_FECHA_PRECIO returns for a missing date, is
+            ' stored as NULL.
+            cmd.Parameters.AddWithValue("@FECHA_PRECIO", If(fecha_precio = DateTime.MinValue, CObj(DBNull.Value), CObj(fecha_precio)))
             cmd.Parameters.AddWithValue("@F_ALTA", DateTime.Now)
             cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
             cmd.ExecuteNonQuery()
@@ -93,7 +93,7 @@ Public Class oTABLA_ITEMS_VENTA_PROVEEDORES
             cmd.Parameters.AddWithValue("@CODIGO", codigo_item)
             cmd.Parameters.AddWithValue("@NUMERO_PROVEEDOR", numero_proveedor)
             cmd.Parameters.AddWithValue("@PRECIO", precio)
-            cmd.Parameters.AddWithValue("@FECHA_PRECIO", fecha_precio)
+            cmd.Parameters.AddWithValue("@FECHA_PRECIO", If(fecha_precio = DateTime.MinValue, CObj(DBNull.Value), CObj(fecha_precio)))
             cmd.Parameters.AddWithValue("@F_MODI", DateTime.Now)
             cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
             cmd.ExecuteNonQuery()

@@ -76,21 +76,17 @@ Public Class oTABLA_LOCALES
 #Region "Update"
 
     ''' <summary>
-    ''' trs is never used. The update runs on its own connection and commits at once, even if trs
-    ''' later rolls back. It can also wait on row locks held by trs.
+    ''' Runs in trs, so the update commits or rolls back with the rest of that transaction.
     ''' </summary>
     Public Shared Sub UPDATE(ByVal trs As SqlTransaction, ByVal numero As Byte, ByVal descripcion As String, ByVal activo As Boolean)
 
-        Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
-            Using Cmd As New SqlCommand("UPDATE TABLA_LOCALES SET DESCRIPCION = @DESCRIPCION, ACTIVO = @ACTIVO, F_MODI = @F_MODI, USUARIO = @USUARIO WHERE NUMERO = @NUMERO", cn)
-                Cmd.Parameters.AddWithValue("@NUMERO", numero)
-                Cmd.Parameters.AddWithValue("@DESCRIPCION", descripcion)
-                Cmd.Parameters.AddWithValue("@ACTIVO", activo)
-                Cmd.Parameters.AddWithValue("@F_MODI", Date.Now)
-                Cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
-                Cmd.ExecuteNonQuery()
-            End Using
+        Using Cmd As New SqlCommand("UPDATE TABLA_LOCALES SET DESCRIPCION = @DESCRIPCION, ACTIVO = @ACTIVO, F_MODI = @F_MODI, USUARIO = @USUARIO WHERE NUMERO = @NUMERO", trs.Connection, trs)
+            Cmd.Parameters.AddWithValue("@NUMERO", numero)
+            Cmd.Parameters.AddWithValue("@DESCRIPCION", descripcion)
+            Cmd.Parameters.AddWithValue("@ACTIVO", activo)
+            Cmd.Parameters.AddWithValue("@F_MODI", Date.Now)
+            Cmd.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
+            Cmd.ExecuteNonQuery()
         End Using
     End Sub
 
@@ -107,7 +103,7 @@ Public Class oTABLA_LOCALES
             ACTIVO = @ACTIVO,
             F_MODI = @F_MODI 
             WHERE 
-            NUMERO_LOCAL = @NUMERO_LOCAL", cn)
+            NUMERO = @NUMERO_LOCAL", cn)
 
                 cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
                 cmd.Parameters.AddWithValue("@ACTIVO", activo)
@@ -150,16 +146,13 @@ Public Class oTABLA_LOCALES
 #Region "Delete"
 
     ''' <summary>
-    ''' trs is never used. The delete commits on its own connection, whatever happens to trs.
+    ''' Runs in trs, so the delete commits or rolls back with the rest of that transaction.
     ''' </summary>
     Public Shared Sub DELETE(ByVal trs As SqlTransaction, ByVal numero As Byte)
 
-        Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
-            Using Cmd As New SqlCommand("DELETE FROM TABLA_LOCALES WHERE NUMERO = @NUMERO", cn)
-                Cmd.Parameters.AddWithValue("@NUMERO", numero)
-                Cmd.ExecuteNonQuery()
-            End Using
+        Using Cmd As New SqlCommand("DELETE FROM TABLA_LOCALES WHERE NUMERO = @NUMERO", trs.Connection, trs)
+            Cmd.Parameters.AddWithValue("@NUMERO", numero)
+            Cmd.ExecuteNonQuery()
         End Using
     End Sub
 

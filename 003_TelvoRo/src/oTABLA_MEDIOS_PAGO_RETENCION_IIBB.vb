@@ -99,7 +99,7 @@ Public Class oTABLA_MEDIOS_PAGO_RETENCION_IIBB
                 Dim DR As SqlDataReader = CMD.ExecuteReader
                 ' A missing row gives 0. PORCENTAJE is REAL, so the value arrives as Single and is
                 ' converted to Decimal.
-                If DR.Read Then SELECT_PORCENTAJE = DR(0) Else SELECT_PORCENTAJE = 0
+                If DR.Read AndAlso Not DR.IsDBNull(0) Then SELECT_PORCENTAJE = DR(0) Else SELECT_PORCENTAJE = 0
                 DR.Close()
             End Using
         End Using
@@ -142,7 +142,7 @@ Public Class oTABLA_MEDIOS_PAGO_RETENCION_IIBB
         Using CN As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             CN.Open()
             Using CMD As New SqlCommand("SELECT CODIGO_REGIMEN FROM TABLA_MEDIOS_PAGO_RETENCION_IIBB WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND CODIGO = " & CInt(codigo), CN)
-                Return CMD.ExecuteScalar.ToString
+                Return Convert.ToString(CMD.ExecuteScalar)
             End Using
         End Using
     End Function

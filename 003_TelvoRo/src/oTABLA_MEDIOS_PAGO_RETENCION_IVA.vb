@@ -183,7 +183,8 @@ Public Class oTABLA_MEDIOS_PAGO_RETENCION_IVA
             Using cmd As New SqlCommand(sql, cn)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmd.Parameters.AddWithValue("@CODIGO", codigo)
-                Return CBool(cmd.ExecuteScalar())
+                Dim valor As Object = cmd.ExecuteScalar()
+                Return Not IsDBNull(valor) AndAlso CBool(valor)
             End Using
 
         End Using

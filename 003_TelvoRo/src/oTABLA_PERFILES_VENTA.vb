@@ -65,7 +65,7 @@ Public Class oTABLA_PERFILES_VENTA
         ' example, existing 1, 2 and 5 give 6. Numbers freed by DELETE below the maximum are not
         ' reused. The query runs inside the caller's transaction, so it sees that transaction's
         ' own earlier inserts.
-        Using oComm As SqlCommand = New SqlCommand("SELECT MAX(REGISTRO) FROM TABLA_PERFILES_VENTAS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT, trs.Connection, trs)
+        Using oComm As SqlCommand = New SqlCommand("SELECT MAX(REGISTRO) FROM TABLA_PERFILES_VENTAS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = " & REGISTRO_CUIT, trs.Connection, trs)
             Dim rd As SqlDataReader = oComm.ExecuteReader
             If rd.Read Then
                 ' MAX over no rows returns NULL rather than no row, which is why the first profile

@@ -743,10 +743,10 @@ Public Class oTABLA_PROVEEDORES
             s_sql_where = s_sql_where & " AND ORDENES_PAGO.FECHA <= @FECHA_HASTA"
         End If
 
-        ' This total alone connects through oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL. Every
-        ' other query in the class uses CADENA_CONEXION_SQLSERVER, so in SELECT_SALDO_CTACTE this
-        ' one term is read from a different connection string than the terms it is netted against.
-        Using cnn As New SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
+        ' Like every other query in the class, this total uses CADENA_CONEXION_SQLSERVER, so in
+        ' SELECT_SALDO_CTACTE it is read from the same connection string as the terms it is
+        ' netted against.
+        Using cnn As New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
 
             cnn.Open()
             Dim sql As String

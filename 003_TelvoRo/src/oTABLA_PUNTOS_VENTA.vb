@@ -232,7 +232,11 @@ Public Class oTABLA_PUNTOS_VENTA
                 CMD.Parameters.AddWithValue("@FECHA_VENCE_CAI", DBNull.Value)
             End If
             CMD.Parameters.AddWithValue("@OBSERVACIONES", observaciones)
-            CMD.Parameters.AddWithValue("@REGISTRO_CENTRO_COSTO", registro_centro_costo)
+            If registro_centro_costo <> Integer.MinValue Then
+                CMD.Parameters.AddWithValue("@REGISTRO_CENTRO_COSTO", registro_centro_costo)
+            Else
+                CMD.Parameters.AddWithValue("@REGISTRO_CENTRO_COSTO", DBNull.Value)
+            End If
             If numero_unidad_negocio <> Nothing Then
                 CMD.Parameters.AddWithValue("@NUMERO_UNIDAD_NEGOCIO", numero_unidad_negocio)
             Else

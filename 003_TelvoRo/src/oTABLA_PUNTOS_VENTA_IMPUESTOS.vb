@@ -92,15 +92,12 @@ Public Class oTABLA_PUNTOS_VENTA_IMPUESTOS
     ''' </summary>
     Public Shared Sub DELETE(trs As SqlTransaction, numero As Integer, codigo_impuesto As Short)
 
-        Using cn As New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
-            Using cmd As New SqlCommand("DELETE FROM TABLA_PUNTOS_VENTA_IMPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO AND CODIGO_IMPUESTO = @CODIGO_IMPUESTO", cn)
+            Using cmd As New SqlCommand("DELETE FROM TABLA_PUNTOS_VENTA_IMPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO AND CODIGO_IMPUESTO = @CODIGO_IMPUESTO", trs.Connection, trs)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmd.Parameters.AddWithValue("@NUMERO", numero)
                 cmd.Parameters.AddWithValue("@CODIGO_IMPUESTO", codigo_impuesto)
                 cmd.ExecuteNonQuery()
             End Using
-        End Using
 
         oTABLA_PUNTOS_VENTA.UPDATE_F_MODI(trs, numero, DateTime.Now(), USUARIO)
 
@@ -133,14 +130,11 @@ Public Class oTABLA_PUNTOS_VENTA_IMPUESTOS
     ''' </summary>
     Public Shared Sub DELETE(trs As SqlTransaction, numero As Integer)
 
-        Using cn As New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            cn.Open()
-            Using cmd As New SqlCommand("DELETE FROM TABLA_PUNTOS_VENTA_IMPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO", cn)
+            Using cmd As New SqlCommand("DELETE FROM TABLA_PUNTOS_VENTA_IMPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO = @NUMERO", trs.Connection, trs)
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmd.Parameters.AddWithValue("@NUMERO", numero)
                 cmd.ExecuteNonQuery()
             End Using
-        End Using
 
     End Sub
 
@@ -155,7 +149,7 @@ Public Class oTABLA_PUNTOS_VENTA_IMPUESTOS
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmd.Parameters.AddWithValue("@NUMERO", numero)
                 cmd.Parameters.AddWithValue("@CODIGO_IMPUESTO", codigo_impuesto)
-                Return cmd.ExecuteScalar.ToString()
+                Return Convert.ToString(cmd.ExecuteScalar)
             End Using
         End Using
 
@@ -169,7 +163,7 @@ Public Class oTABLA_PUNTOS_VENTA_IMPUESTOS
                 cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                 cmd.Parameters.AddWithValue("@NUMERO", numero)
                 cmd.Parameters.AddWithValue("@CODIGO_IMPUESTO", codigo_impuesto)
-                Return cmd.ExecuteScalar.ToString()
+                Return Convert.ToString(cmd.ExecuteScalar)
             End Using
         End Using
 

@@ -192,7 +192,11 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
-            ultimo_registro = cmd.ExecuteScalar
+            o = cmd.ExecuteScalar
+            If o Is DBNull.Value Then
+               Return Decimal.MinValue
+            End If
+            ultimo_registro = o
          End Using
          Using cmd As New SqlCommand("
             SELECT 
@@ -246,7 +250,7 @@ Public Class oTABLA_RODADOS_ITEMS
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
             o = cmd.ExecuteScalar
-            If o IsNot DBNull.Value Then
+            If o IsNot Nothing AndAlso o IsNot DBNull.Value Then
                ' CInt rounds to the nearest whole number, with halves going to even: 1234.5 gives
                ' 1234 and 1235.5 gives 1236.
                res = CInt(o)
@@ -281,7 +285,11 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
-            ultimo_registro = cmd.ExecuteScalar
+            o = cmd.ExecuteScalar
+            If o Is DBNull.Value Then
+               Return Decimal.MinValue
+            End If
+            ultimo_registro = o
          End Using
          Using cmd As New SqlCommand("
             SELECT 
@@ -301,7 +309,7 @@ Public Class oTABLA_RODADOS_ITEMS
             cmd.Parameters.AddWithValue("@ULTIMO_REGISTRO", ultimo_registro)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
             o = cmd.ExecuteScalar
-            If o IsNot DBNull.Value Then
+            If o IsNot Nothing AndAlso o IsNot DBNull.Value Then
                ' Same rounding as SELECT_KM_ANTERIOR: 1235.5 becomes 1236.
                res = CInt(o)
             Else
@@ -368,7 +376,11 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
-            ultimo_registro = cmd.ExecuteScalar
+            o = cmd.ExecuteScalar
+            If o Is DBNull.Value Then
+               Return Decimal.MinValue
+            End If
+            ultimo_registro = o
          End Using
          Using cmd As New SqlCommand("
             SELECT 

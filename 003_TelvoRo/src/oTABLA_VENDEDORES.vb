@@ -42,7 +42,7 @@ Public Class oTABLA_VENDEDORES
          End If
          cmdSQL.Parameters.AddWithValue("@ACTIVO", activo)
          cmdSQL.Parameters.AddWithValue("@F_ALTA", DateTime.Now)
-         cmdSQL.Parameters.AddWithValue("@USUARIO", nombre_usuario)
+         cmdSQL.Parameters.AddWithValue("@USUARIO", mDB.USUARIO)
 
          cmdSQL.ExecuteNonQuery()
       End Using

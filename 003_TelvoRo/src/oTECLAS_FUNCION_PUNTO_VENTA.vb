@@ -58,7 +58,7 @@ Public Class oTECLAS_FUNCION_PUNTO_VENTA
     Public Shared Sub INICIALIZA(trs As SqlClient.SqlTransaction)
 
         ' Deleting first lets the standard rows be reloaded under the TIPO key. The seeded codes
-        ' are Keys values: 115 to 119 are F4 to F8, 121 is F10 and 122 is F11.
+        ' are Keys values: 115 to 120 are F4 to F9, 121 is F10 and 122 is F11.
         Using oCmd As New SqlClient.SqlCommand("DELETE FROM TECLAS_FUNCION_PUNTO_VENTA", trs.Connection, trs)
             oCmd.ExecuteNonQuery()
         End Using
@@ -68,7 +68,7 @@ Public Class oTECLAS_FUNCION_PUNTO_VENTA
         INSERT(trs, TeclasFuncionPuntoVentaENUM.Virtual, "PUERTO VIRTUAL", 116)
         INSERT(trs, TeclasFuncionPuntoVentaENUM.CambiarCantidad, "CAMBIAR CANTIDAD", 117)
         INSERT(trs, TeclasFuncionPuntoVentaENUM.CambiarPrecio, "CAMBIAR PRECIO", 118)
-        INSERT(trs, TeclasFuncionPuntoVentaENUM.CerrarVenta, "CERRAR VENTA", 121)
+        INSERT(trs, TeclasFuncionPuntoVentaENUM.CerrarVenta, "CERRAR VENTA", 120)
         INSERT(trs, TeclasFuncionPuntoVentaENUM.EnfocarEscaner, "ENFOCAR ESCANER", 121)
         INSERT(trs, TeclasFuncionPuntoVentaENUM.ListaPrecios, "LISTA PRECIOS", 119)
         INSERT(trs, TeclasFuncionPuntoVentaENUM.Factura, "CUENTA CORRIENTE", 122)

@@ -49,7 +49,7 @@ Public Class oTIPOS_ACTUALIZACION_STOCK
         Return R
     End Function
 
-    Public Shared Function SELECT_COMENTARIOS(ByVal tipo As mTiposGeneral.TiposControlEntregaFacturaVentaENUM) As String
+    Public Shared Function SELECT_COMENTARIOS(ByVal tipo As mTiposGeneral.TiposActualizacionStockENUM) As String
         Dim R As String
         Using cnn As New SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cnn.Open()

@@ -31,7 +31,7 @@ Public Class oTIPOS_COMPRACION_CANTIDAD_FACTURA
         Dim R As String
         Using cnn As New SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cnn.Open()
-            Using cmd As New SqlClient.SqlCommand("SELECT DESCRIPCION FROM TIPOS_COMPARACION_CANTIDAD WHERE TIPO = " & tipo, cnn)
+            Using cmd As New SqlClient.SqlCommand("SELECT DESCRIPCION FROM TIPOS_COMPRACION_CANTIDAD_FACTURA WHERE TIPO = " & tipo, cnn)
                 With cmd.ExecuteReader
                     .Read()
                     R = .Item(0).ToString

@@ -452,7 +452,7 @@ Public Class oTIPOS_COMPROBANTE
         INSERT(trs, eTipoComprobante.COMPROBANTES_C_DEL_Anexo_I_Apartado_A_INC_F_R_G_1415, "COMPROBANTES C DEL Anexo I, Apartado A, INC.F), R.G. N° 1415", False, False, True, True, "FA", "C", "FA C", True, 1, 36, False, False, False, False, False)
         INSERT(trs, eTipoComprobante.OTROS_COMPROBANTES_C_QUE_CUMPLAN_CON_LA_R_G_1415, "OTROS COMPROBANTES C QUE CUMPLAN CON LA R.G. 1415", False, False, True, True, "FA", "C", "FA C", True, 1, 41, False, False, False, False, False)
 
-        INSERT(trs, eTipoComprobante.TIQUE_NOTA_DE_CREDITO_C, "TIQUE NOTA DE CREDITO C", False, False, True, True, "TIQUE NOTA DE CREDITO C", "C", "FA C", True, 1, 114, True, False, False, False, False)
+        INSERT(trs, eTipoComprobante.TIQUE_NOTA_DE_CREDITO_C, "TIQUE NOTA DE CREDITO C", False, False, True, True, "TIQUE NOTA DE CREDITO C", "C", "FA C", True, -1, 114, True, False, False, False, False)
         INSERT(trs, eTipoComprobante.TIQUE_NOTA_DE_DEBITO_C, "TIQUE NOTA DE DEBITO C", False, False, True, True, "TIQUE NOTA DE DEBITO C", "C", "FA C", True, 1, 117, True, False, False, False, False)
 
         INSERT(trs, eTipoComprobante.OTROS_COMPROBANTES_M_QUE_CUMPLAN_CON_LA_R_G_N_1415, "OTROS COMPROBANTES M QUE CUMPLAN CON LA R G  N  1415", True, False, False, False, "FA", "M", "FA M", True, 1, 57, False, False, False, False, True)
@@ -464,7 +464,7 @@ Public Class oTIPOS_COMPROBANTE
         INSERT(trs, eTipoComprobante.COMPROBANTES_DE_COMPRA_DE_BIENES_USADOS, "COMPROBANTES DE COMPRA DE BIENES USADOS", False, True, False, True, "FA", "", "CBU", True, 1, 30, False, False, True, False, False)
         INSERT(trs, eTipoComprobante.COMPROBANTES_PARA_RECICLAR_MATERIALES, "COMPROBANTES PARA RECICLAR MATERIALES", False, False, False, False, "FA", "", "CRM", True, 1, 32, False, False, False, False, False)
         INSERT(trs, eTipoComprobante.LIQUIDACION_PRIMARIA_DE_GRANOS, "LIQUIDACION PRIMARIA DE GRANOS", False, False, False, False, "FA", "", "LPG", True, 1, 33, False, False, False, False, False)
-        INSERT(trs, eTipoComprobante.COMPROBANTES_A_DEL_APARTADO_A_INCISO_F_R_G_N_1415, "COMPROBANTES A DEL APARTADO A  INCISO F  R G  N  1415", False, False, False, False, "FA", "A", "FA A", True, 1, 34, False, False, False, False, False)
+        INSERT(trs, eTipoComprobante.COMPROBANTES_A_DEL_APARTADO_A_INCISO_F_R_G_N_1415, "COMPROBANTES A DEL APARTADO A  INCISO F  R G  N  1415", False, False, False, False, "FA", "A", "FA A", True, 1, 34, False, False, False, False, True)
         INSERT(trs, eTipoComprobante.NOTAS_DE_DEBITO_O_DOCUMENTO_EQUIVALENTE_QUE_CUMPLAN_CON_LA_R_G_N_1415, "NOTAS DE DEBITO O DOCUMENTO EQUIVALENTE QUE CUMPLAN CON LA R.G. N° 1415", False, False, False, False, "FA", "", "ND", True, 1, 37, False, False, False, False, False)
         INSERT(trs, eTipoComprobante.NOTAS_DE_CREDITO_O_DOCUMENTO_EQUIVALENTE_QUE_CUMPLAN_CON_LA_R_G_N_1415, "NOTAS DE CREDITO O DOCUMENTO EQUIVALENTE QUE CUMPLAN CON LA R.G. N° 1415", False, False, False, False, "FA", "", "NC", True, -1, 38, False, False, False, False, False)
         INSERT(trs, eTipoComprobante.COMPROBANTES_DE_COMPRA_DE_BIENES_NO_REGISTRABLES_A_CONSUMIDORES_FINALES, "COMPROBANTES DE COMPRA DE BIENES NO REGISTRABLES A CONSUMIDORES FINALES", False, False, False, False, "FA", "", "CNR", True, 1, 49, False, False, False, False, False)

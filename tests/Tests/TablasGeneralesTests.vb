@@ -42,4 +42,14 @@ Public Class TablasGeneralesTests
       Assert.Equal({1, 2, 1}, registros)
    End Sub
 
+   ''' <summary>
+   ''' Every credit note of the voucher types, the ticket credit note C among them, subtracts.
+   ''' </summary>
+   <Fact>
+   Public Sub Las_notas_de_credito_restan()
+      BaseDatos.Completa("ELVEDOR_TEST_TIPOS_COMPROBANTE")
+      Assert.Equal(-1, oTIPOS_COMPROBANTE.SELECT_SIGNO(mTiposGeneral.eTipoComprobante.TIQUE_NOTA_DE_CREDITO_C))
+      Assert.Equal(1, oTIPOS_COMPROBANTE.SELECT_SIGNO(mTiposGeneral.eTipoComprobante.FACTURA_A))
+   End Sub
+
 End Class

@@ -67,7 +67,7 @@ Public Class oTIPOS_IMPRESION_TIQUE_ITEM_VENTA
             End Using
         End Using
     End Function
-    Public Shared Function SELECT_COMENTARIOS(tipo As TiposControlEntregaFacturaVentaENUM) As String
+    Public Shared Function SELECT_COMENTARIOS(tipo As TiposImpresionTiqueItemVentaENUM) As String
 
         Dim strSQL As String = "SELECT COMENTARIOS FROM TIPOS_IMPRESION_TIQUE_ITEM_VENTA WHERE TIPO = " & tipo
 

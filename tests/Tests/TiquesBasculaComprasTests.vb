@@ -112,4 +112,98 @@ Public Class TiquesBasculaComprasTests
                                 "", "", "", "", "OBERA", "3360", 14S, "ARGENTINA", mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente, "", "", "", False, "", operadores)
    End Sub
 
+   ''' <summary>
+   ''' A crew cost with its date but no due date, as the first weighing hands on when the item's crew
+   ''' cost has no expiry: the ticket is recorded and rewritten, the due date left empty.
+   ''' </summary>
+   <Fact>
+   Public Sub Un_tique_de_compra_con_costo_de_cuadrillero_sin_vencimiento_se_graba_y_se_cambia()
+      BaseDatos.Nueva("ELVEDOR_TEST_TIQUES_CUADRILLERO")
+      mDB.REGISTRO_CUIT = 1
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oGT_META_DATOS.CREATE(trs, 0)
+                                 oASIENTOS_STOCK.CREATE(trs)
+                                 oASIENTOS_STOCK_ITEMS.CREATE(trs)
+                                 oTABLA_PROVEEDORES.CREATE(trs)
+                                 oTABLA_PROVEEDORES_OPERADOR_INYM.CREATE(trs)
+                                 oTABLA_ITEMS_VENTA.CREATE(trs)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.CREATE(trs)
+                                 oTIQUES_BASCULA_INICIAL.CREATE(trs)
+                                 oTIQUES_BASCULA.CREATE(trs)
+                                 Proveedor(trs, 7, "")
+                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
+                              End Sub)
+
+      Dim registro As Integer
+      For Each nuevo In {True, False}
+         BaseDatos.EnTransaccion(Sub(trs)
+                                    If nuevo Then
+                                       registro = oTIQUES_BASCULA.INSERT(trs, Date.Today, 1, 1, Module2.TiposProductorMateriaPrimaENUM.Proveedor, 7, "ROMERO HUGO", 2, "", "YV1", 15200D, 5700D, 0D, 9500D, 9500D,
+                                                                         Date.Now, Date.Now, 85D, #3/1/2023#, Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA, "PEREZ", "AB123CD", "", "R-1",
+                                                                         Module2.TiposCosechadorENUM.Cuadrillero, 9, "GOMEZ", 9500D * 85D, 0D, 0D, 12.5D, #3/5/2023#, Date.MinValue,
+                                                                         Module2.TiposCostoCuadrilleroENUM.ITEM_NO_MANTIENE, 9500D * 12.5D, 0D, Integer.MinValue, "", 1, "", mTiposGeneral.TiposControlFacturacionTiquesBasculaENUM.CONTROLA_FACTURACION)
+                                    Else
+                                       oTIQUES_BASCULA.UPDATE(trs, registro, Date.Today, 1, 1, Module2.TiposProductorMateriaPrimaENUM.Proveedor, 7, "ROMERO HUGO", 2, "", "YV1", 15200D, 5700D, 0D, 9500D, 9500D,
+                                                              Date.Now, Date.Now, 85D, #3/1/2023#, Module2.TiposPrecioMateriaPrimaENUM.PRECIO_DE_COMPRA, "PEREZ", "AB123CD", "", "R-1",
+                                                              Module2.TiposCosechadorENUM.Cuadrillero, 9, "GOMEZ", 9500D * 85D, 0D, 0D, 13D, #3/6/2023#, Date.MinValue,
+                                                              Module2.TiposCostoCuadrilleroENUM.ITEM_NO_MANTIENE, 9500D * 13D, 0D, Integer.MinValue, "", 1, "", mTiposGeneral.TiposControlFacturacionTiquesBasculaENUM.CONTROLA_FACTURACION)
+                                    End If
+                                 End Sub)
+         Using cnn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER)
+            cnn.Open()
+            Using cmd As New SqlCommand("SELECT FECHA_COSTO_CUADRILLERO, FECHA_VENCE_COSTO_CUADRILLERO FROM TIQUES_BASCULA WHERE REGISTRO = @REGISTRO", cnn)
+               cmd.Parameters.AddWithValue("@REGISTRO", registro)
+               Using dr = cmd.ExecuteReader()
+                  Assert.True(dr.Read())
+                  Assert.Equal(If(nuevo, #3/5/2023#, #3/6/2023#), CDate(dr(0)))
+                  Assert.True(IsDBNull(dr(1)))
+               End Using
+            End Using
+         End Using
+      Next
+      Assert.Equal(9500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+   End Sub
+
+   ''' <summary>
+   ''' Two tickets, each settled by its own purchase invoice: the ticket list gives each one the date of
+   ''' its settlement.
+   ''' </summary>
+   <Fact>
+   Public Sub La_lista_de_tiques_da_a_cada_tique_la_fecha_de_su_liquidacion()
+      BaseDatos.Completa("ELVEDOR_TEST_TIQUES_LIQUIDADOS")
+      mDB.REGISTRO_CUIT = 1
+      Dim registros As New List(Of Integer)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 Proveedor(trs, 7, "")
+                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
+                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
+                              End Sub)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 registros.Add(Compra(trs, 0, Integer.MinValue, 9500D))
+                                 registros.Add(Compra(trs, 0, Integer.MinValue, 9800D))
+                                 For i = 0 To 1
+                                    Using cmd As New SqlCommand("INSERT INTO COMPRAS_FACTURAS (REGISTRO_CUIT, REGISTRO, FECHA, ANULADO) VALUES (1, @REGISTRO, @FECHA, 0)", trs.Connection, trs)
+                                       cmd.Parameters.AddWithValue("@REGISTRO", i + 1)
+                                       cmd.Parameters.AddWithValue("@FECHA", #3/10/2023#.AddDays(i))
+                                       cmd.ExecuteNonQuery()
+                                    End Using
+                                    Using cmd As New SqlCommand("INSERT INTO COMPRAS_FACTURAS_TIQUES_BASCULA (REGISTRO_CUIT, REGISTRO, RENGLON, REGISTRO_TIQUE_BASCULA) VALUES (1, @REGISTRO, 1, @REGISTRO_TIQUE_BASCULA)", trs.Connection, trs)
+                                       cmd.Parameters.AddWithValue("@REGISTRO", i + 1)
+                                       cmd.Parameters.AddWithValue("@REGISTRO_TIQUE_BASCULA", registros(i))
+                                       cmd.ExecuteNonQuery()
+                                    End Using
+                                 Next
+                              End Sub)
+
+      Dim tiques As New DataTable
+      Using da As New SqlDataAdapter(oTIQUES_BASCULA.SQL & " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT ORDER BY TIQUES_BASCULA.REGISTRO", mDB.CADENA_CONEXION_SQLSERVER)
+         da.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+         da.Fill(tiques)
+      End Using
+      Assert.Equal(2, tiques.Rows.Count)
+      Assert.Equal(#3/10/2023#, CDate(tiques.Rows(0)("FECHA_LIQUIDACION_COMPRA")))
+      Assert.Equal(#3/11/2023#, CDate(tiques.Rows(1)("FECHA_LIQUIDACION_COMPRA")))
+   End Sub
+
 End Class

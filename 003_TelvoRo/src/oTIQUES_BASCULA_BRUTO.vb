@@ -145,7 +145,7 @@ Public Class oTIQUES_BASCULA_BRUTO
         Dim ultimo As Integer
         ' MAX over no rows yields one row holding NULL, which is read as 0 so that the next number
         ' is 1.
-        Using cmd = New SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA_BRUTO WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+        Using cmd = New SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA_BRUTO WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             Dim dr As SqlDataReader = cmd.ExecuteReader()
             If dr.Read Then

@@ -141,7 +141,7 @@ Public Class oTIQUES_BASCULA_INICIAL
                                      numero_remito As String, observaciones As String) As Integer
 
         ' Lee si existe asiento 
-        Dim llave As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.TiqueOrigenMateriaPrima, mDB.P_NUMERO_LOCAL, registro)
+        Dim llave As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.TiqueDestinoMateriaPrima, mDB.P_NUMERO_LOCAL, registro)
 
         ' Borra el asiento si existe
         If llave <> Nothing Then oASIENTOS_STOCK.DELETE(trs, mDB.P_NUMERO_LOCAL, llave)

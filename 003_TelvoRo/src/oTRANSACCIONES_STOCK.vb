@@ -48,9 +48,13 @@ Public Class oTRANSACCIONES_STOCK
                                   ByVal descripcion As String, ByVal dsASIENTOS_STOCK As DataSetASIENTOS_STOCK) As Integer
 
         ' The new number follows the company's highest REGISTRO. A company with no rows yields 0,
-        ' so its first record is 1; if the highest is 41, the new one is 42. The lookup opens its
-        ' own connection rather than going through trs.
-        Dim registro As Integer = SELECT_MAX_REGISTRO() + 1
+        ' so its first record is 1; if the highest is 41, the new one is 42. The lookup runs
+        ' through trs and keeps the company's rows locked until the caller commits.
+        Dim registro As Integer
+        Using cmdMax As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM TRANSACCIONES_STOCK WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+            cmdMax.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+            registro = CInt(cmdMax.ExecuteScalar()) + 1
+        End Using
 
        Using cmd As New SqlClient.SqlCommand("INSERT INTO TRANSACCIONES_STOCK " & _
                                               "(REGISTRO_CUIT, REGISTRO, NOMBRE_COMPROBANTE, FECHA, COMPROBANTE_LETRA, " & _

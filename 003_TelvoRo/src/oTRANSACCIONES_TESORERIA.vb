@@ -600,9 +600,9 @@ Public Class oTRANSACCIONES_TESORERIA
             '
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@TIPO_MOVIMIENTO", TiposMovimientosTesoreriaENUM.Transaccion)
-            ' The ledger lookup matches NUMERO_LOCAL_MOVIMIENTO 0. When no ledger row matches,
+            ' The ledger lookup matches NUMERO_LOCAL_MOVIMIENTO P_NUMERO_LOCAL. When no ledger row matches,
             ' only the transaction row gets the new register.
-            cmd.Parameters.AddWithValue("@NUMERO_LOCAL_MOVIMIENTO", 0)
+            cmd.Parameters.AddWithValue("@NUMERO_LOCAL_MOVIMIENTO", P_NUMERO_LOCAL)
             cmd.Parameters.AddWithValue("@REGISTRO_MOVIMIENTO", registro)
             dr = cmd.ExecuteReader
             ' Only the first matching ledger row is changed.
@@ -610,7 +610,7 @@ Public Class oTRANSACCIONES_TESORERIA
                 '
                 registro_asiento = CInt(dr("REGISTRO"))
                 '
-                oASIENTOS_TESORERIA.UPDATE_NUMERO_CAJA(trs, 0, registro_asiento, numero_caja)
+                oASIENTOS_TESORERIA.UPDATE_NUMERO_CAJA(trs, P_NUMERO_LOCAL, registro_asiento, numero_caja)
                 '
             End If
             dr.Close()

@@ -54,13 +54,14 @@ Public Class oVENTAS_CANCELADAS
 
         ' The next number is the current maximum for this CUIT and store plus one, so an empty
         ' store starts at 1.
-        REGISTRO = SELECT_MAX_REGISTRO() + 1
-        ' The row is written on its own connection and not on trs. Only the transmission counter
-        ' read below takes part in trs.
-        Using CN As New SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-            CN.Open()
+        Using CMDMAX As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) + 1 FROM VENTAS_CANCELADAS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+            CMDMAX.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+            CMDMAX.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+            REGISTRO = CInt(CMDMAX.ExecuteScalar())
+        End Using
+        ' The row is written on trs, together with the transmission counter read below.
 
-            Using CMD As New SqlClient.SqlCommand("INSERT INTO VENTAS_CANCELADAS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, NUMERO1, TIPO_COMPROBANTE, NUMERO2, NUMERO_VENDEDOR, NUMERO_CAJA, NUMERO_CIERRE_CAJA, F_ALTA, USUARIO, FLAG_ARCHIVAR, NUMERO_TRANSMISION) VALUES (@REGISTRO_CUIT, @NUMERO_LOCAL, @REGISTRO, @NUMERO1, @TIPO_COMPROBANTE, @NUMERO2, @NUMERO_VENDEDOR, @NUMERO_CAJA, @NUMERO_CIERRE_CAJA, @F_ALTA, @USUARIO, @FLAG_ARCHIVAR, @NUMERO_TRANSMISION)", CN)
+            Using CMD As New SqlClient.SqlCommand("INSERT INTO VENTAS_CANCELADAS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, NUMERO1, TIPO_COMPROBANTE, NUMERO2, NUMERO_VENDEDOR, NUMERO_CAJA, NUMERO_CIERRE_CAJA, F_ALTA, USUARIO, FLAG_ARCHIVAR, NUMERO_TRANSMISION) VALUES (@REGISTRO_CUIT, @NUMERO_LOCAL, @REGISTRO, @NUMERO1, @TIPO_COMPROBANTE, @NUMERO2, @NUMERO_VENDEDOR, @NUMERO_CAJA, @NUMERO_CIERRE_CAJA, @F_ALTA, @USUARIO, @FLAG_ARCHIVAR, @NUMERO_TRANSMISION)", trs.Connection, trs)
                 CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                 CMD.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
                 CMD.Parameters.AddWithValue("@REGISTRO", REGISTRO)
@@ -91,7 +92,6 @@ Public Class oVENTAS_CANCELADAS
                 CMD.Parameters.AddWithValue("@NUMERO_TRANSMISION", NUMERO_TRANSMISION)
                 CMD.ExecuteNonQuery()
             End Using
-        End Using
         ' Returns the REGISTRO given to the new row.
         Return REGISTRO
     End Function

@@ -104,18 +104,20 @@ Partial Public Class oVENTAS_FACTURAS
       End Using
 
       'esto se encuentra en GALBERIX central
-      Using da_VENTAS_REMITOS_FACTURAS As New SqlClient.SqlDataAdapter("SELECT * FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND REGISTRO_FACTURA = @REGISTRO_FACTURA", trs.Connection)
-         da_VENTAS_REMITOS_FACTURAS.SelectCommand.Transaction = trs
+      Using da_VENTAS_REMITOS_FACTURAS As New SqlClient.SqlDataAdapter("SELECT * FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND REGISTRO_FACTURA = @REGISTRO_FACTURA", trsGTCentral.Connection)
+         da_VENTAS_REMITOS_FACTURAS.SelectCommand.Transaction = trsGTCentral
          da_VENTAS_REMITOS_FACTURAS.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
          da_VENTAS_REMITOS_FACTURAS.SelectCommand.Parameters.AddWithValue("@NUMERO_LOCAL_FACTURA", numero_local)
          da_VENTAS_REMITOS_FACTURAS.SelectCommand.Parameters.AddWithValue("@REGISTRO_FACTURA", registro)
          Dim dt_VENTAS_REMITOS_FACTURAS As New DataTable
          da_VENTAS_REMITOS_FACTURAS.Fill(dt_VENTAS_REMITOS_FACTURAS)
 
-         ' These are rows where this invoice is the target of a delivery-note link. Each one is
-         ' reversed with the delivery-note key and the invoice key taken from the row.
+         ' These are rows where this invoice is the target of a delivery-note link. As in
+         ' UPDATE_REVERTIR_ANULAR, the row's CANTIDAD is taken off the invoice line through trs
+         ' and off the delivery-note item in the central database through trsGTCentral.
          For Each drow As DataRow In dt_VENTAS_REMITOS_FACTURAS.Rows
-            oVENTAS_REMITOS_FACTURAS.REVERTIR_IMPUTACION(trs, CByte(drow("NUMERO_LOCAL")), CInt(drow("REGISTRO")), CShort(drow("RENGLON")), CByte(drow("NUMERO_LOCAL_FACTURA")), CInt(drow("REGISTRO_FACTURA")), CShort(drow("RENGLON_FACTURA")))
+            oVENTAS_REMITOS_FACTURAS.APLICAR_IMPUTACION_VENTAS_FACTURAS(trs, CByte(drow("NUMERO_LOCAL_FACTURA")), CInt(drow("REGISTRO_FACTURA")), CShort(drow("RENGLON_FACTURA")), -CDec(drow("CANTIDAD")))
+            oVENTAS_REMITOS_FACTURAS.APLICAR_IMPUTACION_VENTAS_REMITOS_ITEMS(trsGTCentral, CByte(drow("NUMERO_LOCAL")), CInt(drow("REGISTRO")), CShort(drow("RENGLON")), -CDec(drow("CANTIDAD")))
          Next
       End Using
 
@@ -277,7 +279,7 @@ Partial Public Class oVENTAS_FACTURAS
          Next
       End Using
 
-      Using da_VENTAS_REMITOS_FACTURAS As New SqlClient.SqlDataAdapter("SELECT * FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO_FACTURA = @REGISTRO_FACTURA", trsGTCentral.Connection)
+      Using da_VENTAS_REMITOS_FACTURAS As New SqlClient.SqlDataAdapter("SELECT * FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL AND REGISTRO_FACTURA = @REGISTRO_FACTURA", trsGTCentral.Connection)
          ' Same rule, but this query runs on the central connection, so it needs trsGTCentral
          ' rather than trs.
          da_VENTAS_REMITOS_FACTURAS.SelectCommand.Transaction = trsGTCentral

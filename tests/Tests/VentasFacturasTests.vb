@@ -239,4 +239,39 @@ Public Class VentasFacturasTests
       End Using
    End Sub
 
+   ''' <summary>
+   ''' A delivery note of local 1 points to an invoice of local 0: voiding the invoice takes the
+   ''' quantity off both lines, and undoing the void puts it back on both.
+   ''' </summary>
+   <Fact>
+   Public Sub Anular_y_restituir_una_factura_a_la_que_apunta_un_remito_de_otro_local()
+      Base("ELVEDOR_TEST_VENTAS_REMITOS_OTRO_LOCAL", AddressOf oVENTAS_REMITOS.CREATE, AddressOf oVENTAS_REMITOS_ITEMS.CREATE)
+      Dim dsr As New DataSetVENTAS_REMITOS
+      VentasTests.Fila(Of DataSetVENTAS_REMITOS.VENTAS_REMITOS_ITEMSRow)(dsr.VENTAS_REMITOS_ITEMS, "RENGLON", 1, "CODIGO", "YV1", "DESCRIPCION", "YERBA VERDE", "UNIDAD_MEDIDA", "KG", "CANTIDAD", 10D)
+      dsr.VENTAS_REMITOS_ITEMS(0)("REGISTRO_ASIENTOS_COSTOS_CONCEPTOS") = DBNull.Value
+      Dim remito, registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = FacturaContado(trs))
+      mDB.P_NUMERO_LOCAL = 1
+      Try
+         BaseDatos.EnTransaccion(Sub(trs)
+                                    remito = oVENTAS_REMITOS.INSERT(trs, TiposRemitoVentaENUM.RemitoR, TiposFormaEmisionRemitosENUM.Manual, #6/3/2024#, "R", 3, 78, TiposDestinatarioRemitosVentaENUM.Cliente, 25, TiposCondicionIVAClientesENUM.ResponsableInscripto,
+                                                                    TiposDocumentoENUM.CUIT, "20111222333", "ALMACEN SUR", "", "", "", "", "POSADAS", "3300", 14, 0, "", TiposDocumentoENUM.DNI, "", "", "", 14, 14, 0D, 0D, 10D, "",
+                                                                    TiposCondicionVentaENUM.CuentaCorriente, "", "", "", "", 1, TiposControlFacturacionRemitoENUM.Controlado, 1, 1, Integer.MinValue, 0, Short.MinValue, False, False, dsr)
+                                    oVENTAS_REMITOS_FACTURAS.INSERT(trs, 1, remito, 1, 0, registro, 1, 10D)
+                                 End Sub)
+      Finally
+         mDB.P_NUMERO_LOCAL = 0
+      End Try
+      Assert.Equal(10D, oVENTAS_REMITOS.SELECT_ITEMS_CANTIDAD_FACTURADO(1, remito, 1))
+      Assert.Equal(10D, oVENTAS_FACTURAS.SELECT_ITEMS_CANTIDAD_REMITIDO(0, registro, 1))
+
+      Central(Sub(trs, central) oVENTAS_FACTURAS.UPDATE_ANULAR(trs, central, 0, registro))
+      Assert.Equal(0D, oVENTAS_REMITOS.SELECT_ITEMS_CANTIDAD_FACTURADO(1, remito, 1))
+      Assert.Equal(0D, oVENTAS_FACTURAS.SELECT_ITEMS_CANTIDAD_REMITIDO(0, registro, 1))
+
+      Central(Sub(trs, central) oVENTAS_FACTURAS.UPDATE_REVERTIR_ANULAR(trs, central, 0, registro))
+      Assert.Equal(10D, oVENTAS_REMITOS.SELECT_ITEMS_CANTIDAD_FACTURADO(1, remito, 1))
+      Assert.Equal(10D, oVENTAS_FACTURAS.SELECT_ITEMS_CANTIDAD_REMITIDO(0, registro, 1))
+   End Sub
+
 End Class

@@ -46,7 +46,7 @@ Partial Public Class oVENTAS_FACTURAS
     ''' </summary>
     Public Shared Sub UPDATE_CANTIDAD_ANULADO(ByVal trs As SqlClient.SqlTransaction, ByVal numero_local As Byte, ByVal registro As Integer, ByVal renglon As Int16, ByVal cantidad_anulado As Decimal, ByVal observaciones As String)
 
-        Dim _registro As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(CType(3, TiposMovimientosStockENUM), numero_local, registro)
+        Dim _registro As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
         If _registro <> 0 Then
             oASIENTOS_STOCK.DELETE(trs, numero_local, _registro)
         End If
@@ -249,7 +249,7 @@ Partial Public Class oVENTAS_FACTURAS
                             Dim _sqlDataReader As SqlClient.SqlDataReader = _sqlCommand.ExecuteReader
                             While _sqlDataReader.Read
                                 Dim _almacen_controla_stock_renglon As Boolean
-                                Using _sqlCommand2 As New SqlClient.SqlCommand("SELECT * FROM TABLA_ITEMS_VENTA_ALMACENES WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO AND NUMERO_ALMACEN = @NUMERO_ALMACEN AND FECHA_INICIO <= @F_ALTA", trs.Connection, trs)
+                                Using _sqlCommand2 As New SqlClient.SqlCommand("SELECT COUNT(*) FROM TABLA_ITEMS_VENTA_ALMACENES WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND CODIGO = @CODIGO AND NUMERO_ALMACEN = @NUMERO_ALMACEN AND FECHA_INICIO <= @F_ALTA", trs.Connection, trs)
                                     _sqlCommand2.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                                     _sqlCommand2.Parameters.AddWithValue("@CODIGO", _sqlDataReader("CODIGO_ELEMENTO"))
                                     _sqlCommand2.Parameters.AddWithValue("@NUMERO_ALMACEN", numero_almacen)
@@ -326,7 +326,7 @@ Partial Public Class oVENTAS_FACTURAS
     ''' </summary>
     Public Shared Sub UPDATE_TIPO_CONTROL_ENTREGA(ByVal trs As SqlClient.SqlTransaction, ByVal numero_local As Byte, ByVal registro As Integer, ByVal tipo_control_entrega As TiposControlEntregaFacturaVentaENUM)
 
-        Dim REGISTRO_ASIENTO As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(CType(1, TiposMovimientosStockENUM), numero_local, registro)
+        Dim REGISTRO_ASIENTO As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(TiposMovimientosStockENUM.FacturaVenta, numero_local, registro)
         If REGISTRO_ASIENTO <> 0 Then
             oASIENTOS_STOCK.DELETE(trs, numero_local, REGISTRO_ASIENTO)
         End If

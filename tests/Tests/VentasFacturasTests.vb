@@ -274,4 +274,16 @@ Public Class VentasFacturasTests
       Assert.Equal(10D, oVENTAS_FACTURAS.SELECT_ITEMS_CANTIDAD_REMITIDO(0, registro, 1))
    End Sub
 
+   <Fact>
+   Public Sub Anular_parte_de_un_renglon_rehace_el_asiento_de_stock_sin_duplicarlo()
+      Base("ELVEDOR_TEST_VENTAS_FACTURAS_ANULADO")
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = FacturaContado(trs))
+      Assert.Equal(-10D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+
+      BaseDatos.EnTransaccion(Sub(trs) oVENTAS_FACTURAS.UPDATE_CANTIDAD_ANULADO(trs, 0, registro, 1, 4D, ""))
+      Assert.Equal(4D, oVENTAS_FACTURAS.SELECT_ITEMS_CANTIDAD_ANULADO(0, registro, 1))
+      Assert.Equal(-6D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+   End Sub
+
 End Class

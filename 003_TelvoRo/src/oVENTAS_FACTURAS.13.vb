@@ -95,6 +95,7 @@ Partial Public Class oVENTAS_FACTURAS
             ' same connection. That only works if the connection allows multiple active result
             ' sets.
             DtrCOLA_VENTAS_FACTURAS = DtaCOLA_VENTAS_FACTURAS.ExecuteReader
+            Try
             ' The result of Read is not checked. If no queue row matches, the first field access
             ' below throws.
             DtrCOLA_VENTAS_FACTURAS.Read()
@@ -189,9 +190,8 @@ Partial Public Class oVENTAS_FACTURAS
             If Not DtrCOLA_VENTAS_FACTURAS("CODIGO_PROVINCIA") Is DBNull.Value Then codigo_provincia = DtrCOLA_VENTAS_FACTURAS("CODIGO_PROVINCIA") Else codigo_provincia = Int16.MinValue
             ' Byte has no negative marker, so a missing business unit is stored as 0.
             If Not DtrCOLA_VENTAS_FACTURAS("NUMERO_UNIDAD_NEGOCIO") Is DBNull.Value Then numero_unidad_negocio = DtrCOLA_VENTAS_FACTURAS("NUMERO_UNIDAD_NEGOCIO") Else numero_unidad_negocio = 0
-            ' CByte limits the establishment to 0–255. A larger stored value raises
-            ' OverflowException even though the variable is Short.
-            If Not DtrCOLA_VENTAS_FACTURAS("NUMERO_ESTABLECIMIENTO") Is DBNull.Value Then numero_establecimiento = CByte(DtrCOLA_VENTAS_FACTURAS("NUMERO_ESTABLECIMIENTO")) Else numero_establecimiento = 0
+            ' CShort keeps the establishment within the range of the Short variable.
+            If Not DtrCOLA_VENTAS_FACTURAS("NUMERO_ESTABLECIMIENTO") Is DBNull.Value Then numero_establecimiento = CShort(DtrCOLA_VENTAS_FACTURAS("NUMERO_ESTABLECIMIENTO")) Else numero_establecimiento = 0
             ' The currency type and rate have no null check. These queue columns must hold a value
             ' or the conversion fails.
             tipo_moneda = DtrCOLA_VENTAS_FACTURAS("TIPO_MONEDA")
@@ -283,7 +283,9 @@ Partial Public Class oVENTAS_FACTURAS
 
             ' The reader is closed before the Using disposes its command, once INSERT no longer
             ' needs the row.
+            Finally
             DtrCOLA_VENTAS_FACTURAS.Close()
+            End Try
         End Using
 
         Return registro

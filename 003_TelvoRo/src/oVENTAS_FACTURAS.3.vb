@@ -58,15 +58,12 @@ Partial Public Class oVENTAS_FACTURAS
 
             ' The next record number is MAX(REGISTRO) + 1 within REGISTRO_CUIT and
             ' NUMERO_LOCAL. For example, a highest value of 41 gives 42, and ISNULL makes an
-            ' empty set give 1. This query runs on its own connection, outside trs. It only
-            ' runs when the caller passes registro as Nothing.
-            Using conectar As New SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
-                conectar.Open()
-                Using comand As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM VENTAS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", conectar)
-                    comand.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
-                    comand.Parameters.AddWithValue("@NUMERO_LOCAL", P_NUMERO_LOCAL)
-                    registro = CInt(comand.ExecuteScalar()) + 1
-                End Using
+            ' empty set give 1. This query runs inside trs and keeps its range locked until trs
+            ' ends. It only runs when the caller passes registro as Nothing.
+            Using comand As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM VENTAS_FACTURAS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+                comand.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+                comand.Parameters.AddWithValue("@NUMERO_LOCAL", P_NUMERO_LOCAL)
+                registro = CInt(comand.ExecuteScalar()) + 1
             End Using
         End If
 
@@ -463,14 +460,19 @@ Partial Public Class oVENTAS_FACTURAS
         ' central rows already committed.
         If dsVENTAS_FACTURAS.VENTAS_FACTURAS_REMITOS.Count > 0 Then
             Dim centro As New SqlClient.SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
+            Dim cctrs As SqlClient.SqlTransaction = Nothing
+            Try
             centro.Open()
-            Dim cctrs As SqlClient.SqlTransaction = centro.BeginTransaction
+            cctrs = centro.BeginTransaction
             For Each VENTAS_FACTURAS_REMITOSRow As DataSetVENTAS_FACTURAS.VENTAS_FACTURAS_REMITOSRow In dsVENTAS_FACTURAS.VENTAS_FACTURAS_REMITOS
                 oVENTAS_FACTURAS_REMITOS.INSERT(trs, cctrs, P_NUMERO_LOCAL, registro, VENTAS_FACTURAS_REMITOSRow.RENGLON,
                                VENTAS_FACTURAS_REMITOSRow.NUMERO_LOCAL_REMITO, VENTAS_FACTURAS_REMITOSRow.REGISTRO_REMITO, VENTAS_FACTURAS_REMITOSRow.RENGLON_REMITO, VENTAS_FACTURAS_REMITOSRow.CANTIDAD)
             Next
             cctrs.Commit()
-            centro.Close()
+            Finally
+                If cctrs IsNot Nothing Then cctrs.Dispose()
+                centro.Close()
+            End Try
             centro = Nothing
         End If
 

@@ -500,7 +500,10 @@ Partial Public Class oVENTAS_FACTURAS
             Dim dtr_tesoreria As SqlClient.SqlDataReader = dtr_select.ExecuteReader
             ' At most one treasury entry is moved. With none, only the invoice's register changes.
             If dtr_tesoreria.Read Then
-                oASIENTOS_TESORERIA.UPDATE_NUMERO_CAJA(trs, dtr_tesoreria("NUMERO_LOCAL"), dtr_tesoreria("REGISTRO"), numero_caja)
+                Dim NUMERO_LOCAL_ASIENTO As Object = dtr_tesoreria("NUMERO_LOCAL")
+                Dim REGISTRO_ASIENTO As Object = dtr_tesoreria("REGISTRO")
+                dtr_tesoreria.Close()
+                oASIENTOS_TESORERIA.UPDATE_NUMERO_CAJA(trs, NUMERO_LOCAL_ASIENTO, REGISTRO_ASIENTO, numero_caja)
             End If
             dtr_tesoreria.Close()
         End Using

@@ -282,13 +282,21 @@ Partial Public Class oVENTAS_FACTURAS
                 Dim cn As New SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
                 cn.Open()
                 Dim trsCentral As SqlTransaction = cn.BeginTransaction
-                For Each dr As DataSetVENTAS_FACTURAS.VENTAS_FACTURAS_REMITOSRow In dt.Rows
-                    oVENTAS_FACTURAS_REMITOS.DELETE(trs, trsCentral, numero_local, registro, dr.RENGLON, dr.NUMERO_LOCAL_REMITO, dr.REGISTRO_REMITO, dr.RENGLON_REMITO)
-                Next
-                ' Runs only after every row's delete returns. If one of them throws, trsCentral is
-                ' never committed.
-                trsCentral.Commit()
-                cn.Close()
+                Try
+                    For Each dr As DataSetVENTAS_FACTURAS.VENTAS_FACTURAS_REMITOSRow In dt.Rows
+                        oVENTAS_FACTURAS_REMITOS.DELETE(trs, trsCentral, numero_local, registro, dr.RENGLON, dr.NUMERO_LOCAL_REMITO, dr.REGISTRO_REMITO, dr.RENGLON_REMITO)
+                    Next
+                    ' Runs only after every row's delete returns. If one of them throws, trsCentral is
+                    ' never committed.
+                    trsCentral.Commit()
+                Catch
+                    If trsCentral.Connection IsNot Nothing Then
+                        trsCentral.Rollback()
+                    End If
+                    Throw
+                Finally
+                    cn.Close()
+                End Try
                 cn = Nothing
             End If
         End Using

@@ -35,7 +35,7 @@ Public Class oVENTAS_FACTURAS_COMPROBANTES_ASOCIADOS
     End Sub
 #Region "Cola"
     ''' <summary>
-    ''' Copies the first row queued under registro_cola into the live table under the new number
+    ''' Copies every row queued under registro_cola into the live table under the new number
     ''' registro, and returns registro unchanged. The queue row is left in place.
     ''' </summary>
     Public Shared Function INSERT_FROM_COLA(ByVal trs As SqlClient.SqlTransaction, ByVal registro_cola As Integer, ByVal registro As Integer) As Integer
@@ -71,12 +71,17 @@ Public Class oVENTAS_FACTURAS_COMPROBANTES_ASOCIADOS
             ' REGISTRO takes the new number, not registro_cola. REGISTRO_CUIT and NUMERO_LOCAL
             ' come from mDB.
             cmd.Parameters.AddWithValue("REGISTRO", registro)
-            For i As Integer = 3 To dt.Columns.Count - 1
-                ' Only Rows(0) is copied. When nothing is queued this throws and no row is
-                ' inserted.
-                cmd.Parameters.AddWithValue("@" + dt.Columns(i).ColumnName, dt.Rows(0)(i))
+            For Each row As DataRow In dt.Rows
+                For i As Integer = 3 To dt.Columns.Count - 1
+                    ' Every queued row is copied. When nothing is queued no row is
+                    ' inserted.
+                    cmd.Parameters.AddWithValue("@" + dt.Columns(i).ColumnName, row(i))
+                Next
+                cmd.ExecuteNonQuery()
+                While cmd.Parameters.Count > 3
+                    cmd.Parameters.RemoveAt(3)
+                End While
             Next
-            cmd.ExecuteNonQuery()
         End Using
         Return registro
     End Function

@@ -32,8 +32,8 @@ Public Class oVENTAS_FACTURAS_ERRORES
     End Sub
 #Region "Cola"
     ''' <summary>
-    ''' Inserts the first row queued under registro_cola with REGISTRO set to registro, and returns
-    ''' registro. The queue row stays where it is.
+    ''' Inserts every row queued under registro_cola with REGISTRO set to registro, and returns
+    ''' registro. The queue rows stay where they are.
     ''' </summary>
     Public Shared Function INSERT_FROM_COLA(ByVal trs As SqlClient.SqlTransaction, ByVal registro_cola As Integer, ByVal registro As Integer) As Integer
         Dim dt As New DataTable
@@ -60,14 +60,17 @@ Public Class oVENTAS_FACTURAS_ERRORES
         Dim sSQL As String
         sSQL = "INSERT INTO VENTAS_FACTURAS_ERRORES (" + sSQL_Campos + ") VALUES (" + sSQL_Parametros + ")"
         Using cmd As New SqlClient.SqlCommand(sSQL, trs.Connection, trs)
-            cmd.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-            cmd.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
-            cmd.Parameters.AddWithValue("REGISTRO", registro)
-            ' With no queued row, Rows(0) throws before the insert runs.
-            For i As Integer = 3 To dt.Columns.Count - 1
-                cmd.Parameters.AddWithValue("@" + dt.Columns(i).ColumnName, dt.Rows(0)(i))
+            ' Each queued row is inserted; with no queued row, nothing is inserted.
+            For Each row As DataRow In dt.Rows
+                cmd.Parameters.Clear()
+                cmd.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+                cmd.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+                cmd.Parameters.AddWithValue("REGISTRO", registro)
+                For i As Integer = 3 To dt.Columns.Count - 1
+                    cmd.Parameters.AddWithValue("@" + dt.Columns(i).ColumnName, row(i))
+                Next
+                cmd.ExecuteNonQuery()
             Next
-            cmd.ExecuteNonQuery()
         End Using
         Return registro
     End Function

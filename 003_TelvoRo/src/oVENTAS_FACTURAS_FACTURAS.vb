@@ -45,6 +45,7 @@ Public Class oVENTAS_FACTURAS_FACTURAS
                            REGISTRO_CUIT = @REGISTRO_CUIT AND 
                            NUMERO_LOCAL = @NUMERO_LOCAL AND 
                            REGISTRO = @REGISTRO AND 
+                           RENGLON = @RENGLON AND 
                            NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND 
                            REGISTRO_FACTURA = @REGISTRO_FACTURA AND 
                            RENGLON_FACTURA = @RENGLON_FACTURA"
@@ -52,6 +53,7 @@ Public Class oVENTAS_FACTURAS_FACTURAS
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
+            cmd.Parameters.AddWithValue("@RENGLON", renglon)
             cmd.Parameters.AddWithValue("@NUMERO_LOCAL_FACTURA", numero_local_factura)
             cmd.Parameters.AddWithValue("@REGISTRO_FACTURA", registro_factura)
             ' Passed as Integer to match the INTEGER column type of RENGLON_FACTURA.
@@ -155,8 +157,8 @@ Public Class oVENTAS_FACTURAS_FACTURAS
     End Function
 #Region "Cola"
     ''' <summary>
-    ''' Copies the first link queued under registro_cola into the live table with REGISTRO replaced
-    ''' by registro. Only the first row returned is copied, and the queue is not cleared.
+    ''' Copies the links queued under registro_cola into the live table with REGISTRO replaced
+    ''' by registro. The queue is not cleared.
     ''' </summary>
     Public Shared Function INSERT_FROM_COLA(ByVal trs As SqlClient.SqlTransaction, ByVal registro_cola As Integer, ByVal registro As Integer) As Integer
         Dim dt As New DataTable
@@ -194,6 +196,12 @@ Public Class oVENTAS_FACTURAS_FACTURAS
                 cmd.Parameters.AddWithValue("@" + dt.Columns(i).ColumnName, dt.Rows(0)(i))
             Next
             cmd.ExecuteNonQuery()
+            For r As Integer = 1 To dt.Rows.Count - 1
+                For i As Integer = 3 To dt.Columns.Count - 1
+                    cmd.Parameters("@" + dt.Columns(i).ColumnName).Value = dt.Rows(r)(i)
+                Next
+                cmd.ExecuteNonQuery()
+            Next
         End Using
         Return registro
     End Function

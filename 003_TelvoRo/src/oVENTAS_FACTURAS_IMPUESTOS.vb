@@ -141,7 +141,7 @@ Public Class oVENTAS_FACTURAS_IMPUESTOS
         Dim SQL, CAMPOS, VALORES As String
 
         Dim dt As New DataTable
-        Using da As New System.Data.SqlClient.SqlDataAdapter("SELECT * FROM COLA_VENTAS_FACTURAS_IMPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+        Using da As New System.Data.SqlClient.SqlDataAdapter("SELECT * FROM COLA_VENTAS_FACTURAS_IMPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", trs.Connection)
             da.SelectCommand.Transaction = trs
             da.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             ' The queue lookup uses mDB.P_NUMERO_LOCAL and registro_cola, while the copied line is
@@ -168,17 +168,19 @@ Public Class oVENTAS_FACTURAS_IMPUESTOS
         CAMPOS = CAMPOS.Substring(0, CAMPOS.Length - 1)
         VALORES = VALORES.Substring(0, VALORES.Length - 1)
         SQL = "INSERT INTO VENTAS_FACTURAS_IMPUESTOS (" & CAMPOS & ") VALUES (" & VALORES & ")"
-        Using cmd As New SqlCommand(SQL, trs.Connection, trs)
-            cmd.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-            cmd.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
-            cmd.Parameters.AddWithValue("REGISTRO", registro)
-            For i As Integer = 3 To dt.Columns.Count - 1
-                ' Values come from the first queued row, so at least one row must exist for
-                ' registro_cola.
-                cmd.Parameters.AddWithValue("@" & dt.Columns(i).ColumnName, dt.Rows(0)(i))
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
+        For Each row As DataRow In dt.Rows
+            Using cmd As New SqlCommand(SQL, trs.Connection, trs)
+                cmd.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+                cmd.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+                cmd.Parameters.AddWithValue("REGISTRO", registro)
+                For i As Integer = 3 To dt.Columns.Count - 1
+                    ' Values come from the current queued row; one line is inserted per
+                    ' queued row of registro_cola.
+                    cmd.Parameters.AddWithValue("@" & dt.Columns(i).ColumnName, row(i))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        Next
         ' This returns the registro that was passed in, not a value produced by the insert.
         Return registro
     End Function

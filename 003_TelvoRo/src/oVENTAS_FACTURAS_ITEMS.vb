@@ -433,13 +433,17 @@ Public Class oVENTAS_FACTURAS_ITEMS
          cmd.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
          cmd.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
          cmd.Parameters.AddWithValue("REGISTRO", registro)
-         ' Only tb.Rows(0) is inserted, and the query has no ORDER BY to fix which row that is. An
-         ' empty queue result makes Rows(0) throw. DBNull values pass through and are stored as
-         ' NULL.
-         For i As Integer = 3 To tb.Columns.Count - 1
-            cmd.Parameters.AddWithValue("@" & tb.Columns(i).ColumnName, tb.Rows(0)(i))
+         ' Every queued row is inserted, each with its own values. An empty queue result inserts
+         ' nothing. DBNull values pass through and are stored as NULL.
+         For Each fila As DataRow In tb.Rows
+            For i As Integer = 3 To tb.Columns.Count - 1
+               If cmd.Parameters.Contains("@" & tb.Columns(i).ColumnName) Then
+                  cmd.Parameters.RemoveAt("@" & tb.Columns(i).ColumnName)
+               End If
+               cmd.Parameters.AddWithValue("@" & tb.Columns(i).ColumnName, fila(i))
+            Next
+            cmd.ExecuteNonQuery()
          Next
-         cmd.ExecuteNonQuery()
       End Using
 
       Return registro

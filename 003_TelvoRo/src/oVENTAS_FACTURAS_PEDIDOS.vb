@@ -186,9 +186,11 @@ Public Class oVENTAS_FACTURAS_PEDIDOS
 
    Shared Sub REVERTIR_IMPUTACION(ByVal trs As SqlClient.SqlTransaction, ByVal numero_local As Byte, ByVal registro As Integer, ByVal renglon As Int16, ByVal registro_pedido As Integer, ByVal renglon_pedido As Int16)
       ' Subtracts the quantity stored on the link, not a caller-supplied one, so the row must
-      ' still hold its old CANTIDAD when this runs. It is read through SELECT_CANTIDAD on its own
-      ' connection, outside trs.
-      Dim cantidad_actual As Decimal = oVENTAS_FACTURAS_PEDIDOS.SELECT_CANTIDAD(numero_local, registro, renglon, registro_pedido, renglon_pedido)
+      ' still hold its old CANTIDAD when this runs. It is read within trs.
+      Dim cantidad_actual As Decimal
+      Using cmdCantidad As New SqlClient.SqlCommand("SELECT CANTIDAD FROM VENTAS_FACTURAS_PEDIDOS WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & numero_local & " AND REGISTRO = " & registro & " AND RENGLON = " & renglon & " AND REGISTRO_PEDIDO = " & registro_pedido & " AND RENGLON_PEDIDO = " & renglon_pedido, trs.Connection, trs)
+         cantidad_actual = cmdCantidad.ExecuteScalar
+      End Using
       Using cmd As New SqlClient.SqlCommand("UPDATE VENTAS_PEDIDOS_ITEMS SET CANTIDAD_IMPUTADO = CANTIDAD_IMPUTADO - @CANTIDAD WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)
          cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
          cmd.Parameters.AddWithValue("@REGISTRO", registro_pedido)
@@ -323,7 +325,7 @@ Public Class oVENTAS_FACTURAS_PEDIDOS
    End Function
 
    ''' <summary>
-   ''' Copies a queued link into the table under the new invoice registro and returns that registro.
+   ''' Copies the queued links into the table under the new invoice registro and returns that registro.
    ''' </summary>
    Shared Function INSERT_FROM_COLA(ByVal trs As SqlClient.SqlTransaction, ByVal registro_cola As Integer, ByVal registro As Integer) As Integer
       Dim DT_A As New DataTable
@@ -356,17 +358,20 @@ Public Class oVENTAS_FACTURAS_PEDIDOS
       Dim SQL As String = "INSERT INTO VENTAS_FACTURAS_PEDIDOS (" & SQL_COLUMNAS & ") VALUES (" & SQL_PARAMETROS & ")"
 
       Using CMD As New SqlClient.SqlCommand(SQL, trs.Connection, trs)
-         CMD.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-         CMD.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
-         CMD.Parameters.AddWithValue("REGISTRO", registro)
-         ' Only the first queued row is copied. When the queue has no rows for registro_cola,
-         ' Rows(0) throws.
-         For i As Integer = 3 To DT_A.Columns.Count - 1
-            'de la columna 4 en adelante se agrega el codigo y las restantes
-            CMD.Parameters.AddWithValue("@" & DT_A.Columns(i).ColumnName, DT_A.Rows(0)(i))
+         ' Every queued row is copied. When the queue has no rows for registro_cola, nothing is
+         ' inserted.
+         For Each FILA As DataRow In DT_A.Rows
+            CMD.Parameters.Clear()
+            CMD.Parameters.AddWithValue("REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+            CMD.Parameters.AddWithValue("NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+            CMD.Parameters.AddWithValue("REGISTRO", registro)
+            For i As Integer = 3 To DT_A.Columns.Count - 1
+               'de la columna 4 en adelante se agrega el codigo y las restantes
+               CMD.Parameters.AddWithValue("@" & DT_A.Columns(i).ColumnName, FILA(i))
+            Next
+            ' Unlike INSERT, this never touches CANTIDAD_IMPUTADO on the order items.
+            CMD.ExecuteNonQuery()
          Next
-         ' Unlike INSERT, this never touches CANTIDAD_IMPUTADO on the order items.
-         CMD.ExecuteNonQuery()
       End Using
       Return registro
    End Function

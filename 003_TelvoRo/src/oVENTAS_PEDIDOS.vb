@@ -67,13 +67,13 @@ Public Class oVENTAS_PEDIDOS
             ' Listing query for the current company. CLAVE_UNICA is the three-digit local
             ' followed by the registro; for example, NUMERO_LOCAL 7 and REGISTRO 152 give
             ' '007152'. NUMERO_DISPOSITIVO_PREVENTA pads the device to four digits; for
-            ' example, device 12 and preventa 345 give '0012-345'. With '+' concatenation, a
-            ' NULL in any part makes the whole TEXTO_BUSCAR NULL.
+            ' example, device 12 and preventa 345 give '0012-345'. Each part of TEXTO_BUSCAR
+            ' is wrapped in ISNULL, so a NULL part counts as empty text.
             Dim _sql As String = "
             SELECT 
             VENTAS_PEDIDOS.*, 
             RIGHT('000' + LTRIM(STR(VENTAS_PEDIDOS.NUMERO_LOCAL)), 3) + LTRIM(STR(VENTAS_PEDIDOS.REGISTRO)) AS CLAVE_UNICA, 
-            LTRIM(STR(VENTAS_PEDIDOS.NUMERO_CLIENTE)) + VENTAS_PEDIDOS.NOMBRE + VENTAS_PEDIDOS.DESCRIPCION + VENTAS_PEDIDOS.NUMERO_DOCUMENTO + VENTAS_PEDIDOS.DESCRIPCION + TIPOS_CONDICION_IVA_CLIENTES.DESCRIPCION + TIPOS_CONDICION_VENTA.DESCRIPCION + RIGHT('00000' + LTRIM(STR(VENTAS_PEDIDOS.NUMERO1)), 5) + RIGHT('00000000' + LTRIM(STR(VENTAS_PEDIDOS.NUMERO2)), 8) AS TEXTO_BUSCAR, 
+            ISNULL(LTRIM(STR(VENTAS_PEDIDOS.NUMERO_CLIENTE)), '') + ISNULL(VENTAS_PEDIDOS.NOMBRE, '') + ISNULL(VENTAS_PEDIDOS.DESCRIPCION, '') + ISNULL(VENTAS_PEDIDOS.NUMERO_DOCUMENTO, '') + ISNULL(VENTAS_PEDIDOS.DESCRIPCION, '') + ISNULL(TIPOS_CONDICION_IVA_CLIENTES.DESCRIPCION, '') + ISNULL(TIPOS_CONDICION_VENTA.DESCRIPCION, '') + ISNULL(RIGHT('00000' + LTRIM(STR(VENTAS_PEDIDOS.NUMERO1)), 5), '') + ISNULL(RIGHT('00000000' + LTRIM(STR(VENTAS_PEDIDOS.NUMERO2)), 8), '') AS TEXTO_BUSCAR, 
             RIGHT('0000' + LTRIM(STR(VENTAS_PEDIDOS.NUMERO_DISPOSITIVO)), 4) + '-' + CONVERT(NVARCHAR, VENTAS_PEDIDOS.NUMERO_PREVENTA) AS NUMERO_DISPOSITIVO_PREVENTA,
             TIPOS_DOCUMENTO.DESCRIPCION AS DESCRIPCION_TIPO_DOCUMENTO, 
             TIPOS_CONDICION_IVA_CLIENTES.DESCRIPCION AS DESCRIPCION_CONDICION_IVA, 
@@ -465,8 +465,12 @@ Public Class oVENTAS_PEDIDOS
 
             _Cmd.Parameters.AddWithValue("@CONDICION_VENTA", tipo_condicion_venta)
             _Cmd.Parameters.AddWithValue("@CODIGO_LISTA_PRECIOS", codigo_lista_precios)
-            ' This call stores fecha_vigencia as given, with no Date.MinValue-to-NULL mapping.
-            _Cmd.Parameters.AddWithValue("@FECHA_VIGENCIA", fecha_vigencia)
+            ' Date.MinValue is stored as NULL, as in INSERT.
+            If fecha_vigencia <> Nothing Then
+                _Cmd.Parameters.AddWithValue("@FECHA_VIGENCIA", fecha_vigencia)
+            Else
+                _Cmd.Parameters.AddWithValue("@FECHA_VIGENCIA", DBNull.Value)
+            End If
 
 
             _Cmd.Parameters.AddWithValue("@MAIL", mail)
@@ -554,7 +558,7 @@ Public Class oVENTAS_PEDIDOS
     ''' </summary>
     Public Shared Sub UPDATE_FECHA_MAIL(ByVal trs As SqlTransaction, ByVal numero_local As Byte, ByVal registro As Int32, ByVal fecha As Date)
 
-        Using _Cmd As New SqlCommand("UPDATE VENTAS_PEDIDOS SET FE_FECHA_MAIL = @FE_FECHA_MAIL WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", trs.Connection, trs)
+        Using _Cmd As New SqlCommand("UPDATE VENTAS_PEDIDOS SET FECHA_MAIL = @FE_FECHA_MAIL WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", trs.Connection, trs)
             _Cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             _Cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
             _Cmd.Parameters.AddWithValue("@REGISTRO", registro)
@@ -1512,9 +1516,9 @@ Public Class oVENTAS_PEDIDOS
 
     Public Shared Function SELECT_NUMERO_LOCAL_REPARTO(ByVal trs As SqlTransaction, ByVal numero_local As Byte, ByVal registro As Int32, ByVal numero_local_reparto As Int32) As Int32
 
-        ' The lookup matches company and REGISTRO. A NULL or 0 delivery point and a missing
+        ' The lookup matches company, NUMERO_LOCAL and REGISTRO. A NULL or 0 delivery point and a missing
         ' row all come back as Int32.MinValue.
-        Using _Cmd As New SqlCommand("SELECT ISNULL(NUMERO_LOCAL_REPARTO, 0) FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
+        Using _Cmd As New SqlCommand("SELECT ISNULL(NUMERO_LOCAL_REPARTO, 0) FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", trs.Connection, trs)
 
             _Cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             _Cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
@@ -1540,7 +1544,7 @@ Public Class oVENTAS_PEDIDOS
 
             ' Unlike the transactional overload, this one returns 0, not Int32.MinValue, when
             ' no delivery point is set or the row is missing.
-            Dim _Sql As String = "SELECT ISNULL(NUMERO_LOCAL_REPARTO, 0) FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO"
+            Dim _Sql As String = "SELECT ISNULL(NUMERO_LOCAL_REPARTO, 0) FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO"
             Using _Cmd As New SqlCommand(_Sql, _ConnSQLS)
                 _Cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                 _Cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)

@@ -176,4 +176,36 @@ Public Class VentasTests
       Assert.Equal(119D, oTABLA_ITEMS_VENTA_PRECIOS.SELECT_PRECIO("YV1", 2))
    End Sub
 
+   ''' <summary>An order of one line, valid until fecha_vigencia (Nothing: no date); its registro.</summary>
+   Private Shared Function PedidoDeUnRenglon(trs As SqlTransaction, fecha_vigencia As Date) As Integer
+      Dim ds As New DataSetVENTAS_PEDIDOS
+      Fila(Of DataSetVENTAS_PEDIDOS.VENTAS_PEDIDOS_ITEMSRow)(ds.VENTAS_PEDIDOS_ITEMS, "RENGLON", 1, "CODIGO", "A1", "DESCRIPCION", "YERBA", "CANTIDAD", 10D, "PRECIO", 100D, "IMPORTE_TOTAL", 1210D)
+      Return oVENTAS_PEDIDOS.INSERT(trs, #3/1/2024#, 1, 16, 7, TiposCondicionIVAClientesENUM.ConsumidorFinal, 96, "20111222", "CLIENTE", "", "", "", "", "POSADAS", "3300", 14S, "", TiposCondicionVentaENUM.Contado, 1, fecha_vigencia,
+                                    0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, TiposMonedaENUM.PESOS, 1D, "", Integer.MinValue, Nothing, Int32.MinValue, 0, Int32.MinValue, False, ds)
+   End Function
+
+   <Fact>
+   Public Sub Un_pedido_sin_fecha_de_vigencia_se_cambia_y_la_deja_vacia()
+      Base("ELVEDOR_TEST_VENTAS_PEDIDOS_VIGENCIA", AddressOf oTABLA_CUITS.CREATE, AddressOf oVENTAS_PEDIDOS.CREATE, AddressOf oVENTAS_PEDIDOS_ITEMS.CREATE, AddressOf oVENTAS_PEDIDOS_IMPUESTOS.CREATE)
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = PedidoDeUnRenglon(trs, Nothing))
+      Dim ds As New DataSetVENTAS_PEDIDOS
+      Fila(Of DataSetVENTAS_PEDIDOS.VENTAS_PEDIDOS_ITEMSRow)(ds.VENTAS_PEDIDOS_ITEMS, "RENGLON", 1, "CODIGO", "A1", "DESCRIPCION", "YERBA", "CANTIDAD", 12D, "PRECIO", 100D, "IMPORTE_TOTAL", 1452D)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oVENTAS_PEDIDOS.UPDATE(trs, 0, registro, #3/2/2024#, 1, 16, 7, TiposCondicionIVAClientesENUM.ConsumidorFinal, 96, "20111222", "CLIENTE", "", "", "", "", "POSADAS", "3300", 14S, "", TiposCondicionVentaENUM.Contado, 1, Nothing,
+                                                        0D, 0D, 1200D, 0D, 0D, 252D, 0D, 0D, 0D, 0D, 0D, 0D, 1452D, TiposMonedaENUM.PESOS, 1D, "", Integer.MinValue, Nothing, Int32.MinValue, 0, Int32.MinValue, False, ds)
+                              End Sub)
+      Assert.Equal(12D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(0, registro, 1))
+      Assert.Equal(DBNull.Value, Tesoreria.Valor("SELECT FECHA_VIGENCIA FROM VENTAS_PEDIDOS"))
+   End Sub
+
+   <Fact>
+   Public Sub Un_pedido_guarda_la_fecha_en_que_se_mando_por_mail()
+      Base("ELVEDOR_TEST_VENTAS_PEDIDOS_MAIL", AddressOf oTABLA_CUITS.CREATE, AddressOf oVENTAS_PEDIDOS.CREATE, AddressOf oVENTAS_PEDIDOS_ITEMS.CREATE, AddressOf oVENTAS_PEDIDOS_IMPUESTOS.CREATE)
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = PedidoDeUnRenglon(trs, #3/31/2024#))
+      BaseDatos.EnTransaccion(Sub(trs) oVENTAS_PEDIDOS.UPDATE_FECHA_MAIL(trs, 0, registro, #3/5/2024#))
+      Assert.Equal(#3/5/2024#, CDate(Tesoreria.Valor("SELECT FECHA_MAIL FROM VENTAS_PEDIDOS")))
+   End Sub
+
 End Class

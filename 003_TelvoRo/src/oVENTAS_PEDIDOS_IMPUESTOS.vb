@@ -47,7 +47,7 @@ Public Class oVENTAS_PEDIDOS_IMPUESTOS
                                          " @TIPO_IMPUESTO, @TIPO_JURISDICCION_IIBB, @JURISDICCION_MUNICIPAL, @PORCENTAJE_IVA, @BASE_IMPONIBLE, @ALICUOTA, @IMPORTE)",
                                          trs.Connection, trs)
             CmdItem.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
-            CmdItem.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+            CmdItem.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
             CmdItem.Parameters.AddWithValue("@REGISTRO", registro)
             CmdItem.Parameters.AddWithValue("@RENGLON", Rw.RENGLON)
             CmdItem.Parameters.AddWithValue("@TIPO_DETERMINACION", Rw.TIPO_DETERMINACION)

@@ -77,7 +77,7 @@ Public Class oVENTAS_PEDIDOS_ITEMS
       For Each item In dsVENTAS_PEDIDOS.VENTAS_PEDIDOS_ITEMS
          Using cmd As New SqlCommand(sSQL, trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
-            cmd.Parameters.AddWithValue("@NUMERO_LOCAL", P_NUMERO_LOCAL)
+            cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
             cmd.Parameters.AddWithValue("@RENGLON", item.RENGLON)
             ' In Visual Basic, Nothing compares equal to "", so both an empty and a missing code

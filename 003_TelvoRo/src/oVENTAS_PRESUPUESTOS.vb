@@ -404,7 +404,7 @@ Public Class oVENTAS_PRESUPUESTOS
     Public Shared Sub UPDATE_FECHA_MAIL(trs As SqlTransaction, numero_local As Byte, registro As Integer, fecha As Date)
         Dim S As String
 
-        S = "UPDATE VENTAS_PRESUPUESTOS SET FE_FECHA_MAIL = @FE_FECHA_MAIL WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO"
+        S = "UPDATE VENTAS_PRESUPUESTOS SET FECHA_MAIL = @FE_FECHA_MAIL WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO"
         Using CMD As New SqlCommand(S, trs.Connection, trs)
             CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             CMD.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)

@@ -208,4 +208,16 @@ Public Class VentasTests
       Assert.Equal(#3/5/2024#, CDate(Tesoreria.Valor("SELECT FECHA_MAIL FROM VENTAS_PEDIDOS")))
    End Sub
 
+   <Fact>
+   Public Sub Un_presupuesto_guarda_la_fecha_en_que_se_mando_por_mail()
+      Base("ELVEDOR_TEST_VENTAS_PRESUPUESTOS_MAIL", AddressOf oTABLA_CUITS.CREATE, AddressOf oVENTAS_PRESUPUESTOS.CREATE, AddressOf oVENTAS_PRESUPUESTOS_ITEMS.CREATE, AddressOf oVENTAS_PRESUPUESTOS_IMPUESTOS.CREATE)
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 registro = oVENTAS_PRESUPUESTOS.INSERT(trs, #4/1/2024#, 1, 4, Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "MOSTRADOR", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, 1, #4/30/2024#,
+                                                                        0D, 0D, 400D, 0D, 0D, 84D, 0D, 0D, 0D, 0D, 0D, 0D, 484D, TiposMonedaENUM.PESOS, 1D, "OBRA", Integer.MinValue, False, New DataSetVENTAS_PRESUPUESTOS)
+                              End Sub)
+      BaseDatos.EnTransaccion(Sub(trs) oVENTAS_PRESUPUESTOS.UPDATE_FECHA_MAIL(trs, 0, registro, #4/5/2024#))
+      Assert.Equal(#4/5/2024#, CDate(Tesoreria.Valor("SELECT FECHA_MAIL FROM VENTAS_PRESUPUESTOS")))
+   End Sub
+
 End Class

@@ -63,7 +63,7 @@ Public Class oVENTAS_PRESUPUESTOS_ITEMS
       Using cmd As New SqlClient.SqlCommand(sql_insert, trs.Connection, trs)
 
         cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-        cmd.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+        cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
         cmd.Parameters.AddWithValue("@REGISTRO", registro)
         cmd.Parameters.AddWithValue("@RENGLON", VENTAS_PRESUPUESTOS_ITEMS.RENGLON)
         ' An empty item code is stored as NULL, not as an empty string. SQL equality never matches

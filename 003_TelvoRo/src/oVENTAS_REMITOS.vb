@@ -235,9 +235,9 @@ Public Class oVENTAS_REMITOS
                                   ByVal dsVENTAS_REMITOS As DataSetVENTAS_REMITOS) As Integer
 
         ' The new registro is one more than the highest for this CUIT and local. Example: a
-        ' highest registro of 41 gives 42. With no notes yet, SELECT_MAX_REGISTRO returns 0 and
+        ' highest registro of 41 gives 42. With no notes yet, the highest reads as 0 and
         ' the first note gets 1.
-        Dim sRegistro As Integer = SELECT_MAX_REGISTRO() + 1
+        Dim sRegistro As Integer = SELECT_MAX_REGISTRO_TRS(trs) + 1
         Using cmd As New SqlClient.SqlCommand("INSERT INTO VENTAS_REMITOS " &
                                               "(REGISTRO_CUIT, " &
                                               "NUMERO_LOCAL, " &
@@ -1059,6 +1059,16 @@ Public Class oVENTAS_REMITOS
 
     End Function
 
+    Private Shared Function SELECT_MAX_REGISTRO_TRS(ByVal trs As SqlTransaction) As Integer
+        Using cmd As New System.Data.SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM VENTAS_REMITOS WITH (UPDLOCK, HOLDLOCK) WHERE " &
+                                                          "REGISTRO_CUIT = @REGISTRO_CUIT AND " &
+                                                          "NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+            cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+            cmd.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+            Return CInt(cmd.ExecuteScalar)
+        End Using
+    End Function
+
     Public Shared Function SELECT_MAX_NUMERO2(ByVal punto_venta As Integer, ByVal letra As String, ByVal tipo_comprobante As Short) As Long
         Using cnn As New System.Data.SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cnn.Open()
@@ -1126,8 +1136,13 @@ Public Class oVENTAS_REMITOS
         Using cnn As New System.Data.SqlClient.SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cnn.Open()
             Using cmd As New System.Data.SqlClient.SqlCommand("SELECT TOP 1 NOMBRE FROM VENTAS_REMITOS WHERE " &
-                                                              "REGISTRO_CUIT = " & mDB.REGISTRO_CUIT &
+                                                              "REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND " &
+                                                              "TIPO_DOCUMENTO = @TIPO_DOCUMENTO AND " &
+                                                              "NUMERO_DOCUMENTO = @NUMERO_DOCUMENTO" &
                                                               " ORDER BY FECHA DESC , REGISTRO DESC", cnn)
+
+                cmd.Parameters.AddWithValue("@TIPO_DOCUMENTO", tipo_documento)
+                cmd.Parameters.AddWithValue("@NUMERO_DOCUMENTO", numero_documento)
 
                 Dim dbRow As SqlClient.SqlDataReader = cmd.ExecuteReader
                 If dbRow.Read Then
@@ -1349,7 +1364,7 @@ Public Class oVENTAS_REMITOS
                              ByVal registro As Integer)
 
 
-        Dim registro_asientos_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.RemitoVenta, mDB.P_NUMERO_LOCAL, registro)
+        Dim registro_asientos_stock As Integer = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.RemitoVenta, numero_local, registro)
         Dim anulado As Boolean = oVENTAS_REMITOS.SELECT_ANULADO(numero_local, registro)
 
         DELETE_ASIENTOS_COSTOS(trs, numero_local, registro)
@@ -1570,9 +1585,9 @@ Public Class oVENTAS_REMITOS
 
         Dim registro_asientos_stock As Integer
 
-        registro_asientos_stock = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.RemitoVenta, mDB.P_NUMERO_LOCAL, registro)
+        registro_asientos_stock = oASIENTOS_STOCK.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosStockENUM.RemitoVenta, numero_local, registro)
         If registro_asientos_stock <> 0 Then
-            oASIENTOS_STOCK.DELETE(trs, mDB.P_NUMERO_LOCAL, registro_asientos_stock)
+            oASIENTOS_STOCK.DELETE(trs, numero_local, registro_asientos_stock)
         End If
 
         ' Str formats the decimal with a period regardless of culture, with a leading space for
@@ -2078,6 +2093,7 @@ Public Class oVENTAS_REMITOS
 
                     ' The new concept is referenced with the current local number,
                     ' mDB.P_NUMERO_LOCAL, not the note's numero_local.
+                    row.NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS = mDB.P_NUMERO_LOCAL
                     oVENTAS_REMITOS_ITEMS.UPDATE_REGISTRO_ASIENTOS_COSTOS_CONCEPTOS(trs,
                                                                                     numero_local,
                                                                                     registro,
@@ -2117,7 +2133,7 @@ Public Class oVENTAS_REMITOS
                 ' UPDATE_CANTIDAD_DESTINADOS runs after the concept is written, on both the new
                 ' and the existing path, so the destined quantity is recalculated from the final
                 ' values.
-                oASIENTOS_COSTOS_CONCEPTOS.UPDATE_CANTIDAD_DESTINADOS(trs, numero_local, row.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS)
+                oASIENTOS_COSTOS_CONCEPTOS.UPDATE_CANTIDAD_DESTINADOS(trs, row.NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS, row.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS)
 
                 ' Each item adds one line to the shared log builder, whether it was recorded or
                 ' skipped. The caller can then show the user which items were omitted.

@@ -190,9 +190,13 @@ Public Class oVENTAS_REMITOS_FACTURAS
     Public Shared Sub REVERTIR_IMPUTACION(ByVal trs As SqlTransaction, ByVal numero_local As Byte, ByVal registro As Integer, ByVal renglon As Short, ByVal numero_local_factura As Byte, _
                                           ByVal registro_factura As Integer, ByVal renglon_factura As Short)
         Dim cmd_text As String, cantidad_renglon_factura_remito As Decimal
-        ' SELECT_CANTIDAD reads on its own connection, not through trs. If no link row matches, it
+        ' The stored link quantity is read through trs. If no link row matches, it
         ' yields 0 and the subtractions below change nothing.
-        cantidad_renglon_factura_remito = SELECT_CANTIDAD(numero_local, registro, renglon, numero_local_factura, registro_factura, renglon_factura)
+        Using cmd As New SqlCommand("SELECT CANTIDAD FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & numero_local & " AND " & _
+                       "REGISTRO = " & registro & " AND RENGLON = " & renglon & " AND NUMERO_LOCAL_FACTURA = " & numero_local_factura & " AND " & _
+                       "REGISTRO_FACTURA = " & registro_factura & " AND RENGLON_FACTURA = " & renglon_factura, trs.Connection, trs)
+            cantidad_renglon_factura_remito = CType(cmd.ExecuteScalar, Decimal)
+        End Using
         ' se actualiza el campo CANTIDAD_FACTURADO en el renglón del item
         cmd_text = "UPDATE VENTAS_REMITOS_ITEMS SET CANTIDAD_FACTURADO = CANTIDAD_FACTURADO - @CANTIDAD WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND " & _
                    "NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON"

@@ -126,7 +126,7 @@ Public Class oVENTAS_REMITOS_ITEMS
                 ' The two cost-concept columns are written or nulled together, driven only by the
                 ' null state of REGISTRO_ASIENTOS_COSTOS_CONCEPTOS.
                 If Not oRow.IsREGISTRO_ASIENTOS_COSTOS_CONCEPTOSNull Then
-                    cmd.Parameters.AddWithValue("@NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS", oRow.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS)
+                    cmd.Parameters.AddWithValue("@NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS", oRow.NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS)
                     cmd.Parameters.AddWithValue("@REGISTRO_ASIENTOS_COSTOS_CONCEPTOS", oRow.REGISTRO_ASIENTOS_COSTOS_CONCEPTOS)
                 Else
                     cmd.Parameters.AddWithValue("@NUMERO_LOCAL_ASIENTOS_COSTOS_CONCEPTOS", DBNull.Value)

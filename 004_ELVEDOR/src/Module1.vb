@@ -37,9 +37,9 @@ Module Module1
             End
         End Try
 
-        ' When this branch runs, the user picks a folder, and cancelling keeps PATH_ACTUAL as it
-        ' was.
-        If oConfiguracionPATHs.PATH_ACTUAL.Count > 0 Then 'solicitamos seleccionar el path donde están los archivos del programa
+        ' When this branch runs, the user picks a folder, and cancelling uses the first path, as
+        ' with a single one.
+        If oConfiguracionPATHs.PATHS.Count > 1 Then 'solicitamos seleccionar el path donde están los archivos del programa
 
             With frmPaths
 
@@ -51,6 +51,10 @@ Module Module1
                     ' The second column of the first selected row holds the path, so the form must
                     ' return a selection whenever it is not cancelled.
                     oConfiguracionPATHs.PATH_ACTUAL = .lv.SelectedItems(0).SubItems(1).Text
+
+                Else 'uso el primer path
+
+                    oConfiguracionPATHs.PATH_ACTUAL = oConfiguracionPATHs.PATHS(0)
 
                 End If
 

@@ -92,6 +92,21 @@ Public Class ArranqueTests
       Assert.True(ZenlaNix.oConfiguracionLocalBascula.PEDIR_NUMERO_BASCULA)
    End Sub
 
+   ''' <summary>With two folders named and none chosen yet, the start asks for the folder; the first is taken.</summary>
+   <Fact>
+   Public Sub Con_dos_carpetas_el_inicio_pide_elegir_la_carpeta()
+      BaseConEmpresa("ELVEDOR_TEST_ARRANQUE_CARPETAS")
+      Dim carpeta = CarpetaPuesto()
+      Try
+         IO.File.WriteAllText(IO.Path.Combine(Application.StartupPath, "PATH_CONFIGURACION.XML"),
+                              "<CONFIGURACION><VERSION>2</VERSION><PATHS><PATH>" & carpeta & "</PATH><PATH>" & carpeta & "-OTRA</PATH></PATHS></CONFIGURACION>")
+         Assert.Equal({"frmPaths", "frmBase_datos_buscar"}, Iniciar().Take(2))
+         Assert.True(IO.File.Exists(IO.Path.Combine(carpeta, "CONFIGURACION.XML")))
+      Finally
+         IO.File.Delete(IO.Path.Combine(Application.StartupPath, "PATH_CONFIGURACION.XML"))
+      End Try
+   End Sub
+
 End Class
 
 ''' <summary>

@@ -6,7 +6,7 @@ Public Class frmMenu
 
         ' And binds tighter than Or, so a SUPERVISOR user always loses the tickets menu; any other
         ' user keeps it only when matching one of the three operator names.
-        If mDB.USUARIO <> "OPERADOR_A" And mDB.USUARIO.ToUpper <> "OPERADOR_B" And mDB.USUARIO.ToUpper <> "OPERADOR_C" Or mDB.USUARIO = "SUPERVISOR" Then
+        If mDB.USUARIO.ToUpper <> "OPERADOR_A" And mDB.USUARIO.ToUpper <> "OPERADOR_B" And mDB.USUARIO.ToUpper <> "OPERADOR_C" Or mDB.USUARIO = "SUPERVISOR" Then
             TiquesSalidaToolStripButton2.Visible = False
             TiquesSalidaToolStripSeparator1.Visible = False
         End If

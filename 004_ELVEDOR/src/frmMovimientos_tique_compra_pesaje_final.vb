@@ -252,7 +252,7 @@ Public Class frmMovimientos_tique_compra_pesaje_final
             MessageBox.Show("No se ha establecido el número de operador INYM." & vbNewLine & vbNewLine &
                             "Ignorar y continuar?", "ATENCION",
                             MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2) = DialogResult.No Then
-            txtNumero_proveedor.Focus()
+            txtNumero_operador.Focus()
             Exit Sub
         End If
 
@@ -532,6 +532,7 @@ Public Class frmMovimientos_tique_compra_pesaje_final
                     If TelvoRo.oTABLA_PROVEEDORES_OPERADOR_INYM.SELECT_COUNT(NUMERO_PROVEEDOR) = 1 Then
                         Me.txtTipo_operador.SelectedValue =
                         TelvoRo.oTABLA_PROVEEDORES_OPERADOR_INYM.SELECT_TIPO(NUMERO_PROVEEDOR)
+                        txtTipo_operador_SelectedIndexChanged(txtTipo_operador, EventArgs.Empty)
                     End If
                 Else
                     txtNombre_proveedor.Text = ""

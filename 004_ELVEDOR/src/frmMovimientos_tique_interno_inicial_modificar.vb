@@ -206,7 +206,7 @@ Public Class frmMovimientos_tique_interno_inicial_modificar
     End Sub
 
     Private Sub txtNumero_bascula_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNumero_bascula.KeyPress
-        KeyPressed(e, mTiposGeneral.KeyPressedENUM.Fecha)
+        KeyPressed(e, mTiposGeneral.KeyPressedENUM.Entero)
     End Sub
 
     ''' <summary>

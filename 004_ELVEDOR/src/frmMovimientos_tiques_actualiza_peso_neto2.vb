@@ -24,7 +24,7 @@ Public Class frmMovimientos_tiques_actualiza_peso_neto2
                 Exit Sub
             End If
         End If
-        If Decimal.TryParse(txtCantidad_multiplo.Text, CANTIDAD_MULTIPLO) = False Then
+        If Decimal.TryParse(txtCantidad_multiplo.Text, CANTIDAD_MULTIPLO) = False OrElse (CANTIDAD_MULTIPLO = 0 AndAlso PORCENTAJE <> 100) Then
             MostrarError("Cantidad múltiplo inválido.", "MOVIMIENTOS > TIQUES > Actualizar peso neto II", "", Nothing)
             txtCantidad_multiplo.Focus()
             Exit Sub
@@ -61,7 +61,7 @@ Public Class frmMovimientos_tiques_actualiza_peso_neto2
             txtPorcentaje.Focus()
             Exit Sub
         End If
-        If Integer.TryParse(txtCantidad_multiplo.Text, CANTIDAD_MULTIPLO) = False Then
+        If Integer.TryParse(txtCantidad_multiplo.Text, CANTIDAD_MULTIPLO) = False OrElse (CANTIDAD_MULTIPLO = 0 AndAlso PORCENTAJE <> 100) Then
             MostrarError("Cantidad múltiplo inválido.", NOMBRE_MODULO & " > Calcular", "", Nothing)
 
             txtCantidad_multiplo.Focus()

@@ -356,4 +356,22 @@ Public Class TiquesCompraTests
       Assert.Empty(d.Mensajes)
    End Sub
 
+   <Fact>
+   Public Sub Un_multiplo_cero_no_recalcula_el_peso_neto_II()
+      Estacion.Compras("ELVEDOR_TEST_COMPRA_MULTIPLO_CERO")
+      Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
+      Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
+      Todos(f)
+      respuesta = Luego(Sub(o)
+                           Control(Of TextBox)(o, "txtPorcentaje").Text = "90"
+                           Control(Of TextBox)(o, "txtCantidad_multiplo").Text = "0"
+                           Pulsar(o, "cmdCalclar")
+                           Pulsar(o, "cmdAceptar")
+                           Pulsar(o, "cmdCancelar")
+                        End Sub)
+      Estacion.Opcion(f, "ActualizarPesoNeto2ToolToolStripMenuItem1").PerformClick()
+      Assert.Equal({"Cantidad múltiplo inválido.", "Cantidad múltiplo inválido."}, d.Mensajes)
+      Assert.Equal(9500D, oTIQUES_BASCULA.SELECT_PESO_NETO2(registro))
+   End Sub
+
 End Class

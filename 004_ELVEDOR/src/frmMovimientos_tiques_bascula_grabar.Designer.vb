@@ -288,7 +288,7 @@ Partial Class frmMovimientos_tiques_bascula_grabar
         Me.txtDominio.Location = New System.Drawing.Point(143, 183)
         Me.txtDominio.MaxLength = 10
         Me.txtDominio.Name = "txtDominio"
-        Me.txtDominio.Size = New System.Drawing.Size(473, 20)
+        Me.txtDominio.Size = New System.Drawing.Size(250, 20)
         Me.txtDominio.TabIndex = 5
         '
         'Label10

@@ -972,7 +972,7 @@ Public Class frmMovimientos_tiques_bascula_grabar
                     Dim NUMERO_INTERNO As Integer = mBuscar_chacra.BuscarChacra
                     If NUMERO_INTERNO Then
                         Me.txtNumero_proveedor.Text = NUMERO_INTERNO.ToString
-                        Me.txtNombre.Text = oTABLA_PROVEEDORES.SELECT_NOMBRE(NUMERO_INTERNO)
+                        Me.txtNombre.Text = oTABLA_CHACRAS.SELECT_NOMBRE(NUMERO_INTERNO)
                         Call Me.txtNumero_proveedor.Focus()
                         Call SendKeys.Send("{TAB}")
                     End If

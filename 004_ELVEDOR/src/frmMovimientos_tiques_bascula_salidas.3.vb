@@ -273,7 +273,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
             Dim sql As String = oTIQUES_BASCULA.SQL & " WHERE " & _
                 "TIQUES_BASCULA.REGISTRO_CUIT = " & REGISTRO_CUIT & " AND " & _
                 "TIQUES_BASCULA.FECHA >= '" & Format(DateSerial(Date.Today.Year, Date.Today.Month, (Date.Today.Day - Date.Today.DayOfWeek)), "yyyyMMdd") & "' AND " & _
-                "TIQUES_BASCULA.FECHA <= '" & Format(DateSerial(Date.Today.Year, Date.Today.Month, (Date.Today.Day - Date.Today.DayOfWeek) + 7), "yyyyMMdd") & "' " & _
+                "TIQUES_BASCULA.FECHA <= '" & Format(DateSerial(Date.Today.Year, Date.Today.Month, (Date.Today.Day - Date.Today.DayOfWeek) + 6), "yyyyMMdd") & "' " & _
                 "ORDER BY TIQUES_BASCULA.FECHA, TIQUES_BASCULA.REGISTRO"
             Using da As New SqlClient.SqlDataAdapter(sql, conn)
                 dtREGISTROS.Rows.Clear()
@@ -348,7 +348,11 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     CONTROL_FACTURACION = mTiposGeneral.TiposControlFacturacionTiquesBasculaENUM.SIN_CONTROLAR
                 End If
 
-                REGISTRO_PRODUCTOR_MATERIA_PRIMA = Integer.Parse(.txtNumero_proveedor.Text)
+                If .txtNumero_proveedor.Text <> "" Then
+                    REGISTRO_PRODUCTOR_MATERIA_PRIMA = Integer.Parse(.txtNumero_proveedor.Text)
+                Else
+                    REGISTRO_PRODUCTOR_MATERIA_PRIMA = Integer.MinValue
+                End If
                 NOMBRE = .txtNombre.Text
 
                 If .txtTipo_operador.SelectedValue IsNot DBNull.Value Then
@@ -476,7 +480,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     Catch ex As Exception
                         oMessageBox.MostrarExepcion("Error al grabar el registro.", "MOVIMIENTOS > TIQUES DE BASCULA", ex, Nothing)
 
-                        mTransaction.Rollback()
+                        If mTransaction.Connection IsNot Nothing Then mTransaction.Rollback()
                     End Try
                 End Using
             End If

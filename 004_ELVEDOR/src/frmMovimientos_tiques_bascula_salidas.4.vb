@@ -58,6 +58,9 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     If MessageBox.Show("El tique " & ReferenciaTique & " no se puede borrar porque está imputado en la liqudiación de compra Nº " & Format(oCOMPRAS_FACTURAS.SELECT_NUMERO1(IdLiquidacionCompra), "0000") & " - " & Format(oCOMPRAS_FACTURAS.SELECT_NUMERO2(IdLiquidacionCompra), "00000000") & " " & oCOMPRAS_FACTURAS.SELECT_LETRA(IdLiquidacionCompra) & "." & vbCrLf & vbCrLf & "Saltear el registro y continuar?", "ATENCION", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                         Exit Sub
                     End If
+                    'Quita la selección del tique omitido
+                    dg.SelectedRows(0).Selected = False
+                    Continue For
                 End If
 
             Else
@@ -186,7 +189,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     STRBLD_ERROR.Append("El tique " & _
                                         Format(oTIQUES_BASCULA.SELECT_NUMERO_BASCULA(REGISTRO), "00") & " - " & _
                                         Format(oTIQUES_BASCULA.SELECT_NUMERO_TIQUE(REGISTRO), "00000000") & _
-                                        " está anulado.")
+                                        " está anulado." & vbCrLf)
                     ERROR_ += 1
                     dg.SelectedRows(0).Selected = False
                 Else
@@ -199,6 +202,11 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                         ' the updates already applied to earlier tickets, not only the one that
                         ' failed.
                         INIcnTRAPASAR.Rollback()
+                        ' The refetched rows share their key with the removed ones until both are
+                        ' rolled back, so the key check waits until the end.
+                        dtREGISTROS.BeginLoadData()
+                        dtREGISTROS.RejectChanges()
+                        dtREGISTROS.EndLoadData()
                         Exit Sub
                     End Try
 
@@ -211,6 +219,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                         ' transaction assigned, or ADO.NET throws. Running inside it also makes
                         ' the refetch see the update made just above, before the commit.
                         DA.SelectCommand.Transaction = INIcnTRAPASAR
+                        DA.AcceptChangesDuringFill = False
                         DA.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                         DA.SelectCommand.Parameters.AddWithValue("@REGISTRO", REGISTRO)
                         Dim DTR As New DataTable
@@ -337,7 +346,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     STRBLD_ERROR.Append("El tique " & _
                                         Format(oTIQUES_BASCULA.SELECT_NUMERO_BASCULA(REGISTRO), "00") & " - " & _
                                         Format(oTIQUES_BASCULA.SELECT_NUMERO_TIQUE(REGISTRO), "00000000") & _
-                                        " está anulado.")
+                                        " está anulado." & vbCrLf)
                     ERROR_ += 1
                     dg.SelectedRows(0).Selected = False
                 Else
@@ -351,6 +360,11 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                         ' Rolls back every cost update made earlier in this run, not only the
                         ' failing ticket.
                         INIcnTRAPASAR.Rollback()
+                        ' The refetched rows share their key with the removed ones until both are
+                        ' rolled back, so the key check waits until the end.
+                        dtREGISTROS.BeginLoadData()
+                        dtREGISTROS.RejectChanges()
+                        dtREGISTROS.EndLoadData()
                         Exit Sub
                     End Try
 
@@ -365,6 +379,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                         ' Same rule as in the price update: the refetch must be enlisted in the
                         ' open transaction to run on this connection and to see the new cost.
                         DA.SelectCommand.Transaction = INIcnTRAPASAR
+                        DA.AcceptChangesDuringFill = False
                         DA.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                         DA.SelectCommand.Parameters.AddWithValue("@REGISTRO", REGISTRO)
                         Dim DTR As New DataTable

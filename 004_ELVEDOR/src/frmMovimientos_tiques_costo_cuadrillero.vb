@@ -18,7 +18,7 @@ Public Class frmMovimientos_tiques_costo_cuadrillero
 	'#################   PROPIEDADES DE CLASE   ####################################
 	'###############################################################################
 
-	Public CANCELADO As Boolean
+	Public CANCELADO As Boolean = True
 	Const NOMBRE_MODULO As String = "BASCULA > TIQUES DE BASCULA > ACTUALIZAR COSTO DE CUADRILLERO"
 
 	'###############################################################################

@@ -401,7 +401,7 @@ Public Class frmMovimientos_tiques_internos_manual_grabar
                     Exit Sub
                 End If
             Case TiposProcedenciaTiqueBasculaENUM.ALMACEN
-                If Not oTABLA_ALMACENES.EXISTE(CType(Numero_Procedencia, Int16)) Then
+                If Numero_Procedencia > Int16.MaxValue OrElse Numero_Procedencia < Int16.MinValue OrElse Not oTABLA_ALMACENES.EXISTE(CType(Numero_Procedencia, Int16)) Then
                     oMessageBox.MostrarError("Número de almacén inexistente.", "MOVIMIENTOS > PESAJE FINAL > Grabar", "", Nothing)
                     txtNumero_procedencia.Focus()
                     Exit Sub
@@ -438,7 +438,7 @@ Public Class frmMovimientos_tiques_internos_manual_grabar
                     Exit Sub
                 End If
             Case TiposDestinoTiqueBasculaENUM.ALMACEN
-                If Not oTABLA_ALMACENES.EXISTE(CType(Numero_destino, Int16)) Then
+                If Numero_destino > Int16.MaxValue OrElse Numero_destino < Int16.MinValue OrElse Not oTABLA_ALMACENES.EXISTE(CType(Numero_destino, Int16)) Then
                     oMessageBox.MostrarError("Número de almacén inexistente.", "MOVIMIENTOS > PESAJE FINAL > Grabar", "", Nothing)
                     txtNumero_destino.Focus()
                     Exit Sub

@@ -194,7 +194,8 @@ Public Class frmMovimientos_tiques_internos_pesaje_final
                 End If
 
             Case TiposProcedenciaTiqueBasculaENUM.ALMACEN
-                If Not oTABLA_ALMACENES.EXISTE(CShort(NUMERO_PROCEDENCIA)) Then
+                If NUMERO_PROCEDENCIA < Short.MinValue OrElse NUMERO_PROCEDENCIA > Short.MaxValue OrElse _
+                 Not oTABLA_ALMACENES.EXISTE(CShort(NUMERO_PROCEDENCIA)) Then
                     oMessageBox.MostrarError("Número de almacén inexistente.", "MOVIMIENTOS > TIQUE INTERNO - PESAJE FINAL > Grabar", "", Nothing)
                     txtNumero_procedencia.Focus()
                     Exit Sub
@@ -229,7 +230,8 @@ Public Class frmMovimientos_tiques_internos_pesaje_final
                 End If
 
             Case TiposDestinoTiqueBasculaENUM.ALMACEN
-                If Not oTABLA_ALMACENES.EXISTE(CShort(NUMERO_DESTINO)) Then
+                If NUMERO_DESTINO < Short.MinValue OrElse NUMERO_DESTINO > Short.MaxValue OrElse _
+                 Not oTABLA_ALMACENES.EXISTE(CShort(NUMERO_DESTINO)) Then
                     oMessageBox.MostrarError("Número de almacén inexistente.", "MOVIMIENTOS > TIQUE INTERNO - PESAJE FINAL > Grabar", "", Nothing)
                     txtNumero_destino.Focus()
                     Exit Sub
@@ -306,7 +308,7 @@ Public Class frmMovimientos_tiques_internos_pesaje_final
         ' Waste is the percentage of the weight difference, passed through Redondeo with 0. For
         ' example, an initial 12,500.00, a final 2,500.00 and 3.00 % give 10,000 * 3 / 100 =
         ' 300.00.
-        Dim PESO_DESPERDICIOS As Decimal = Redondeo((PESO_INICIAL - PESO_FINAL) * PORCENTAJE_DESPERDICIOS / 100, 0)
+        Dim PESO_DESPERDICIOS As Decimal = Redondeo(Math.Abs(PESO_INICIAL - PESO_FINAL) * PORCENTAJE_DESPERDICIOS / 100, 0)
         txtPeso_desperdicio.Text = Format(PESO_DESPERDICIOS, "###,###,##0.00")
 
         ' Net is the gap between the two weighings less the waste, whichever weighing is heavier.

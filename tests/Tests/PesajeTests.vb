@@ -304,4 +304,26 @@ Public Class PesajeTests
       Assert.Equal(registro, informes.Single().Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
    End Sub
 
+   ''' <summary>
+   ''' The internal final weighing heavier than the first (15200 kg): the user types 25200 kg and 3 % and
+   ''' leaves the weight; the waste is taken off the 10000 kg, not added to them.
+   ''' </summary>
+   <Fact>
+   Public Sub El_pesaje_final_interno_mas_pesado_que_el_primero_descuenta_el_desperdicio()
+      Dim f = Abrir("ELVEDOR_TEST_PESAJE_DESPERDICIO")
+      Elegir(f)
+      Dim pesos As String() = Nothing
+      Using d = Responder(Sub(x)
+                             Control(Of TextBox)(x, "txtPorcentaje_desperdicio").Text = "3"
+                             Dim peso = Control(Of TextBox)(x, "txtPeso_final")
+                             peso.Text = "25200"
+                             GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(peso, {EventArgs.Empty})
+                             pesos = {Control(Of Label)(x, "txtPeso_desperdicio").Text, Control(Of Label)(x, "txtPeso_neto").Text}
+                             Pulsar(x, "cmdCancelar")
+                          End Sub)
+         Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
+      End Using
+      Assert.Equal({"300,00", "9.700,00"}, pesos)
+   End Sub
+
 End Class

@@ -7,7 +7,7 @@ Public Class frmMovimientos_tiques_precio_materia_prima
     ''' True after Cancelar and False only after Aceptar passes every check. Both buttons hide the
     ''' form rather than close it.
     ''' </summary>
-    Public CANCELADO As Boolean
+    Public CANCELADO As Boolean = True
 
     Private NOMBRE_MODULO As String = "BASCULA > TIQUES DE BASCULA > MODIFICAR PRECIO DE MATERIA PRIMA"
 
@@ -36,6 +36,10 @@ Public Class frmMovimientos_tiques_precio_materia_prima
         End Using
     End Sub
 
+
+    Private Sub frmMovimientos_tiques_precio_materia_prima_Load(sender As Object, e As EventArgs) Handles Me.Load
+        txtTipo_precio_materia_prima.SelectedIndex = -1
+    End Sub
 
     Private Sub cmdAceptar_Click(sender As Object, e As EventArgs) Handles cmdAceptar.Click
 

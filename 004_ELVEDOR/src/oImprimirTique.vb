@@ -7,12 +7,15 @@ Class oImprimirTique
     ''' </summary>
     Public Shared Sub Imprimir(ByVal registro As Integer)
 
-        frmReportesViewerTique.crv.ReportSource = CrearReportDocumentTiqueBasculaFormato2(registro)
+        Dim Reporte As CrystalDecisions.CrystalReports.Engine.ReportDocument = CrearReportDocumentTiqueBasculaFormato2(registro)
+        frmReportesViewerTique.crv.ReportSource = Reporte
 
         frmReportesViewerTique.Text = "TIQUE BASCULA"
         frmReportesViewerTique.ShowDialog()
         ' The viewer is released once the modal dialog closes.
         frmReportesViewerTique.Dispose()
+        Reporte.Close()
+        Reporte.Dispose()
 
     End Sub
     ''' <summary>

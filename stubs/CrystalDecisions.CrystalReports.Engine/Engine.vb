@@ -27,6 +27,18 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Public Sub VerifyDatabase()
         End Sub
 
+        ''' <summary>
+        ''' Unloads the report: lets go of the data tables, parameter values and subreports it holds.
+        ''' </summary>
+        Public Sub Close()
+            For Each subreporte In Subreports.Values
+                subreporte.Close()
+            Next
+            Subreports.Clear()
+            Database.Tables.Clear()
+            DataDefinition.ParameterFields.Clear()
+        End Sub
+
         Public Sub SetParameterValue(ByVal nombre As String, ByVal valor As Object)
             Dim campo As ParameterFieldDefinition = DataDefinition.ParameterFields.Find(Function(p) p.Name = nombre)
             If campo Is Nothing Then

@@ -18,9 +18,11 @@ Public Class ImpresionTests
 
    Private menu As frmMenu
 
-   Private Function Visor() As Dialogos
+   ''' <summary>leer, if given, reads each report while the viewer shows it (printing closes it after).</summary>
+   Private Function Visor(Optional leer As Action(Of ReportDocument) = Nothing) As Dialogos
       Return New Dialogos(Sub(f)
                              If TypeOf f Is frmReportesViewerTique Then informes.Add(CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(f, "crv").ReportSource, ReportDocument))
+                             If TypeOf f Is frmReportesViewerTique AndAlso leer IsNot Nothing Then leer(informes.Last())
                              f.Close()
                           End Sub)
    End Function
@@ -64,16 +66,19 @@ Public Class ImpresionTests
    Public Sub Un_tique_de_compra_se_imprime_en_tres_copias_del_tique_de_la_base()
       Estacion.Compras("ELVEDOR_TEST_IMPRESION_COMPRA")
       Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
-      Using Visor()
+      Dim vistas As New List(Of Object())
+      Using Visor(Sub(r) vistas.AddRange(r.Subreports.Select(Function(s) New Object() {s.Key, Copias(s.Value), s.Value.DataSourceConnections(0).DatabaseName})))
          oImprimirTique.Imprimir(registro)
       End Using
       Dim rd = informes.Single()
       Assert.IsType(Of crTique_bascula_formato2_triplicado)(rd)
-      Assert.Equal({"TIQUE1", "TIQUE2", "TIQUE3"}, rd.Subreports.Keys)
-      For Each copia In rd.Subreports.Values
-         Assert.Equal({New Object() {mDB.REGISTRO_CUIT, registro, CByte(0)}}, Copias(copia))
-         Assert.Equal(mDB.NOMBRE_BASE_DATOS, copia.DataSourceConnections(0).DatabaseName)
+      Assert.Equal({"TIQUE1", "TIQUE2", "TIQUE3"}, vistas.Select(Function(v) v(0)))
+      For Each v In vistas
+         Assert.Equal({New Object() {mDB.REGISTRO_CUIT, registro, CByte(0)}}, CType(v(1), Object()()))
+         Assert.Equal(mDB.NOMBRE_BASE_DATOS, v(2))
       Next
+      ' Once the viewer is closed the report is closed too: it holds no subreports any more.
+      Assert.Empty(rd.Subreports)
    End Sub
 
    <Fact>

@@ -298,10 +298,15 @@ Public Class PesajeTests
    Public Sub Un_primer_pesaje_se_reimprime_en_el_visor()
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_IMPRIMIR")
       Dim registro = Elegir(f)
-      Using Responder()
+      Dim copia As Object = Nothing
+      ' Read while the viewer shows it: printing closes the report after.
+      Using New Dialogos(Sub(x)
+                            copia = CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(x, "crv").ReportSource, ReportDocument).Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO")
+                            x.Close()
+                         End Sub)
          Boton(f, "ImprimirToolStripButton")
       End Using
-      Assert.Equal(registro, informes.Single().Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
+      Assert.Equal(registro, copia)
    End Sub
 
    ''' <summary>

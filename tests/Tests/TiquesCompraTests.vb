@@ -183,13 +183,15 @@ Public Class TiquesCompraTests
       Estacion.Compras("ELVEDOR_TEST_COMPRA_IMPRIMIR")
       Dim registro = Estacion.Tique(Date.Today, 1, 9500D)
       Dim f = Estacion.Abrir(menu, "TiquesDeCompraToolStripMenuItem1")
-      Dim informe As CrystalDecisions.CrystalReports.Engine.ReportDocument = Nothing
+      Dim copia As Object = Nothing
+      ' Read while the viewer shows it: printing closes the report after.
       respuesta = Sub(o)
-                     informe = CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(o, "crv").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+                     Dim informe = CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(o, "crv").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+                     copia = informe.Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO")
                      o.Close()
                   End Sub
       Estacion.Opcion(f, "ImprimirToolStripButton").PerformClick()
-      Assert.Equal(registro, informe.Subreports("TIQUE1").Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
+      Assert.Equal(registro, copia)
    End Sub
 
    <Fact>

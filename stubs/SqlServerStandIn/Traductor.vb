@@ -1,7 +1,7 @@
 ' Stand-in for SQL Server (issue 4): turns the T-SQL the program sends into MariaDB SQL. The text is cut into
 ' tokens nested by parentheses; parameter values are written in as literals; then each level is rewritten:
 ' TOP n -> LIMIT n, ISNULL, LEN, STR, CONVERT/CAST, ISNUMERIC, '+' on strings -> CONCAT, dbo., [names], N'...',
-' DELETE without FROM, CREATE TABLE types, catalog views (SYSDATABASES, OBJECT_ID, INFORMATION_SCHEMA, SYS.INDEXES).
+' DELETE without FROM, table hints (UPDLOCK -> FOR UPDATE), CREATE TABLE types, catalog views (SYSDATABASES, OBJECT_ID, INFORMATION_SCHEMA, SYS.INDEXES).
 
 Class TraduccionException
   Inherits Exception
@@ -90,6 +90,13 @@ Class Traductor
     For Each n In l
       If n.Tipo = "G"c Then Procesar(n.Hijos, ddl)
     Next
+    ' Table hints WITH (UPDLOCK, HOLDLOCK, ...): MariaDB locks the rows it reads with FOR UPDATE.
+    Dim bloquear = False, w = l.FindIndex(Function(x) x.Es("WITH"))
+    Do While w >= 0 AndAlso w + 1 < l.Count AndAlso l(w + 1).Tipo = "G"c AndAlso l(w + 1).Hijos.Count > 0 AndAlso
+        l(w + 1).Hijos.All(Function(x) x.Op(",") OrElse x.Es("UPDLOCK", "HOLDLOCK", "ROWLOCK", "NOLOCK", "READPAST"))
+      bloquear = bloquear OrElse l(w + 1).Hijos.Any(Function(x) x.Es("UPDLOCK"))
+      l.RemoveRange(w, 2) : w = l.FindIndex(w, Function(x) x.Es("WITH"))
+    Loop
     Dim limite As String = Nothing, k = l.FindIndex(Function(x) x.Es("TOP"))
     If k > 0 AndAlso k + 1 < l.Count AndAlso l(k + 1).Tipo = "N"c AndAlso l(k - 1).Es("SELECT", "DISTINCT") Then limite = l(k + 1).Texto : l.RemoveRange(k, 2)
     Dim a = 0, j = 0
@@ -99,6 +106,7 @@ Class Traductor
     Loop
     Reescribir(l, ddl)
     If limite IsNot Nothing Then l.Add(New Nodo("W"c, "LIMIT")) : l.Add(New Nodo("N"c, limite))
+    If bloquear AndAlso l(0).Es("SELECT") Then l.Add(New Nodo("W"c, "FOR")) : l.Add(New Nodo("W"c, "UPDATE"))
   End Sub
 
   ' Where a chain of '+' ends: a comma, a comparison, a keyword, or a column alias.

@@ -153,7 +153,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_TERCEROS
                 ' holds it. Earlier rows of this loop are already inserted in the same
                 ' transaction, so later rows see them: with a maximum of 41, two new rows get 42
                 ' and 43. An empty table gives 1 through ISNULL.
-                Using cmd As New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+                Using cmd As New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM ASIENTOS_TESORERIA_CHEQUES_TERCEROS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
 
                     cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
                     cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)

@@ -64,7 +64,7 @@ Public Class oCOLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS
             ' makes the first one 1. Each row is inserted in the same transaction before the next
             ' is numbered. So after a stored maximum of 7, two unnumbered rows get 8 and 9.
             If rowASIENTOS_TESORERIA_CHEQUES_TERCEROS.IsREGISTRO_INTERNONull = True Then
-                Using cmdRegistro_interno As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM COLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+                Using cmdRegistro_interno As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM COLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
                     cmdRegistro_interno.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                     cmdRegistro_interno.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
                     rowASIENTOS_TESORERIA_CHEQUES_TERCEROS.REGISTRO_INTERNO = CInt(cmdRegistro_interno.ExecuteScalar()) + 1

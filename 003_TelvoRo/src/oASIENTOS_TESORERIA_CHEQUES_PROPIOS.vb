@@ -88,7 +88,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS
                 ' The maximum is read again for each row inside the loop, so rows inserted earlier
                 ' in this call are counted. If the current maximum is 7, three new rows get 8, 9
                 ' and 10, and a local with no cheques starts at 1.
-                Using cmd As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM ASIENTOS_TESORERIA_CHEQUES_PROPIOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+                Using cmd As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO_INTERNO), 0) FROM ASIENTOS_TESORERIA_CHEQUES_PROPIOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
                     cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                     cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
                     row.REGISTRO_INTERNO = CInt(cmd.ExecuteScalar) + 1

@@ -122,7 +122,7 @@ Public Class oASIENTOS_COSTOS_CONCEPTOS
         ' The new REGISTRO is one more than the highest number for this REGISTRO_CUIT and
         ' P_NUMERO_LOCAL. For example, a highest value of 41 gives 42. Numbering is per local, so
         ' the same REGISTRO can exist under different locals.
-        Using SQLCommand As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM ASIENTOS_COSTOS_CONCEPTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+        Using SQLCommand As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM ASIENTOS_COSTOS_CONCEPTOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
             SQLCommand.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             SQLCommand.Parameters.AddWithValue("@NUMERO_LOCAL", P_NUMERO_LOCAL)
             Dim SQLDataReader As SqlClient.SqlDataReader = SQLCommand.ExecuteReader

@@ -893,7 +893,7 @@ Partial Public Class oASIENTOS_TESORERIA
    ''' </summary>
    Public Shared Function SELECT_MAX_REGISTRO(ByVal trs As SqlTransaction) As Integer
 
-      Using cmd = New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM ASIENTOS_TESORERIA " & _
+      Using cmd = New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM ASIENTOS_TESORERIA WITH (UPDLOCK, HOLDLOCK) " & _
                                  "WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & _
                                  " And NUMERO_LOCAL = " & P_NUMERO_LOCAL, _
                                  trs.Connection, trs)

@@ -64,7 +64,7 @@ Public Class oCIERRES_CAJA
         ' REGISTRO is numbered per company and local, not per register. ISNULL turns an empty set
         ' into 0, so the first closing gets 1. If the highest existing REGISTRO is 41, the new one
         ' gets 42.
-        sql_texto = "SELECT ISNULL(MAX(REGISTRO), 0) FROM CIERRES_CAJA " & _
+        sql_texto = "SELECT ISNULL(MAX(REGISTRO), 0) FROM CIERRES_CAJA WITH (UPDLOCK, HOLDLOCK) " & _
                     "WHERE REGISTRO_CUIT = @REGISTRO_CUIT " & _
                     "AND NUMERO_LOCAL = @NUMERO_LOCAL"
         Using cmd2 As New SqlClient.SqlCommand(sql_texto, trs.Connection, trs)

@@ -28,7 +28,7 @@ Public Class oTABLA_LISTAS_FACTURACION
       Dim query As String
       Dim registro As Integer
 
-      query = "SELECT MAX(REGISTRO) FROM TABLA_LISTAS_FACTURACION WHERE REGISTRO_CUIT = " & REGISTRO_CUIT
+      query = "SELECT MAX(REGISTRO) FROM TABLA_LISTAS_FACTURACION WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = " & REGISTRO_CUIT
       Using cmd As New SqlClient.SqlCommand(query, trs.Connection, trs)
          ' MAX over zero rows still returns one row holding NULL, so the IsDBNull branch is the
          ' one that yields 1 for a taxpayer's first list.
@@ -189,7 +189,7 @@ Public Class oTABLA_LISTAS_FACTURACION_COMPROBANTES
       If IsNothing(registro_comprobante) Then
          query = "
          SELECT MAX(REGISTRO_COMPROBANTE) 
-         FROM TABLA_LISTAS_FACTURACION_COMPROBANTES 
+         FROM TABLA_LISTAS_FACTURACION_COMPROBANTES WITH (UPDLOCK, HOLDLOCK) 
          WHERE 
          REGISTRO_CUIT = @REGISTRO_CUIT AND 
          REGISTRO_LISTA = @REGISTRO_LISTA"

@@ -74,7 +74,7 @@ Public Class oTABLA_CENTROS_COSTO
 
         Dim sqlText As String
         Using cmd As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) " &
-                                              "FROM TABLA_CENTROS_COSTO " &
+                                              "FROM TABLA_CENTROS_COSTO WITH (UPDLOCK, HOLDLOCK) " &
                                               "WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
             Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader

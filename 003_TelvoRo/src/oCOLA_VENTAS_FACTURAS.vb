@@ -264,15 +264,12 @@ Public Class oCOLA_VENTAS_FACTURAS
         ' is used as given and must not clash with the primary key.
         If registro Is Nothing Then
 
-            Using cnn As SqlConnection = New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER())
-                cnn.Open()
-                ' The next number is the highest REGISTRO for this CUIT and local plus one, so an
-                ' empty queue starts at 1. The lookup runs on a separate connection outside trs.
-                Using mCmd As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM COLA_VENTAS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", cnn)
-                    mCmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-                    mCmd.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
-                    registro = CInt(mCmd.ExecuteScalar) + 1
-                End Using
+            ' The next number is the highest REGISTRO for this CUIT and local plus one, so an
+            ' empty queue starts at 1. The lookup runs through trs and is locked until it ends.
+            Using mCmd As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM COLA_VENTAS_FACTURAS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+                mCmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+                mCmd.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
+                registro = CInt(mCmd.ExecuteScalar) + 1
             End Using
 
         End If

@@ -138,7 +138,7 @@ Public Class oRECIBOS_FACTURAS
         Using cmd As New SqlClient.SqlCommand("SELECT * FROM RECIBOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 ' This update runs while the reader is still open on the same connection, which
                 ' ADO.NET allows only when multiple active result sets are enabled.
@@ -150,7 +150,7 @@ Public Class oRECIBOS_FACTURAS
                     cmdAct.ExecuteNonQuery()
                 End Using
             End While
-            dr.Close()
+            End Using
 
         End Using
     End Sub
@@ -163,7 +163,7 @@ Public Class oRECIBOS_FACTURAS
         Using cmd As New SqlClient.SqlCommand("SELECT * FROM RECIBOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@REGISTRO", registro)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 Using cmdAct As New SqlClient.SqlCommand("UPDATE VENTAS_FACTURAS SET IMPORTE_PAGADO = IMPORTE_PAGADO - @IMPORTE WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", trs.Connection, trs)
                     cmdAct.Parameters.AddWithValue("@IMPORTE", dr.Item("IMPORTE"))
@@ -173,7 +173,7 @@ Public Class oRECIBOS_FACTURAS
                     cmdAct.ExecuteNonQuery()
                 End Using
             End While
-            dr.Close()
+            End Using
 
         End Using
     End Sub

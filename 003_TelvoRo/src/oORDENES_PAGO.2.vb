@@ -1073,7 +1073,7 @@ Public Class oORDENES_PAGO
             ' The UPDATE below runs on the same connection while this reader is still open.
             ' ADO.NET allows that only when the connection string enables
             ' MultipleActiveResultSets; otherwise the second command throws.
-            Dim dr As SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 ' Str always writes a period as the decimal separator and puts a leading space
                 ' before non-negative values. An importe of 1234.5 therefore becomes " 1234.5",
@@ -1083,7 +1083,7 @@ Public Class oORDENES_PAGO
                     cmd2.ExecuteNonQuery()
                 End Using
             End While
-            dr.Close()
+            End Using
         End Using
     End Sub
 
@@ -1093,13 +1093,13 @@ Public Class oORDENES_PAGO
     ''' </summary>
     Public Shared Sub APLICAR_IMPUTACIONES_PAGOS_A_CUENTA_YERBA(ByVal trs As SqlTransaction, ByVal registro As Integer)
         Using cmd As New SqlCommand("Select * FROM ORDENES_PAGO_IMPUTACIONES_PAGOS_A_CUENTA WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " And REGISTRO = " & CStr(registro), trs.Connection, trs)
-            Dim dr As SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 Using cmd2 As New SqlCommand("UPDATE ORDENES_PAGO Set IMPORTE_PAGO_A_CUENTA_IMPUTADO = IMPORTE_PAGO_A_CUENTA_IMPUTADO + " & Str(CDec(dr("importe"))) & " WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " And REGISTRO = " & dr("REGISTRO_ORDEN_PAGO").ToString, trs.Connection, trs)
                     cmd2.ExecuteNonQuery()
                 End Using
             End While
-            dr.Close()
+            End Using
         End Using
     End Sub
 
@@ -1111,13 +1111,13 @@ Public Class oORDENES_PAGO
     ''' </summary>
     Public Shared Sub REVERTIR_IMPUTACIONES_PAGOS_A_CUENTA(ByVal trs As SqlTransaction, ByVal registro As Integer)
         Using cmd As New SqlCommand("Select * FROM ORDENES_PAGO_IMPUTACIONES_PAGOS_A_CUENTA WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " And REGISTRO = " & CStr(registro), trs.Connection, trs)
-            Dim dr As SqlDataReader = cmd.ExecuteReader
+            Using dr As SqlDataReader = cmd.ExecuteReader
             While dr.Read
                 Using cmd2 As New SqlCommand("UPDATE ORDENES_PAGO Set IMPORTE_PAGO_A_CUENTA_IMPUTADO = IMPORTE_PAGO_A_CUENTA_IMPUTADO - " & Str(CDec(dr("importe"))) & " WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " And REGISTRO = " & dr("REGISTRO_ORDEN_PAGO").ToString, trs.Connection, trs)
                     cmd2.ExecuteNonQuery()
                 End Using
             End While
-            dr.Close()
+            End Using
         End Using
     End Sub
 

@@ -69,7 +69,7 @@ Public Class oORDENES_PAGO_FACTURAS
       Using comm As New SqlCommand("SELECT * FROM ORDENES_PAGO_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
          comm.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
          comm.Parameters.AddWithValue("@REGISTRO", registro)
-         Dim reader As SqlDataReader = comm.ExecuteReader
+         Using reader As SqlDataReader = comm.ExecuteReader
 
          ' The updates run while the reader is still open on the same connection, so that
          ' connection must allow multiple active result sets.
@@ -82,7 +82,7 @@ Public Class oORDENES_PAGO_FACTURAS
             End Using
          End While
 
-         reader.Close()
+         End Using
       End Using
    End Sub
 
@@ -94,7 +94,7 @@ Public Class oORDENES_PAGO_FACTURAS
       Using comm As New SqlCommand("SELECT * FROM ORDENES_PAGO_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
          comm.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
          comm.Parameters.AddWithValue("@REGISTRO", registro)
-         Dim reader As SqlDataReader = comm.ExecuteReader
+         Using reader As SqlDataReader = comm.ExecuteReader
 
          While reader.Read
             Using comm_update As New SqlCommand("UPDATE COMPRAS_FACTURAS SET IMPORTE_PAGADO = IMPORTE_PAGADO - @IMPORTE WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", trs.Connection, trs)
@@ -105,7 +105,7 @@ Public Class oORDENES_PAGO_FACTURAS
             End Using
          End While
 
-         reader.Close()
+         End Using
       End Using
    End Sub
 

@@ -16,7 +16,7 @@ Public Class oEVENTOS_USUARIO
    Public Shared Function INSERT(ByVal trs As SqlClient.SqlTransaction, ByVal tipo_evento As mTiposGeneral.TiposEventosUsuarioENUM, ByVal fecha As Date, ByVal descripcion As String) As Integer
 
       Dim regitro As Integer
-      Using CMD As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM EVENTOS_USUARIO WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+      Using CMD As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM EVENTOS_USUARIO WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
          CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
          regitro = CInt(CMD.ExecuteScalar()) + 1
       End Using

@@ -95,7 +95,7 @@ Public Class oPRODUCCION_INFORMES_DESPERDICIOS
 
         ' Next number is the highest for this REGISTRO_CUIT plus one: existing 1..7 gives 8, and
         ' no reports gives 1.
-        Using cmd As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM PRODUCCION_INFORMES_DESPERDICIOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+        Using cmd As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM PRODUCCION_INFORMES_DESPERDICIOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
 
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
 

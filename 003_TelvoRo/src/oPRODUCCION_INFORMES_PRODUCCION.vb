@@ -67,7 +67,7 @@ Public Class oPRODUCCION_INFORMES_PRODUCCION
       ' The next number is the current maximum plus one within this REGISTRO_CUIT, e.g. 41 gives
       ' 42. With no rows MAX returns NULL and numbering starts at 1. The primary key rejects a
       ' duplicate number and the insert fails.
-      Using cmd As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM PRODUCCION_INFORMES_PRODUCCION WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+      Using cmd As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM PRODUCCION_INFORMES_PRODUCCION WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
          cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
          Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
          If dr.Read Then

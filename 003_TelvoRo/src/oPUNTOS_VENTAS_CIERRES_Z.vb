@@ -141,7 +141,7 @@ Public Class oPUNTOS_VENTAS_CIERRES_Z
         ' turns an empty MAX into 0. The number is read inside the caller's transaction so that
         ' the read and the insert commit or roll back together.
         Dim sql As String = "SELECT ISNULL(MAX(REGISTRO), 0) " & _
-                            "FROM PUNTOS_VENTAS_CIERRES_Z " & _
+                            "FROM PUNTOS_VENTAS_CIERRES_Z WITH (UPDLOCK, HOLDLOCK) " & _
                             "WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO_LOCAL = " & numero_local
         Using cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, trs.Connection, trs)
             ' The value computed here becomes the third part of the primary key and is what this

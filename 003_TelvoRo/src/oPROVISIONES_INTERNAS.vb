@@ -77,9 +77,13 @@ Public Class oPROVISIONES_INTERNAS
                                  ByVal contabilizar_costo As Boolean,
                                  ByVal dsPROVISIONES_INTERNAS As DataSetPROVISIONES_INTERNAS) As Integer
       ' The next key is one above the highest REGISTRO for this REGISTRO_CUIT. With no rows,
-      ' SELECT_MAX_REGISTRO returns 0, so the first provision gets 1. The lookup opens its own
-      ' connection and does not run inside trs.
-      Dim registro As Integer = SELECT_MAX_REGISTRO() + 1
+      ' ISNULL gives 0, so the first provision gets 1. The maximum is read through trs with an
+      ' update lock that is held until the transaction ends.
+      Dim registro As Integer
+      Using cmd_max As SqlCommand = New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM PROVISIONES_INTERNAS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+         cmd_max.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+         registro = CInt(cmd_max.ExecuteScalar) + 1
+      End Using
 
       Using cmd As SqlCommand = New SqlCommand("INSERT INTO PROVISIONES_INTERNAS (REGISTRO_CUIT, REGISTRO, TIPO_FORMA_EMISION, FECHA, NUMERO1, NUMERO2, TIPO_DESTINO, NUMERO_DESTINO, NOMBRE, OBSERVACIONES, NUMERO_ALMACEN, NUMERO_UNIDAD_NEGOCIO, NUMERO_ESTABLECIMIENTO,  ANULADO, BORRADO, F_ALTA, USUARIO ) VALUES (@REGISTRO_CUIT, @REGISTRO, @TIPO_FORMA_EMISION, @FECHA, @NUMERO1, @NUMERO2, @TIPO_DESTINO, @NUMERO_DESTINO, @NOMBRE, @OBSERVACIONES, @NUMERO_ALMACEN, @NUMERO_UNIDAD_NEGOCIO, @NUMERO_ESTABLECIMIENTO,  @ANULADO, @BORRADO, @F_ALTA, @USUARIO)", trs.Connection, trs)
 

@@ -178,9 +178,13 @@ Public Class oRECIBOS
         Dim strsql As String
 
         ' Without an explicit registro, the next number is one past the highest stored for
-        ' this REGISTRO_CUIT, read on a separate connection. On an empty table that gives 1.
+        ' this REGISTRO_CUIT, read through trs with an update lock held until the transaction
+        ' ends. On an empty table that gives 1.
         If registro Is Nothing Then
-            registro = SELECT_MAX_REGISTRO() + 1
+            Using cmd_max As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM RECIBOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+                cmd_max.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
+                registro = CInt(cmd_max.ExecuteScalar) + 1
+            End Using
         End If
 
         '-------------------------------------------------------------------------------------------

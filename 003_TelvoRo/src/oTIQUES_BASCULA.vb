@@ -163,7 +163,7 @@ Public Class oTIQUES_BASCULA
     ' The next REGISTRO is one more than the highest for the current REGISTRO_CUIT, so numbering
     ' is per company. For example, a maximum of 41 gives 42.
     Dim registro As Int32
-    Using CMD As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+    Using CMD As New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
       CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
       Dim DR As SqlClient.SqlDataReader = CMD.ExecuteReader
       ' MAX over no rows still returns one row, holding NULL. The IsDBNull branch is therefore the

@@ -71,7 +71,7 @@ Public Class oTIQUES_BASCULA_INICIAL
         Dim CodigoNuevoLocal As Integer
 
         'calcula el NUEVO CODIGO
-        Using cms As SqlCommand = New SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA_INICIAL WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
+        Using cms As SqlCommand = New SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA_INICIAL WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT", trs.Connection, trs)
             cms.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             Dim rdr As SqlDataReader = cms.ExecuteReader()
             If rdr.Read() Then

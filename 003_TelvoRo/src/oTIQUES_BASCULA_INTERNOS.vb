@@ -110,7 +110,7 @@ Public Class oTIQUES_BASCULA_INTERNOS
         ' REGISTRO is numbered per REGISTRO_CUIT as the current maximum plus one. For example, a
         ' highest REGISTRO of 41 makes the new ticket 42. Numbering starts at 1, so 0 never names
         ' a ticket.
-        Using cmd = New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA_INTERNOS " &
+        Using cmd = New SqlClient.SqlCommand("SELECT MAX(REGISTRO) FROM TIQUES_BASCULA_INTERNOS WITH (UPDLOCK, HOLDLOCK) " &
                                                     "WHERE REGISTRO_CUIT = @REGISTRO_CUIT",
                                                     trs.Connection, trs)
 

@@ -128,7 +128,7 @@ Public Class oTRANSACCIONES_TESORERIA
             ' gives ISNULL 0, so the first record is 1. A caller-supplied registro skips this step
             ' and is used as given. If that number already exists for this REGISTRO_CUIT, the
             ' primary key makes the INSERT below fail.
-            Using cmd As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM TRANSACCIONES_TESORERIA WHERE REGISTRO_CUIT = " & REGISTRO_CUIT, trs.Connection, trs)
+            Using cmd As New SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM TRANSACCIONES_TESORERIA WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = " & REGISTRO_CUIT, trs.Connection, trs)
                 registro = CInt(cmd.ExecuteScalar) + 1
             End Using
         End If

@@ -95,7 +95,7 @@ Public Class oVALES_COMPRA
         ' voucher gets 1. For example, if the highest is 41, the new row gets 42. Two inserts for
         ' the same company that read the same maximum would produce the same key and fail on
         ' PK_VALES_COMPRA.
-        Using cmd_read As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM VALES_COMPRA WHERE REGISTRO_CUIT = @REGISTRO_CUIT",
+        Using cmd_read As New SqlClient.SqlCommand("SELECT ISNULL(MAX(REGISTRO), 0) FROM VALES_COMPRA WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT",
                                                    trs.Connection,
                                                    trs)
             cmd_read.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)

@@ -216,11 +216,10 @@ Public Class oVENTAS_PEDIDOS
         ' When no registro is passed, the next one is MAX(REGISTRO) + 1 within this company
         ' and NUMERO_LOCAL, read inside the caller's transaction. For example, a highest
         ' existing value of 41 gives 42. MAX over no rows still returns one row holding NULL,
-        ' so a local with no orders starts at 1. Two transactions computing the number at the
-        ' same time can obtain the same value; PK_VENTAS_PEDIDOS then rejects the second
-        ' insert with a SqlException.
+        ' so a local with no orders starts at 1. The read locks the range until trs ends, so two
+        ' transactions cannot obtain the same value.
         If registro Is Nothing Then
-            Using _Cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+            Using _Cmd As New SqlCommand("SELECT MAX(REGISTRO) FROM VENTAS_PEDIDOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
                 _Cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                 _Cmd.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
 

@@ -25,7 +25,7 @@ Public Class oVENTAS_PEDIDOS_EVENTOS
                                  ByVal descripcion As String) As Short
 
       Dim renglon As Short
-      Using Cmd As New SqlCommand("SELECT MAX(RENGLON) FROM VENTAS_PEDIDOS_EVENTOS" &
+      Using Cmd As New SqlCommand("SELECT MAX(RENGLON) FROM VENTAS_PEDIDOS_EVENTOS WITH (UPDLOCK, HOLDLOCK)" &
                                   " WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO",
                                        trs.Connection, trs)
          Cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)

@@ -151,7 +151,7 @@ Public Class oVENTAS_PRESUPUESTOS
         Dim S As String
         'Buscamos el Máximo registro
         If registro Is Nothing Then
-            Using CMD As New SqlCommand("SELECT MAX(REGISTRO) FROM VENTAS_PRESUPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
+            Using CMD As New SqlCommand("SELECT MAX(REGISTRO) FROM VENTAS_PRESUPUESTOS WITH (UPDLOCK, HOLDLOCK) WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL", trs.Connection, trs)
                 CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                 CMD.Parameters.AddWithValue("@NUMERO_LOCAL", mDB.P_NUMERO_LOCAL)
                 Dim DR As SqlDataReader = CMD.ExecuteReader

@@ -9,12 +9,15 @@ Class oImprimirTiqueInterno
 
     Public Shared Sub Imprimir(ByVal registro As Integer)
 
-        frmReportesViewerTique.crv.ReportSource = CrearReportDocumentTiqueInterno(registro)
+        Dim Reporte As CrystalDecisions.CrystalReports.Engine.ReportDocument = CrearReportDocumentTiqueInterno(registro)
+        frmReportesViewerTique.crv.ReportSource = Reporte
 
         frmReportesViewerTique.Text = "TIQUE BASCULA INTERNO"
         frmReportesViewerTique.ShowDialog()
         ' The viewer is released once the modal dialog closes.
         frmReportesViewerTique.Dispose()
+        Reporte.Close()
+        Reporte.Dispose()
 
     End Sub
     ''' <summary>

@@ -87,15 +87,20 @@ Public Class ImpresionTests
       Dim registro As Integer
       BaseDatos.EnTransaccion(Sub(trs) registro = oTIQUES_BASCULA_INTERNOS.INSERT(trs, Date.Today, 1, 1, "YV1", Module2.TiposDestinoTiqueBasculaENUM.OTRO_DESTINO, 0, "", "YV1", 15200D, 5700D, 0D, 9500D, Date.Now, Date.Now,
                                                                                    "PEREZ", "AB123CD", "", "R-1", "", Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "", 0, 0))
-      Using Visor()
+      Dim copiasVistas As Object()() = Nothing, parametros As Object() = Nothing
+      Using Visor(Sub(r)
+                     copiasVistas = Copias(r)
+                     parametros = {"REGISTRO_CUIT", "REGISTRO", "NOMBRE_EMPRESA", "CUIT_EMPRESA", "DIRECCION", "LOCALIDAD_PROVINCIA"}.Select(Function(n) Parametro(r, n)).ToArray()
+                  End Sub)
          oImprimirTiqueInterno.Imprimir(registro)
       End Using
       Dim rd = informes.Single()
       Assert.IsType(Of crTique_bascula_interno)(rd)
-      Assert.Equal({New Object() {mDB.REGISTRO_CUIT, registro, CByte(1)}, New Object() {mDB.REGISTRO_CUIT, registro, CByte(2)}}, Copias(rd))
-      Assert.Equal({CObj(mDB.REGISTRO_CUIT), registro, "YERBATERA SA", "30711111114", "RUTA 12 KM 4", "OBERA - MISIONES"},
-                   {"REGISTRO_CUIT", "REGISTRO", "NOMBRE_EMPRESA", "CUIT_EMPRESA", "DIRECCION", "LOCALIDAD_PROVINCIA"}.Select(Function(n) Parametro(rd, n)))
+      Assert.Equal({New Object() {mDB.REGISTRO_CUIT, registro, CByte(1)}, New Object() {mDB.REGISTRO_CUIT, registro, CByte(2)}}, copiasVistas)
+      Assert.Equal({CObj(mDB.REGISTRO_CUIT), registro, "YERBATERA SA", "30711111114", "RUTA 12 KM 4", "OBERA - MISIONES"}, parametros)
       Assert.Equal(mDB.NOMBRE_BASE_DATOS, rd.DataSourceConnections(0).DatabaseName)
+      ' Once the viewer is closed the report is closed too: it holds no data tables any more.
+      Assert.Empty(rd.Database.Tables)
    End Sub
 
 End Class

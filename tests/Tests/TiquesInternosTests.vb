@@ -17,10 +17,11 @@ Public Class TiquesInternosTests
    Private menu As frmMenu
    ''' <summary>What the next modal dialog gets (after the answer in progress); message boxes are answered Yes and kept.</summary>
    Private respuesta As Action(Of Form) = Sub(f) f.Close()
-   Private ReadOnly informes As New List(Of ReportDocument)
+   ''' <summary>The COPIAS table of each report the viewer shows, read while shown: printing closes the report after.</summary>
+   Private ReadOnly copias As New List(Of DataTable)
    Private ReadOnly d As New Dialogos(Sub(f)
                                          If TypeOf f Is frmReportesViewerTique Then
-                                            informes.Add(CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(f, "crv").ReportSource, ReportDocument))
+                                            copias.Add(CType(CType(Control(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(f, "crv").ReportSource, ReportDocument).Database.Tables("COPIAS").DataSource, DataTable))
                                             f.Close()
                                          Else
                                             Dim r = respuesta
@@ -205,7 +206,7 @@ Public Class TiquesInternosTests
       Assert.Equal("R-77", Celda(f, registro, "NUMERO_REMITO"))
       Estacion.Elegir(f, registro)
       Estacion.Opcion(f, "ImprimirToolStripButton").PerformClick()
-      Assert.Equal(registro, informes.Single().Database.Tables("COPIAS").DataSource.Rows(0)("REGISTRO"))
+      Assert.Equal(registro, copias.Single().Rows(0)("REGISTRO"))
       Assert.Equal({"El registros han sido actualizado."}, d.Mensajes)
    End Sub
 

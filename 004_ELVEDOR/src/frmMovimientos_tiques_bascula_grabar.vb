@@ -902,7 +902,7 @@ Public Class frmMovimientos_tiques_bascula_grabar
     End Sub
 
     Private Sub txtNumero_bascula_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNumero_bascula.KeyPress
-        Call KeyPressed(e, TelvoRo.mTiposGeneral.KeyPressedENUM.FECHA)
+        Call KeyPressed(e, TelvoRo.mTiposGeneral.KeyPressedENUM.ENTERO)
     End Sub
 
     Private Sub txtTipo_proveedor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTipo_productor.KeyPress

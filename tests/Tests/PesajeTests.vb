@@ -259,6 +259,10 @@ Public Class PesajeTests
          Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
          Assert.Equal(3, d.Mensajes.Count)
          Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(2))
+         ' The dialogs the licence refused stay undisposed; left to Mono's finalizer, their Dispose stalls the runner's end.
+         For Each x In d.Formularios
+            x.Dispose()
+         Next
       End Using
       Assert.Equal(Format(Date.Today, "yyyyMM"), lote)
       Assert.Empty(Filas("TIQUES_BASCULA"))

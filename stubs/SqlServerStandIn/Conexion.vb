@@ -1,4 +1,4 @@
-' Stand-in for SQL Server (issue 4): one client connection. TDS 7.4 as Mono's SqlClient sends it: prelogin (no
+' Stand-in for SQL Server: one client connection. TDS 7.4 as Mono's SqlClient sends it: prelogin (no
 ' encryption), login7, SQL batches, RPC sp_executesql, transaction requests, attention, and MARS (SMP sessions that
 ' share this connection's single MariaDB session and transaction).
 Imports System.IO

@@ -1,4 +1,4 @@
-' Stand-in for SQL Server (issue 4): a TDS server on loopback for Mono's System.Data.SqlClient that hands the
+' Stand-in for SQL Server: a TDS server on loopback for Mono's System.Data.SqlClient that hands the
 ' work to a private MariaDB through MySqlConnector. It is no SQL Server: it only speaks what the program sends.
 ' Settings: stubs/sqlserver-standin.conf (KEY=VALUE lines), overridden by environment variables of the same name.
 Imports System.Net

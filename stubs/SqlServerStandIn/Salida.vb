@@ -1,4 +1,4 @@
-' Stand-in for SQL Server (issue 4): the TDS tokens the stand-in answers with, and the RPC parameter values it reads.
+' Stand-in for SQL Server: the TDS tokens the stand-in answers with, and the RPC parameter values it reads.
 Imports System.IO
 Imports System.Globalization
 

@@ -1,4 +1,4 @@
-' Stand-in for SQL Server (issue 4): turns the T-SQL the program sends into MariaDB SQL. The text is cut into
+' Stand-in for SQL Server: turns the T-SQL the program sends into MariaDB SQL. The text is cut into
 ' tokens nested by parentheses; parameter values are written in as literals; then each level is rewritten:
 ' TOP n -> LIMIT n, ISNULL, LEN, STR, CONVERT/CAST, ISNUMERIC, '+' on strings -> CONCAT, dbo., [names], N'...',
 ' DELETE without FROM, table hints (UPDLOCK -> FOR UPDATE), CREATE TABLE types, catalog views (SYSDATABASES, OBJECT_ID, INFORMATION_SCHEMA, SYS.INDEXES).

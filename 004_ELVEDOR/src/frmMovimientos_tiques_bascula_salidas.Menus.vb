@@ -53,7 +53,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                         ' Fix drops the fraction to 11110, and its remainder of 10 rounds it up to
                         ' (555 + 1) × 20 = 11120. A result already on a multiple, such as 11100.7,
                         ' stays at 11100.
-                        Dim Peso_neto222222222 As Decimal = PesoNeto1 * Porcentaje / 100
+                        Dim Peso_neto2_sin_redondear As Decimal = PesoNeto1 * Porcentaje / 100
 
                         Dim Peso_neto2 As Decimal
 
@@ -63,10 +63,10 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                             ' A multiple of 0 throws here, before the commit. The pending
                             ' transaction is then rolled back when the connection is disposed, and
                             ' no ticket changes.
-                            If Fix(Peso_neto222222222) Mod CantidadMultiplo >= 1 Then
-                                Peso_neto2 = (System.Convert.ToInt32(Fix(Peso_neto222222222)) \ CantidadMultiplo + 1) * CantidadMultiplo
+                            If Fix(Peso_neto2_sin_redondear) Mod CantidadMultiplo >= 1 Then
+                                Peso_neto2 = (System.Convert.ToInt32(Fix(Peso_neto2_sin_redondear)) \ CantidadMultiplo + 1) * CantidadMultiplo
                             Else
-                                Peso_neto2 = Fix(Peso_neto222222222)
+                                Peso_neto2 = Fix(Peso_neto2_sin_redondear)
                             End If
                         Else
                             Peso_neto2 = PesoNeto1

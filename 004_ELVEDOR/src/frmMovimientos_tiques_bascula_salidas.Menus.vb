@@ -143,23 +143,23 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                     ' Every selected ticket is reloaded, including any skipped above, so the grid
                     ' shows what is now stored.
                     For Each dgvRow As DataGridViewRow In Me.dg.SelectedRows
-                        Dim REGISTROO As Integer = CInt(dgvRow.Cells("dgcRegistro").Value)
+                        Dim Registro As Integer = CInt(dgvRow.Cells("dgcRegistro").Value)
                         Me.bsRegistros.Remove(dgvRow.DataBoundItem)
 
-                        Dim Str_SQLL As String = oTIQUES_BASCULA.SQL & _
+                        Dim Str_SQL As String = oTIQUES_BASCULA.SQL & _
                                                  " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND " & _
                                                        "TIQUES_BASCULA.REGISTRO = @REGISTRO"
 
-                        Using da As New SqlClient.SqlDataAdapter(Str_SQLL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+                        Using da As New SqlClient.SqlDataAdapter(Str_SQL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
                             da.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
-                            da.SelectCommand.Parameters.AddWithValue("@REGISTRO", REGISTROO)
+                            da.SelectCommand.Parameters.AddWithValue("@REGISTRO", Registro)
                             Dim dt As New DataTable
                             da.Fill(dt)
                             ' If the ticket is no longer found under the current REGISTRO_CUIT,
                             ' Rows(0) throws after the change has already been committed.
                             Me.dtREGISTROS.ImportRow(dt.Rows(0))
                             ' This keeps the reloaded ticket as the current row.
-                            Me.bsRegistros.Position = Me.bsRegistros.Find("REGISTRO", REGISTROO)
+                            Me.bsRegistros.Position = Me.bsRegistros.Find("REGISTRO", Registro)
                         End Using
                     Next
                 End Using
@@ -197,13 +197,13 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                 Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
                 Me.dtREGISTROS.AcceptChanges()
 
-                Dim Str_SQLL As String = oTIQUES_BASCULA.SQL & _
+                Dim Str_SQL As String = oTIQUES_BASCULA.SQL & _
                                          " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND " & _
                                                "TIQUES_BASCULA.REGISTRO = @REGISTRO"
 
                 dt = New DataTable
 
-                Using da As New SqlClient.SqlDataAdapter(Str_SQLL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+                Using da As New SqlClient.SqlDataAdapter(Str_SQL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
                     da.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                     da.SelectCommand.Parameters.AddWithValue("@REGISTRO", MI_Registro)
                     da.Fill(dt)
@@ -242,13 +242,13 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                 Me.bsRegistros.Remove(Me.dg.CurrentRow.DataBoundItem)
                 Me.dtREGISTROS.AcceptChanges()
 
-                Dim Str_SQLL As String = oTIQUES_BASCULA.SQL & _
+                Dim Str_SQL As String = oTIQUES_BASCULA.SQL & _
                                          " WHERE TIQUES_BASCULA.REGISTRO_CUIT = @REGISTRO_CUIT AND " & _
                                                "TIQUES_BASCULA.REGISTRO = @REGISTRO"
 
                 dt = New DataTable
 
-                Using da As New SqlClient.SqlDataAdapter(Str_SQLL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+                Using da As New SqlClient.SqlDataAdapter(Str_SQL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
                     da.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
                     da.SelectCommand.Parameters.AddWithValue("@REGISTRO", MI_Registro)
                     da.Fill(dt)

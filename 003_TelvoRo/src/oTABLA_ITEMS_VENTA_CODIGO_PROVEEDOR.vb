@@ -70,7 +70,7 @@ Public Class oTABLA_ITEMS_VENTA_CODIGO_PROVEEDOR
          For Each dMOVIMIENTOS_ITEMS As DataSetCOMPRAS_FACTURAS.COMPRAS_FACTURAS_ITEMSRow In dsCOMPRAS_FACTURAS.COMPRAS_FACTURAS_ITEMS
 
             ' Only rows with TIPO_CONCEPTO 1 are saved; all other rows are ignored.
-            If dMOVIMIENTOS_ITEMS.TIPO_CONCEPTO = 1 Then
+            If dMOVIMIENTOS_ITEMS.TIPO_CONCEPTO = mTiposGeneral.TiposConceptoCompraENUM.ItemVenta Then
 
                ' Rows with an empty supplier code are skipped. A blank code never clears a mapping
                ' that is already stored.

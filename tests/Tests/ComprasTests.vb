@@ -127,9 +127,9 @@ Public Class ComprasTests
       Next
       Dim valores As New DataSetASIENTOS_TESORERIA
       Dim efectivo = valores.ASIENTOS_TESORERIA_IMPUTACIONES.NewASIENTOS_TESORERIA_IMPUTACIONESRow
-      efectivo.RENGLON = 1 : efectivo.TIPO_MEDIO_PAGO = 1 : efectivo.CODIGO_CUENTA = 1 : efectivo.DESCRIPCION_CUENTA = "CAJA"
+      efectivo.RENGLON = 1 : efectivo.TIPO_MEDIO_PAGO = mTiposGeneral.TiposMedioPagoENUM.Efectivo : efectivo.CODIGO_CUENTA = 1 : efectivo.DESCRIPCION_CUENTA = "CAJA"
       efectivo.DESCRIPCION_MEDIO_PAGO = "EFECTIVO" : efectivo.DETALLE = "" : efectivo.ESTADO_CONCILIACION = 0
-      efectivo.IMPORTE_DEBE = 0D : efectivo.IMPORTE_HABER = 1089D : efectivo.TIPO_MONEDA = 1 : efectivo.TIPO_CAMBIO = 1D
+      efectivo.IMPORTE_DEBE = 0D : efectivo.IMPORTE_HABER = 1089D : efectivo.TIPO_MONEDA = mTiposGeneral.TiposMonedaENUM.PESOS : efectivo.TIPO_CAMBIO = 1D
       valores.ASIENTOS_TESORERIA_IMPUTACIONES.AddASIENTOS_TESORERIA_IMPUTACIONESRow(efectivo)
 
       Dim registro As Integer

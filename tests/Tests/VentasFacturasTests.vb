@@ -60,8 +60,8 @@ Public Class VentasFacturasTests
    Friend Shared Function Contado(importe As Decimal) As DataSetASIENTOS_TESORERIA
       Dim ds As New DataSetASIENTOS_TESORERIA
       Dim r = ds.ASIENTOS_TESORERIA_IMPUTACIONES.NewASIENTOS_TESORERIA_IMPUTACIONESRow
-      r.RENGLON = 1 : r.TIPO_MEDIO_PAGO = 1 : r.CODIGO_CUENTA = 1 : r.DESCRIPCION_CUENTA = "CAJA" : r.DESCRIPCION_MEDIO_PAGO = "" : r.DETALLE = ""
-      r.ESTADO_CONCILIACION = TiposEstadoConciliacionEnum.FaltaConciliar : r.IMPORTE_DEBE = importe : r.IMPORTE_HABER = 0D : r.TIPO_MONEDA = 1 : r.TIPO_CAMBIO = 1D
+      r.RENGLON = 1 : r.TIPO_MEDIO_PAGO = TiposMedioPagoENUM.Efectivo : r.CODIGO_CUENTA = 1 : r.DESCRIPCION_CUENTA = "CAJA" : r.DESCRIPCION_MEDIO_PAGO = "" : r.DETALLE = ""
+      r.ESTADO_CONCILIACION = TiposEstadoConciliacionEnum.FaltaConciliar : r.IMPORTE_DEBE = importe : r.IMPORTE_HABER = 0D : r.TIPO_MONEDA = TiposMonedaENUM.PESOS : r.TIPO_CAMBIO = 1D
       ds.ASIENTOS_TESORERIA_IMPUTACIONES.AddASIENTOS_TESORERIA_IMPUTACIONESRow(r)
       Return ds
    End Function

@@ -27,22 +27,7 @@ Public Class TiquesBasculaComprasTests
 
    <Fact>
    Public Sub Un_tique_de_compra_se_graba_con_su_asiento_de_stock_se_cambia_anula_y_borra()
-      BaseDatos.Nueva("ELVEDOR_TEST_TIQUES_COMPRA")
-      mDB.REGISTRO_CUIT = 1
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 oGT_META_DATOS.CREATE(trs, 0)
-                                 oASIENTOS_STOCK.CREATE(trs)
-                                 oASIENTOS_STOCK_ITEMS.CREATE(trs)
-                                 oTABLA_PROVEEDORES.CREATE(trs)
-                                 oTABLA_PROVEEDORES_OPERADOR_INYM.CREATE(trs)
-                                 oTABLA_ITEMS_VENTA.CREATE(trs)
-                                 oTABLA_ITEMS_VENTA_ALMACENES.CREATE(trs)
-                                 oTIQUES_BASCULA_INICIAL.CREATE(trs)
-                                 oTIQUES_BASCULA.CREATE(trs)
-                                 Proveedor(trs, 7, "")
-                                 MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
-                                 oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
-                              End Sub)
+      Base("ELVEDOR_TEST_TIQUES_COMPRA")
 
       Dim inicial, registro As Integer
       BaseDatos.EnTransaccion(Sub(trs)
@@ -112,13 +97,9 @@ Public Class TiquesBasculaComprasTests
                                 "", "", "", "", "OBERA", "3360", 14S, "ARGENTINA", mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente, "", "", "", False, "", operadores)
    End Sub
 
-   ''' <summary>
-   ''' A crew cost with its date but no due date, as the first weighing hands on when the item's crew
-   ''' cost has no expiry: the ticket is recorded and rewritten, the due date left empty.
-   ''' </summary>
-   <Fact>
-   Public Sub Un_tique_de_compra_con_costo_de_cuadrillero_sin_vencimiento_se_graba_y_se_cambia()
-      BaseDatos.Nueva("ELVEDOR_TEST_TIQUES_CUADRILLERO")
+   ''' <summary>A new database with the stock, supplier, raw material and ticket tables, supplier 7 and YV1 in warehouse 1.</summary>
+   Private Shared Sub Base(nombre As String)
+      BaseDatos.Nueva(nombre)
       mDB.REGISTRO_CUIT = 1
       BaseDatos.EnTransaccion(Sub(trs)
                                  oGT_META_DATOS.CREATE(trs, 0)
@@ -134,6 +115,15 @@ Public Class TiquesBasculaComprasTests
                                  MaestrosTests.MateriaPrima(trs, "YV1", 85D, #3/1/2023#)
                                  oTABLA_ITEMS_VENTA_ALMACENES.INSERT(trs, "YV1", 1, -1, -1, #1/1/2023#, Nothing)
                               End Sub)
+   End Sub
+
+   ''' <summary>
+   ''' A crew cost with its date but no due date, as the first weighing hands on when the item's crew
+   ''' cost has no expiry: the ticket is recorded and rewritten, the due date left empty.
+   ''' </summary>
+   <Fact>
+   Public Sub Un_tique_de_compra_con_costo_de_cuadrillero_sin_vencimiento_se_graba_y_se_cambia()
+      Base("ELVEDOR_TEST_TIQUES_CUADRILLERO")
 
       Dim registro As Integer
       For Each nuevo In {True, False}

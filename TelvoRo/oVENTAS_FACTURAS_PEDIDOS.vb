@@ -188,7 +188,13 @@ Public Class oVENTAS_FACTURAS_PEDIDOS
       ' Subtracts the quantity stored on the link, not a caller-supplied one, so the row must
       ' still hold its old CANTIDAD when this runs. It is read within trs.
       Dim cantidad_actual As Decimal
-      Using cmdCantidad As New SqlClient.SqlCommand("SELECT CANTIDAD FROM VENTAS_FACTURAS_PEDIDOS WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & numero_local & " AND REGISTRO = " & registro & " AND RENGLON = " & renglon & " AND REGISTRO_PEDIDO = " & registro_pedido & " AND RENGLON_PEDIDO = " & renglon_pedido, trs.Connection, trs)
+      Using cmdCantidad As New SqlClient.SqlCommand("SELECT CANTIDAD FROM VENTAS_FACTURAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON AND REGISTRO_PEDIDO = @REGISTRO_PEDIDO AND RENGLON_PEDIDO = @RENGLON_PEDIDO", trs.Connection, trs)
+         cmdCantidad.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+         cmdCantidad.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
+         cmdCantidad.Parameters.AddWithValue("@REGISTRO", registro)
+         cmdCantidad.Parameters.AddWithValue("@RENGLON", renglon)
+         cmdCantidad.Parameters.AddWithValue("@REGISTRO_PEDIDO", registro_pedido)
+         cmdCantidad.Parameters.AddWithValue("@RENGLON_PEDIDO", renglon_pedido)
          cantidad_actual = cmdCantidad.ExecuteScalar
       End Using
       Using cmd As New SqlClient.SqlCommand("UPDATE VENTAS_PEDIDOS_ITEMS SET CANTIDAD_IMPUTADO = CANTIDAD_IMPUTADO - @CANTIDAD WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO AND RENGLON = @RENGLON", trs.Connection, trs)

@@ -192,9 +192,16 @@ Public Class oVENTAS_REMITOS_FACTURAS
         Dim cmd_text As String, cantidad_renglon_factura_remito As Decimal
         ' The stored link quantity is read through trs. If no link row matches, it
         ' yields 0 and the subtractions below change nothing.
-        Using cmd As New SqlCommand("SELECT CANTIDAD FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_LOCAL = " & numero_local & " AND " & _
-                       "REGISTRO = " & registro & " AND RENGLON = " & renglon & " AND NUMERO_LOCAL_FACTURA = " & numero_local_factura & " AND " & _
-                       "REGISTRO_FACTURA = " & registro_factura & " AND RENGLON_FACTURA = " & renglon_factura, trs.Connection, trs)
+        Using cmd As New SqlCommand("SELECT CANTIDAD FROM VENTAS_REMITOS_FACTURAS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND " & _
+                       "REGISTRO = @REGISTRO AND RENGLON = @RENGLON AND NUMERO_LOCAL_FACTURA = @NUMERO_LOCAL_FACTURA AND " & _
+                       "REGISTRO_FACTURA = @REGISTRO_FACTURA AND RENGLON_FACTURA = @RENGLON_FACTURA", trs.Connection, trs)
+            cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+            cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
+            cmd.Parameters.AddWithValue("@REGISTRO", registro)
+            cmd.Parameters.AddWithValue("@RENGLON", renglon)
+            cmd.Parameters.AddWithValue("@NUMERO_LOCAL_FACTURA", numero_local_factura)
+            cmd.Parameters.AddWithValue("@REGISTRO_FACTURA", registro_factura)
+            cmd.Parameters.AddWithValue("@RENGLON_FACTURA", renglon_factura)
             cantidad_renglon_factura_remito = CType(cmd.ExecuteScalar, Decimal)
         End Using
         ' se actualiza el campo CANTIDAD_FACTURADO en el renglón del item

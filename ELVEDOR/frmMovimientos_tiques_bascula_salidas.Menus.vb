@@ -60,9 +60,8 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                         ' At exactly 100 percent the first net weight is copied as it is, decimals
                         ' included, with no rounding to the multiple.
                         If Porcentaje <> 100 Then
-                            ' A multiple of 0 throws here, before the commit. The pending
-                            ' transaction is then rolled back when the connection is disposed, and
-                            ' no ticket changes.
+                            ' The dialog accepts a multiple of 0 only at 100 percent, so the
+                            ' multiple here is never 0.
                             If Fix(Peso_neto2_sin_redondear) Mod CantidadMultiplo >= 1 Then
                                 Peso_neto2 = (System.Convert.ToInt32(Fix(Peso_neto2_sin_redondear)) \ CantidadMultiplo + 1) * CantidadMultiplo
                             Else

@@ -90,10 +90,10 @@ Class Traductor
     For Each n In l
       If n.Tipo = "G"c Then Procesar(n.Hijos, ddl)
     Next
-    ' Table hints WITH (UPDLOCK, HOLDLOCK, ...): MariaDB locks the rows it reads with FOR UPDATE.
+    ' Table hints WITH (UPDLOCK, HOLDLOCK): MariaDB locks the rows it reads with FOR UPDATE.
     Dim bloquear = False, w = l.FindIndex(Function(x) x.Es("WITH"))
     Do While w >= 0 AndAlso w + 1 < l.Count AndAlso l(w + 1).Tipo = "G"c AndAlso l(w + 1).Hijos.Count > 0 AndAlso
-        l(w + 1).Hijos.All(Function(x) x.Op(",") OrElse x.Es("UPDLOCK", "HOLDLOCK", "ROWLOCK", "NOLOCK", "READPAST"))
+        l(w + 1).Hijos.All(Function(x) x.Op(",") OrElse x.Es("UPDLOCK", "HOLDLOCK"))
       bloquear = bloquear OrElse l(w + 1).Hijos.Any(Function(x) x.Es("UPDLOCK"))
       l.RemoveRange(w, 2) : w = l.FindIndex(w, Function(x) x.Es("WITH"))
     Loop

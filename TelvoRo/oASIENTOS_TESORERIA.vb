@@ -1175,6 +1175,7 @@ Partial Public Class oASIENTOS_TESORERIA
 
                If oASIENTOS_TESORERIA_CHEQUES_PROPIOS_COBRADOS.EXISTE(dr("banco").ToString, dr("numero_cheque").ToString) Then
                   retval = True
+                  Exit Do
                Else
                   retval = False
                End If
@@ -1211,6 +1212,7 @@ Partial Public Class oASIENTOS_TESORERIA
 
                If oASIENTOS_TESORERIA_CHEQUES_PROPIOS_ANULADOS.EXISTE(dr("banco").ToString, dr("numero_cheque").ToString) Then
                   retval = True
+                  Exit Do
                Else
                   retval = False
                End If

@@ -140,6 +140,30 @@ Public Class TesoreriaTests
       Assert.Equal(32768, oTABLA_CAJAS.SELECT_NUMERO_CIERRE(2))
    End Sub
 
+   ''' <summary>An entry with own cheques 1001 and 1002, of which only 1001 gets cashed, then voided.</summary>
+   <Fact>
+   Public Sub Un_cheque_propio_cobrado_o_anulado_cuenta_aunque_el_siguiente_del_asiento_no_lo_este()
+      Tesoreria.Empresa("ELVEDOR_TEST_CHEQUES_PROPIOS")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 Tesoreria.CrearTablasAsientos(trs)
+                                 oTRANSACCIONES_TESORERIA.CREATE(trs)
+                              End Sub)
+      Dim ds = Tesoreria.ValoresDeUnAsiento()
+      Dim cp = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.NewASIENTOS_TESORERIA_CHEQUES_PROPIOSRow
+      cp.ItemArray = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS(0).ItemArray
+      cp.NUMERO_CHEQUE = "1002"
+      ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.AddASIENTOS_TESORERIA_CHEQUES_PROPIOSRow(cp)
+      Dim registro As Integer
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 16, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "PAGO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, ds))
+      Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
+      Assert.False(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_DEBITADOS(0, asiento))
+      For Each tabla In {"COBRADOS", "ANULADOS"}
+         BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("INSERT INTO ASIENTOS_TESORERIA_CHEQUES_PROPIOS_" & tabla & " (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, BANCO, NUMERO_CHEQUE) VALUES (" & mDB.REGISTRO_CUIT & ", 0, 99, 'MACRO', '1001')", trs.Connection, trs).ExecuteNonQuery())
+      Next
+      Assert.True(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_DEBITADOS(0, asiento))
+      Assert.True(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_ANULADOS(0, asiento))
+   End Sub
+
 End Class
 
 ''' <summary>

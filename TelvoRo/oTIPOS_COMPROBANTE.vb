@@ -459,7 +459,7 @@ Public Class oTIPOS_COMPROBANTE
         INSERT(trs, eTipoComprobante.CUENTAS_DE_VENTA_Y_LIQUIDO_PRODUCTO_M, "CUENTAS DE VENTA Y LIQUIDO PRODUCTO M", True, False, False, False, "FA", "M", "FA M", True, 1, 58, False, False, False, False, True)
         INSERT(trs, eTipoComprobante.LIQUIDACIONES_M, "LIQUIDACIONES M", True, False, False, False, "LIQUIDACIONES M", "M", "FA M", True, 1, 59, False, False, False, False, True)
 
-        INSERT(trs, eTipoComprobante.TIQUE_NOTA_DE_DEBITO_M, "TIQUE NOTA DE DEBITO M", True, False, False, False, "TIQUE NOTA DE DEBITO M", "M", "FA M", True, 1, 118, True, False, False, False, True)
+        INSERT(trs, eTipoComprobante.TIQUE_NOTA_DE_DEBITO_M, "TIQUE NOTA DE DEBITO M", True, False, False, False, "TIQUE NOTA DE DEBITO M", "M", "FA M", True, 1, 120, True, False, False, False, True)
 
         INSERT(trs, eTipoComprobante.COMPROBANTES_DE_COMPRA_DE_BIENES_USADOS, "COMPROBANTES DE COMPRA DE BIENES USADOS", False, True, False, True, "FA", "", "CBU", True, 1, 30, False, False, True, False, False)
         INSERT(trs, eTipoComprobante.COMPROBANTES_PARA_RECICLAR_MATERIALES, "COMPROBANTES PARA RECICLAR MATERIALES", False, False, False, False, "FA", "", "CRM", True, 1, 32, False, False, False, False, False)

@@ -77,8 +77,6 @@ Public Class oTIPOS_PORCENTAJE_IVA
     Public Shared Function SELECT_TIPO(ByVal tipo_porcentaje_iva_afip As mTiposGeneral.TiposPorcentajeIvaAFIPENUM) As mTiposGeneral.TiposPorcentajeIvaENUM
         Using cn As New SqlConnection(mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
             cn.Open()
-            ' Code 3 is shared by "0%" (TIPO 4) and "NO GRAVADO" (TIPO 6). With no ORDER BY, which
-            ' of the two is returned is not fixed.
             Using cmd As New SqlCommand("SELECT TIPO FROM TIPOS_PORCENTAJE_IVA WHERE TIPO_AFIP = @TIPO_AFIP", cn)
                 cmd.Parameters.AddWithValue("@TIPO_AFIP", tipo_porcentaje_iva_afip)
                 Dim rdr As SqlDataReader = cmd.ExecuteReader()
@@ -150,7 +148,7 @@ Public Class oTIPOS_PORCENTAJE_IVA
         INSERT(trs, 3, "27%", 27D, 6)
         INSERT(trs, 4, "0%", 0D, 3)
         INSERT(trs, 5, "EXENTO", 0D, 2)
-        INSERT(trs, 6, "NO GRAVADO", 0D, 3)
+        INSERT(trs, 6, "NO GRAVADO", 0D, 1)
         INSERT(trs, 7, "2.5%", 2.5D, 9)
         INSERT(trs, 8, "5%", 5D, 8)
     End Sub

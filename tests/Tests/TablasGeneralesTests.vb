@@ -52,4 +52,17 @@ Public Class TablasGeneralesTests
       Assert.Equal(1, oTIPOS_COMPROBANTE.SELECT_SIGNO(mTiposGeneral.eTipoComprobante.FACTURA_A))
    End Sub
 
+   ''' <summary>
+   ''' The seeded AFIP codes: the ticket debit note M has its own (120, not the ticket invoice M's
+   ''' 118), and VAT not taxed is 1, so code 3 leads back to 0 %.
+   ''' </summary>
+   <Fact>
+   Public Sub Cada_codigo_de_AFIP_sembrado_lleva_a_un_solo_tipo()
+      BaseDatos.Completa("ELVEDOR_TEST_CODIGOS_AFIP")
+      Assert.Equal(120S, oTIPOS_COMPROBANTE.SELECT_TIPO_AFIP(mTiposGeneral.eTipoComprobante.TIQUE_NOTA_DE_DEBITO_M))
+      Assert.Equal(1, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM TIPOS_COMPROBANTE WHERE TIPO_AFIP = 118")))
+      Assert.Equal(1, CInt(oTIPOS_PORCENTAJE_IVA.SELECT_TIPO_AFIP(mTiposGeneral.TiposPorcentajeIvaENUM.No_gravado)))
+      Assert.Equal(1, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM TIPOS_PORCENTAJE_IVA WHERE TIPO_AFIP = 3")))
+   End Sub
+
 End Class

@@ -842,7 +842,8 @@ Public Class oTIQUES_BASCULA_INTERNOS
 
             fecha = dr("FECHA")
             numero_bascula = dr("NUMERO_BASCULA")
-            numero_tique = dr("NUMERO_TIQUE")
+            ' A ticket stored without a number carries Integer.MinValue, which the stock entry stores as NULL.
+            numero_tique = If(dr("NUMERO_TIQUE") Is DBNull.Value, Integer.MinValue, dr("NUMERO_TIQUE"))
             observaciones = dr("OBSERVACIONES").ToString
             codigo_materia_prima = dr("CODIGO_MATERIA_PRIMA").ToString
 

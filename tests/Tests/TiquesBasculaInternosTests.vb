@@ -28,6 +28,12 @@ Public Class TiquesBasculaInternosTests
       BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA_INTERNOS.UPDATE_ANULAR(trs, registro, "ANULADO"))
       Assert.True(oTIQUES_BASCULA_INTERNOS.SELECT_ANULADO(registro))
       Assert.Equal(0D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 2, ""))
+
+      ' A ticket recorded without a number moves the stock too.
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA_INTERNOS.INSERT(trs, Date.Today, 1, Integer.MinValue, "YV1", Module2.TiposDestinoTiqueBasculaENUM.Almacen, 2, "MOLINO", "YV1",
+                                                                      16500D, 16000D, 0D, 500D, Date.Now, Date.Now, "PEREZ", "AB123CD", "", "", "",
+                                                                      Module2.TiposProcedenciaTiqueBasculaENUM.Almacen, 1, "SECADERO", "", 7, 0))
+      Assert.Equal(500D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 2, ""))
    End Sub
 
    ''' <summary>

@@ -7,15 +7,14 @@ Public Class oCOMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS
 
         ' The key covers both the invoice line and the order line. One invoice line may therefore
         ' link several order lines, and one order line may link several invoice lines. Only an
-        ' exact repeat of all five values is rejected. CANTIDAD has no precision, so SQL Server
-        ' stores it as DECIMAL(18,0), with no decimals.
+        ' exact repeat of all five values is rejected.
         sql = "CREATE TABLE COMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS " & _
               "(REGISTRO_CUIT INTEGER NOT NULL, " & _
               "REGISTRO INT NOT NULL, " & _
               "RENGLON SMALLINT NOT NULL, " & _
               "REGISTRO_ORDEN_COMPRA INT NOT NULL, " & _
               "RENGLON_ORDEN_COMPRA SMALLINT NOT NULL, " & _
-              "CANTIDAD DECIMAL,  " & _
+              "CANTIDAD FLOAT,  " & _
               "CONSTRAINT PK_COMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS " & _
               "PRIMARY KEY (REGISTRO_CUIT, REGISTRO, RENGLON, REGISTRO_ORDEN_COMPRA, RENGLON_ORDEN_COMPRA))"
 

@@ -21,6 +21,15 @@ Public Class ComprasTests
       Assert.Equal(6D, oCOMPRAS_ORDENES_COMPRA_ITEMS_DESTINOS.SELECT_CANTIDAD(registro, "Y1", 2))
       Assert.Equal(10D, oCOMPRAS_ORDENES_COMPRA_ITEMS.SELECT_CANTIDAD_ORDENES("Y1", #2024-03-01#, #2024-04-30#))
 
+      ' An invoice line that takes two and a half bags of the order's line keeps the half.
+      Dim df As New DataSetCOMPRAS_FACTURAS
+      VentasTests.Fila(Of DataSetCOMPRAS_FACTURAS.COMPRAS_FACTURAS_ORDENES_COMPRA_ITEMSRow)(df.COMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS, "RENGLON", 1S, "REGISTRO_ORDEN_COMPRA", registro, "RENGLON_ORDEN_COMPRA", 1S, "CANTIDAD", 2.5D)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oCOMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS.CREATE(trs)
+                                 oCOMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS.INSERT(trs, 8, df)
+                              End Sub)
+      Assert.Equal(2.5D, CDec(Tesoreria.Valor("SELECT CANTIDAD FROM COMPRAS_FACTURAS_ORDENES_COMPRA_ITEMS")))
+
       ds.COMPRAS_ORDENES_COMPRA_ITEMS(0).CANTIDAD = 12D
       BaseDatos.EnTransaccion(Sub(trs) oCOMPRAS_ORDENES_COMPRA.UPDATE(trs, registro, #2024-03-05#, 1, 40, 7, "PROVEEDOR UNO", "YERBA", #2024-03-31#, ds))
       Assert.Equal(12D, oCOMPRAS_ORDENES_COMPRA_ITEMS.SELECT_CANTIDAD_ORDENES("Y1", #2024-03-01#, #2024-04-30#))

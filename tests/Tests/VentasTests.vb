@@ -68,6 +68,9 @@ Public Class VentasTests
       Assert.Equal(12D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(0, registro, 1))
       Assert.Equal(#3/2/2024#, oVENTAS_PEDIDOS.SELECT_FECHA(0, registro))
       Assert.True(oVENTAS_PEDIDOS.SELECT_ANULADO(0, registro))
+
+      oVENTAS_PEDIDOS_ITEMS.UPDATE_CANTIDAD_ANULADO(0, registro, 1, 4D, "SIN STOCK")
+      Assert.Equal(4D, oVENTAS_PEDIDOS_ITEMS.SELECT_ITEMS_CANTIDAD_ANULADO(0, registro, 1))
    End Sub
 
    <Fact>

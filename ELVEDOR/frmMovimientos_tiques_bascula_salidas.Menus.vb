@@ -171,6 +171,7 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
         End With
     End Sub
     Private Sub NúmeroDeRemitoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NúmeroDeRemitoToolStripMenuItem.Click
+        If Not oSeguridad.MODIFICAR(mDB.USUARIO, "BASCULA", "MOVIMIENTOS", "TIQUES DE BASCULA") Then Exit Sub
         If Me.dg.CurrentRow Is Nothing Then Fenix_Mensajes_Pantalla_GT.oMessageBox.MostrarError("No ha seleccionado los registros.", "MOVIMIENTOS > TIQUES DE BASCULA > Establecer número de remito.", "", Nothing) : Exit Sub
 
         Dim MI_Registro As Integer = CInt(Me.dg.CurrentRow.Cells("dgcRegistro").Value)

@@ -631,6 +631,8 @@ Public Class frmMovimientos_tiques_internos
 
     Private Sub NúmeroDeRemitoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NúmeroDeRemitoToolStripMenuItem.Click
 
+        If Not oSeguridad.MODIFICAR(mDB.USUARIO, "BASCULA", "MOVIMIENTOS", "TIQUES DE BASCULA") Then Exit Sub
+
         If dg.CurrentRow Is Nothing Then
             oMessageBox.MostrarError("No ha seleccionado los registros.", "MOVIMIENTOS > TIQUES DE BASCULA > Establecer número de remito.")
             Exit Sub

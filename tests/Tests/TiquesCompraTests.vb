@@ -22,6 +22,11 @@ Partial Friend Class Estacion
                               End Sub)
    End Sub
 
+   ''' <summary>Gives SUPERVISORES, the group of OPERADOR_A, the right to modify scale tickets, or takes it away.</summary>
+   Public Shared Sub Modificar(permitido As Boolean)
+      BaseDatos.EnTransaccion(Sub(trs) oSEGURIDAD_PERMISOS.UPDATE(trs, "SUPERVISORES", "BASCULA", "MOVIMIENTOS", "TIQUES DE BASCULA", True, True, permitido, True, True))
+   End Sub
+
    ''' <summary>A purchase ticket of supplier 7 with YV1 into warehouse 1, as the final weighing records it.</summary>
    Public Shared Function Tique(fecha As Date, numero As Integer, neto As Decimal) As Integer
       Dim registro As Integer
@@ -310,6 +315,11 @@ Public Class TiquesCompraTests
                      Control(Of TextBox)(o, "txtNumero_remito").Text = "R-7"
                      Pulsar(o, "cmdGrabar")
                   End Sub
+      ' Without the right to modify tickets the number stays.
+      Estacion.Modificar(False)
+      Estacion.Opcion(f, "NúmeroDeRemitoToolStripMenuItem").PerformClick()
+      Assert.Equal("R-1", oTIQUES_BASCULA.SELECT_NUMERO_REMITO(registro))
+      Estacion.Modificar(True)
       Estacion.Opcion(f, "NúmeroDeRemitoToolStripMenuItem").PerformClick()
       Estacion.Elegir(f, registro)
       respuesta = Sub(o)

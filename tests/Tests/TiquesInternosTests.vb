@@ -202,12 +202,17 @@ Public Class TiquesInternosTests
                      Llenar(x, "txtNumero_remito", "R-77")
                      Pulsar(x, "cmdGrabar")
                   End Sub
+      ' Without the right to modify tickets the number stays.
+      Estacion.Modificar(False)
+      Estacion.Opcion(f, "NúmeroDeRemitoToolStripMenuItem").PerformClick()
+      Assert.Equal("R-1", Celda(f, registro, "NUMERO_REMITO"))
+      Estacion.Modificar(True)
       Estacion.Opcion(f, "NúmeroDeRemitoToolStripMenuItem").PerformClick()
       Assert.Equal("R-77", Celda(f, registro, "NUMERO_REMITO"))
       Estacion.Elegir(f, registro)
       Estacion.Opcion(f, "ImprimirToolStripButton").PerformClick()
       Assert.Equal(registro, copias.Single().Rows(0)("REGISTRO"))
-      Assert.Equal({"El registros han sido actualizado."}, d.Mensajes)
+      Assert.Equal({"No tiene permisos para realizar esta operación.", "El registros han sido actualizado."}, d.Mensajes)
    End Sub
 
 End Class

@@ -167,7 +167,7 @@ Public Class frmBuscar_tiques_bascula_internos1
 
   Private Sub cmdBuscarProcedenica_Click(sender As System.Object, e As EventArgs) Handles cmdBuscarProcedencia.Click
 
-    If txtTipo_procedencia.SelectedValue Is Nothing Then
+    If txtTipo_procedencia.SelectedValue Is Nothing OrElse txtTipo_procedencia.SelectedValue Is DBNull.Value Then
       oMessageBox.MostrarError("Seleccione la procedencia.", "MOVIMIENTOS > PESAJE FINAL > PESAJE FINAL", , Me)
       txtTipo_procedencia.Focus()
       Exit Sub
@@ -256,7 +256,7 @@ Public Class frmBuscar_tiques_bascula_internos1
 
     Dim Numero As Integer
 
-    If txtTipo_procedencia.SelectedValue Is Nothing OrElse Not Integer.TryParse(txtNumero_procedencia.Text, Numero) Then Exit Sub
+    If txtTipo_procedencia.SelectedValue Is Nothing OrElse txtTipo_procedencia.SelectedValue Is DBNull.Value OrElse Not Integer.TryParse(txtNumero_procedencia.Text, Numero) Then Exit Sub
 
     Select Case CType(txtTipo_procedencia.SelectedValue, TiposProcedenciaTiqueBasculaENUM)
 

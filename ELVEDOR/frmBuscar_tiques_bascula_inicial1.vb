@@ -43,6 +43,11 @@ Public Class frmBuscar_tiques_bascula_inicial1
             SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA_INICIAL.FECHA <= '" & DateTime.Parse(txtFecha_hasta.Text).ToString("yyyyMMdd") & "'"
         End If
 
+        ' The caller gives @CONDUCTOR, @DOMINIO and @DOMINIO_ACOPLADO the typed text between % signs.
+        If txtConductor.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA_INICIAL.CONDUCTOR LIKE @CONDUCTOR"
+        If txtDominio.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA_INICIAL.DOMINIO LIKE @DOMINIO"
+        If txtDominio_acoplado.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA_INICIAL.DOMINIO_ACOPLADO LIKE @DOMINIO_ACOPLADO"
+
         ' With both boxes checked there is no status filter. With both unchecked, both branches
         ' become 1 = 0 and nothing matches.
         If Not chkAnulado.Checked Or Not chkActivo.Checked Then

@@ -213,6 +213,9 @@ Public Class frmMovimientos_basucla_pesaje_inicial
                 strSQL = oTIQUES_BASCULA_INICIAL.SQL & " WHERE TIQUES_BASCULA_INICIAL.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND TIPO_TIQUE_FINAL IS NULL " & " AND " & .SQL_WHERE
 
                 Using oDA As New SqlClient.SqlDataAdapter(strSQL, mDB.CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+                    oDA.SelectCommand.Parameters.AddWithValue("@CONDUCTOR", "%" & .txtConductor.Text & "%")
+                    oDA.SelectCommand.Parameters.AddWithValue("@DOMINIO", "%" & .txtDominio.Text & "%")
+                    oDA.SelectCommand.Parameters.AddWithValue("@DOMINIO_ACOPLADO", "%" & .txtDominio_acoplado.Text & "%")
 
                     dtRegistros.Rows.Clear()
                     oDA.Fill(dtRegistros)

@@ -29,6 +29,9 @@ Class oBuscar_tiques_bascula_inicial
                         ' Always limited to the current REGISTRO_CUIT. SQL_WHERE follows " AND ",
                         ' so it must not be empty.
                         Using da As New SqlDataAdapter(TelvoRo.oTIQUES_BASCULA_INICIAL.SQL & " WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND " & .SQL_WHERE, cn)
+                            da.SelectCommand.Parameters.AddWithValue("@CONDUCTOR", "%" & .txtConductor.Text & "%")
+                            da.SelectCommand.Parameters.AddWithValue("@DOMINIO", "%" & .txtDominio.Text & "%")
+                            da.SelectCommand.Parameters.AddWithValue("@DOMINIO_ACOPLADO", "%" & .txtDominio_acoplado.Text & "%")
 
                             Dim dt As New DataTable
 

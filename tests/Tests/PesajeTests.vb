@@ -130,7 +130,8 @@ Public Class PesajeTests
       Dim hoy = Elegir(f)
       Dim anterior As Integer
       BaseDatos.EnTransaccion(Sub(trs) anterior = oTIQUES_BASCULA_INICIAL.INSERT(trs, #10/16/2023#, 1, "YV1", 9000D, Date.Now, "GOMEZ", "AC456EF", "", "R-2", ""))
-      Using d As New Dialogos(Sub(x) Aceptar(x, "txtFecha_desde", "01/10/2023", "txtFecha_hasta", "31/10/2023"))
+      Dim conductor = ""
+      Using d As New Dialogos(Sub(x) Aceptar(x, "txtFecha_desde", "01/10/2023", "txtFecha_hasta", "31/10/2023", "txtConductor", conductor))
          Boton(f, "FiltroHoyToolStripMenuItem")
          Assert.Equal({CObj(hoy)}, Columna(f, "dgcRegistro"))
          Boton(f, "BuscarParametrizadoToolStripMenuItem")
@@ -138,6 +139,14 @@ Public Class PesajeTests
          Boton(f, "FiltroEsteMesToolStripMenuItem")
          Assert.Equal({CObj(hoy)}, Columna(f, "dgcRegistro"))
          Assert.Empty(d.Mensajes)
+         ' The driver typed in the search filters too: GOMEZ drove the one of October.
+         conductor = "PEREZ"
+         Boton(f, "BuscarParametrizadoToolStripMenuItem")
+         Assert.Empty(Columna(f, "dgcRegistro"))
+         conductor = "GOM"
+         Boton(f, "BuscarParametrizadoToolStripMenuItem")
+         Assert.Equal({CObj(anterior)}, Columna(f, "dgcRegistro"))
+         Assert.Equal({"No se encontraron registros."}, d.Mensajes)
       End Using
    End Sub
 

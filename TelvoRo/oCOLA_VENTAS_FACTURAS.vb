@@ -529,7 +529,11 @@ Public Class oCOLA_VENTAS_FACTURAS
             ' this same transaction.
             cmd.Parameters.AddWithValue("@NUMERO_TRANSMISION", oGT_META_DATOS.SELECT_CONTADOR_NUMERO_TRANSMISION(trs))
             ' VER is NULL unless the caller passes ProductVersion.
-            cmd.Parameters.AddWithValue("@VER", ProductVersion)
+            If ProductVersion IsNot Nothing Then
+                cmd.Parameters.AddWithValue("@VER", ProductVersion)
+            Else
+                cmd.Parameters.AddWithValue("@VER", DBNull.Value)
+            End If
             cmd.Parameters.AddWithValue("@TIPO_ESTADO_COLA", TiposEstadoColaENUM.Pendiente)
             cmd.ExecuteNonQuery()
         End Using

@@ -501,7 +501,7 @@ Public Class oCOLA_VENTAS_FACTURAS_REMITOS
             da.Fill(dt)
         End Using
 
-        Using cnn As New SqlClient.SqlConnection(CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+        Using cnn As New SqlClient.SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
             cnn.Open()
             For Each dr As DataRow In dt.Rows
                 Using cmd As New SqlClient.SqlCommand("SELECT ANULADO FROM VENTAS_REMITOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", cnn)

@@ -166,6 +166,33 @@ Public Class VentasFacturasTests
       Assert.Equal(-5D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
       Assert.Equal(605D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, oASIENTOS_TESORERIA.SELECT_REGISTRO(TiposMovimientosTesoreriaENUM.Ventas, 0, registro)))
       Assert.Equal(TiposEstadoColaENUM.Grabado, oCOLA_VENTAS_FACTURAS.SELECT_TIPO_ESTADO_COLA(0, cola))
+
+      ' One queued without the program's version stores none.
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 cola = oCOLA_VENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.RECE, TiposFormaEmisionFacturaENUM.WebServiceWSFEV1, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 33, 33,
+                                                                     Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
+                                                                     Nothing, Nothing, Nothing, 0D, 0D, 500D, 0D, 0D, 105D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 605D, 605D, 0D, 0D, "", Integer.MinValue,
+                                                                     TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 605D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
+                                                                     TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(5D), Nothing, Contado(605D), Nothing, Nothing)
+                              End Sub)
+      Assert.Equal(DBNull.Value, Tesoreria.Valor("SELECT VER FROM COLA_VENTAS_FACTURAS WHERE REGISTRO = " & cola))
+   End Sub
+
+   ''' <summary>
+   ''' A queued invoice linked to a delivery note that only the central database holds, voided there, counts it as voided.
+   ''' </summary>
+   <Fact>
+   Public Sub Una_factura_en_cola_cuenta_como_anulado_el_remito_anulado_de_la_base_central()
+      Base("ELVEDOR_TEST_COLA_REMITOS_CENTRAL", AddressOf oVENTAS_REMITOS.CREATE)
+      BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("INSERT INTO VENTAS_REMITOS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, ANULADO) VALUES (" & mDB.REGISTRO_CUIT & ", 0, 5, 1)", trs.Connection, trs).ExecuteNonQuery())
+      ' The station's own database, with the queue; the central one stays.
+      BaseDatos.Nueva("ELVEDOR_TEST_COLA_REMITOS_LOCAL")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oVENTAS_REMITOS.CREATE(trs)
+                                 oCOLA_VENTAS_FACTURAS_REMITOS.CREATE(trs)
+                                 Call New SqlCommand("INSERT INTO COLA_VENTAS_FACTURAS_REMITOS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, RENGLON, NUMERO_LOCAL_REMITO, REGISTRO_REMITO, RENGLON_REMITO, CANTIDAD) VALUES (" & mDB.REGISTRO_CUIT & ", 0, 1, 1, 0, 5, 1, 10)", trs.Connection, trs).ExecuteNonQuery()
+                              End Sub)
+      Assert.Equal(1, oCOLA_VENTAS_FACTURAS_REMITOS.SELECT_COUNT_ANULADOS(0, 1))
    End Sub
 
    <Fact>

@@ -800,10 +800,10 @@ Public Class oTABLA_CLIENTES
         TOTAL_RECIBOS_IMPORTE_ADELANTOS = SELECT_CTACTE_TOTAL_RECIBOS_IMPORTE_ADELANTOS(numero, fecha_desde, fecha_hasta, tipo_moneda)
 
         ' TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO
-        TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO = SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO(numero, fecha_desde, fecha_hasta, T1001, tipo_moneda)
+        TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO = SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO(numero, fecha_desde, fecha_hasta, T1001, excluir_incobrable, tipo_moneda)
 
         ' TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS
-        TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS = SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS(numero, fecha_desde, fecha_hasta, T1001, tipo_moneda)
+        TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS = SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS(numero, fecha_desde, fecha_hasta, T1001, excluir_incobrable, tipo_moneda)
 
 
         ' Charges (account-sale invoices, purchase vouchers, advance imputations) minus credits
@@ -834,8 +834,8 @@ Public Class oTABLA_CLIENTES
             cn.Open()
             ' Enum values are concatenated as their numbers. With T1001 True the type test reduces
             ' to "1 = 1", so FC_X_RECIBO_T1001 invoices are included. With excluir_incobrable
-            ' False the INCOBRABLE test is likewise always true. Only in this query does that flag
-            ' decide whether uncollectible invoices count.
+            ' False the INCOBRABLE test is likewise always true. The cash and other-credit sums use the
+            ' same flag.
             Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_TOTAL), 0) " & _
                                         "FROM   VENTAS_FACTURAS " & _
                                         "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND NUMERO_CLIENTE = " & numero & " AND (VENTAS_FACTURAS.INCOBRABLE = 0 OR 1 = " & (If(excluir_incobrable = False, "1", "0").ToString) & ") AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
@@ -866,7 +866,7 @@ Public Class oTABLA_CLIENTES
 
     End Function
 
-    Public Shared Function SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO(ByVal numero As Integer, ByVal fecha_desde As Date, ByVal fecha_hasta As Date, ByVal T1001 As Boolean, ByVal tipo_moneda As mTiposGeneral.TiposMonedaENUM) As Decimal
+    Public Shared Function SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_CONTADO(ByVal numero As Integer, ByVal fecha_desde As Date, ByVal fecha_hasta As Date, ByVal T1001 As Boolean, ByVal excluir_incobrable As Boolean, ByVal tipo_moneda As mTiposGeneral.TiposMonedaENUM) As Decimal
 
         Dim WHERE_FECHA As String = "1 = 1"
 
@@ -875,11 +875,11 @@ Public Class oTABLA_CLIENTES
 
         Using cn As New SqlConnection(oDBCentral.CADENA_CONEXION_SQLSERVER_CENTRAL)
             cn.Open()
-            ' INCOBRABLE = 0 is fixed here whatever excluir_incobrable is. So when uncollectible
-            ' invoices are included in the total, their cash part is still not subtracted.
+            ' Uncollectible invoices are left out on the same flag as in the total, so the cash part
+            ' of each invoice counted there is subtracted.
             Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_CONTADO), 0) " & _
                                         "FROM   VENTAS_FACTURAS " & _
-                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND INCOBRABLE = 0 AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
+                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND (VENTAS_FACTURAS.INCOBRABLE = 0 OR 1 = " & (If(excluir_incobrable = False, "1", "0").ToString) & ") AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
             Using cmd As New SqlCommand(COMANDO_SQL, cn)
                 Return CDec(cmd.ExecuteScalar)
             End Using
@@ -906,7 +906,7 @@ Public Class oTABLA_CLIENTES
 
     End Function
 
-    Public Shared Function SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS(ByVal numero As Integer, ByVal fecha_desde As Date, ByVal fecha_hasta As Date, ByVal T1001 As Boolean, ByVal tipo_moneda As mTiposGeneral.TiposMonedaENUM) As Decimal
+    Public Shared Function SELECT_CTACTE_TOTAL_VENTAS_FACTURAS_IMPORTE_OTROS_CREDITOS(ByVal numero As Integer, ByVal fecha_desde As Date, ByVal fecha_hasta As Date, ByVal T1001 As Boolean, ByVal excluir_incobrable As Boolean, ByVal tipo_moneda As mTiposGeneral.TiposMonedaENUM) As Decimal
 
         Dim WHERE_FECHA As String = "1 = 1"
 
@@ -917,7 +917,7 @@ Public Class oTABLA_CLIENTES
             cn.Open()
             Dim COMANDO_SQL As String = "SELECT ISNULL(SUM(IMPORTE_OTROS_CREDITOS), 0) " & _
                                         "FROM   VENTAS_FACTURAS " & _
-                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND INCOBRABLE = 0 AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
+                                        "WHERE (VENTAS_FACTURAS.TIPO_COMPROBANTE <> " & mTiposGeneral.TiposComprobanteENUM.TipoN1001 & " OR " & If(T1001, 1, 0).ToString & " = 1) AND TIPO_INTERNO <> " & mTiposGeneral.TiposInternoFacturaENUM.Ficticio & " AND REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND NUMERO_CLIENTE = " & numero & " AND (VENTAS_FACTURAS.INCOBRABLE = 0 OR 1 = " & (If(excluir_incobrable = False, "1", "0").ToString) & ") AND ANULADO = 0 AND TIPO_MONEDA = " & tipo_moneda & " AND CONDICION_VENTA = " & mTiposGeneral.TiposCondicionVentaENUM.CuentaCorriente & " AND " & WHERE_FECHA
             Using cmd As New SqlCommand(COMANDO_SQL, cn)
                 Return CDec(cmd.ExecuteScalar)
             End Using

@@ -313,4 +313,46 @@ Public Class VentasFacturasTests
       Assert.Equal(-6D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
    End Sub
 
+   ''' <summary>
+   ''' Client 25 with an uncollectible account invoice of 1210, 210 of it paid in cash: counted with the uncollectible
+   ''' invoices it owes 1000, and without them nothing.
+   ''' </summary>
+   <Fact>
+   Public Sub El_saldo_con_las_facturas_incobrables_descuenta_su_parte_de_contado()
+      Base("ELVEDOR_TEST_SALDO_CLIENTE", AddressOf oRECIBOS.CREATE, AddressOf oRECIBOS_FACTURAS.CREATE, AddressOf oRECIBOS_VALES_COMPRA.CREATE, AddressOf oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA.CREATE, AddressOf oVALES_COMPRA.CREATE)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaA, "A", 2, 42, 42,
+                                                         25, TiposCondicionIVAClientesENUM.ResponsableInscripto, TiposDocumentoENUM.CUIT, "20111222333", "ALMACEN SUR", "", "", "", "", "POSADAS", "3300", 14, "", TiposCondicionVentaENUM.CuentaCorriente, TiposConceptoFacturaVentaENUM.Producto,
+                                                         Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 210D, 0D, 0D, "", Integer.MinValue,
+                                                         TiposControlEntregaFacturaVentaENUM.Otro, 1, "", Nothing, 210D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
+                                                         TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(210D), Nothing, Nothing, "1.0")
+                                 Call New SqlCommand("UPDATE VENTAS_FACTURAS SET INCOBRABLE = 1", trs.Connection, trs).ExecuteNonQuery()
+                              End Sub)
+      Assert.Equal(1000D, oTABLA_CLIENTES.SELECT_CTACTE_SALDO(25, Nothing, Nothing, True, False, TiposMonedaENUM.PESOS))
+      Assert.Equal(0D, oTABLA_CLIENTES.SELECT_CTACTE_SALDO(25, Nothing, Nothing, True, True, TiposMonedaENUM.PESOS))
+   End Sub
+
+   ''' <summary>
+   ''' The invoice listing counts each invoice's own delivery notes: local 1's invoice, with the REGISTRO of local 0's
+   ''' that has one, counts none.
+   ''' </summary>
+   <Fact>
+   Public Sub La_lista_de_facturas_cuenta_los_remitos_de_cada_local()
+      Compras.Completa("ELVEDOR_TEST_LISTA_FACTURAS")
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 For Each orden In {"INSERT INTO VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, ANULADO, BORRADO) VALUES (@C, 0, 1, 0, 0)",
+                                                  "INSERT INTO VENTAS_FACTURAS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, ANULADO, BORRADO) VALUES (@C, 1, 1, 0, 0)",
+                                                  "INSERT INTO VENTAS_FACTURAS_REMITOS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, RENGLON, NUMERO_LOCAL_REMITO, REGISTRO_REMITO, RENGLON_REMITO, CANTIDAD) VALUES (@C, 0, 1, 1, 0, 5, 1, 10)"}
+                                    Dim cmd As New SqlCommand(orden, trs.Connection, trs)
+                                    cmd.Parameters.AddWithValue("@C", mDB.REGISTRO_CUIT)
+                                    cmd.ExecuteNonQuery()
+                                 Next
+                              End Sub)
+      Dim dt As New DataTable
+      Using da As New SqlDataAdapter(oVENTAS_FACTURAS.SQL(TiposConversionMonetariaENUM.MonedaLocal) & " WHERE VENTAS_FACTURAS.REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " ORDER BY VENTAS_FACTURAS.NUMERO_LOCAL", mDB.CADENA_CONEXION_SQLSERVER)
+         da.Fill(dt)
+      End Using
+      Assert.Equal({1, 0}, dt.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("COUNT_VENTAS_FACTURAS_REMITOS"))))
+   End Sub
+
 End Class

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Reads and writes the SEGURIDAD_MODULOS catalogue of screens. Each screen is identified by
-''' SISTEMA, MENU and MODULO and carries five flags: enter, add, modify, delete and print. Every
+''' SISTEMA, MENU and MODULO and carries five flags: enter, add, modify, delete and print, and a
+''' show-menu flag that only UPDATE_MOSTRAR_MENU sets. Every
 ''' writer takes the caller's transaction and only uses its connection, leaving commit and rollback
 ''' to the caller. The readers open their own short-lived connection each call.
 ''' </summary>
@@ -9,7 +10,7 @@ Public Class oSEGURIDAD_MODULOS
         Dim sSQL As String
         ' SISTEMA and MENU hold at most 50 characters and MODULO at most 100. A longer name passed
         ' to INSERT, UPDATE_MODULO or the seed list is rejected by SQL Server rather than stored.
-        sSQL = "CREATE TABLE SEGURIDAD_MODULOS (SISTEMA NVARCHAR(50), MENU NVARCHAR(50), MODULO NVARCHAR(100), INGRESO BIT, AGREGAR BIT, MODIFICAR BIT, BORRAR BIT, IMPRIMIR BIT, CONSTRAINT PK_SEGURIDAD_MODULOS PRIMARY KEY (SISTEMA, MENU, MODULO))"
+        sSQL = "CREATE TABLE SEGURIDAD_MODULOS (SISTEMA NVARCHAR(50), MENU NVARCHAR(50), MODULO NVARCHAR(100), INGRESO BIT, AGREGAR BIT, MODIFICAR BIT, BORRAR BIT, IMPRIMIR BIT, MOSTRAR_MENU BIT, CONSTRAINT PK_SEGURIDAD_MODULOS PRIMARY KEY (SISTEMA, MENU, MODULO))"
         Using cmd As New SqlClient.SqlCommand(sSQL, trs.Connection, trs)
             cmd.ExecuteNonQuery()
         End Using
@@ -77,10 +78,11 @@ Public Class oSEGURIDAD_MODULOS
     End Function
 
     Public Shared Sub UPDATE_MOSTRAR_MENU(ByVal trs As SqlClient.SqlTransaction, ByVal sistema As String, ByVal menu As String, ByVal modulo As String, ByVal mostrar_menu As Boolean)
-        Using cmd As New SqlClient.SqlCommand("UPDATE SEGURIDAD_MODULOS SET INGRESO = @INGRESO, AGREGAR = @AGREGAR, MODIFICAR = @MODIFICAR, BORRAR = @BORRAR, IMPRIMIR = @IMPRIMIR WHERE SISTEMA = @SISTEMA AND MENU = @MENU AND MODULO = @MODULO", trs.Connection, trs)
+        Using cmd As New SqlClient.SqlCommand("UPDATE SEGURIDAD_MODULOS SET MOSTRAR_MENU = @MOSTRAR_MENU WHERE SISTEMA = @SISTEMA AND MENU = @MENU AND MODULO = @MODULO", trs.Connection, trs)
             cmd.Parameters.AddWithValue("@SISTEMA", sistema)
             cmd.Parameters.AddWithValue("@MENU", menu)
             cmd.Parameters.AddWithValue("@MODULO", modulo)
+            cmd.Parameters.AddWithValue("@MOSTRAR_MENU", mostrar_menu)
             cmd.ExecuteNonQuery()
         End Using
     End Sub

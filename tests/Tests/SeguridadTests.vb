@@ -169,6 +169,15 @@ Public Class SeguridadTests
       End Using
    End Sub
 
+   ''' <summary>A screen of the catalogue is taken off the menu and keeps its rights.</summary>
+   <Fact>
+   Public Sub Un_modulo_se_quita_del_menu_y_conserva_sus_permisos()
+      BaseSeguridad("ELVEDOR_TEST_MOSTRAR_MENU")
+      BaseDatos.EnTransaccion(Sub(trs) oSEGURIDAD_MODULOS.UPDATE_MOSTRAR_MENU(trs, "BASCULA", "MOVIMIENTOS", "TIQUES DE BASCULA", False))
+      Assert.False(CBool(Tesoreria.Valor("SELECT MOSTRAR_MENU FROM SEGURIDAD_MODULOS WHERE MODULO = 'TIQUES DE BASCULA'")))
+      Assert.True(oSEGURIDAD_MODULOS.SELECT_SEGURIDAD_MODULOS_INGRESO("BASCULA", "MOVIMIENTOS", "TIQUES DE BASCULA"))
+   End Sub
+
    <Fact>
    Public Sub Los_permisos_del_usuario_salen_de_sus_grupos()
       BaseSeguridad("ELVEDOR_TEST_DERECHOS")

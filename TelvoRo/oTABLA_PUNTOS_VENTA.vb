@@ -94,6 +94,7 @@ Public Class oTABLA_PUNTOS_VENTA
               "NUMERO_ORDEN_COMPRA INT, " &
               "NUMERO_RETENCION_AFIP INT, " &
               "NUMERO_ORDEN_REPARTO INT, " &
+              "NUMERO_FACTURA_OTROS INT, " &
               "ANTERIOR_ULTIMO_REGISTRO INT, " &
               "ULTIMO_REGISTRO INT, " &
               "CAI NVARCHAR(20), " &
@@ -172,8 +173,8 @@ Public Class oTABLA_PUNTOS_VENTA
         End Using
 
         ' Only counters 1 to 23 are zeroed here. CONTADOR_FACTURAS_108 to _116 and _1001,
-        ' NUMERO_ORDEN_COMPRA, NUMERO_RETENCION_AFIP and NUMERO_ORDEN_REPARTO stay NULL until
-        ' their own update runs once.
+        ' NUMERO_ORDEN_COMPRA, NUMERO_RETENCION_AFIP, NUMERO_ORDEN_REPARTO and NUMERO_FACTURA_OTROS
+        ' stay NULL until their own update runs once.
         For i As Short = 1 To 23
             UPDATE_CONTADOR_FACTURAS(trs, numero, i, 0)
         Next

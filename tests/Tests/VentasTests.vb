@@ -114,6 +114,17 @@ Public Class VentasTests
       Assert.Equal(#5/2/2024#, oPUNTOS_VENTAS_CIERRES_Z.SELECT_FECHA_RESUMEN_DIARIO(CByte(0), registro))
    End Sub
 
+   ''' <summary>A sales point keeps the last number of its other invoices.</summary>
+   <Fact>
+   Public Sub Un_punto_de_venta_guarda_el_ultimo_numero_de_otras_facturas()
+      Base("ELVEDOR_TEST_PUNTOS_VENTA", AddressOf oTABLA_PUNTOS_VENTA.CREATE)
+      BaseDatos.EnTransaccion(Sub(trs)
+                                 oTABLA_PUNTOS_VENTA.INSERT(trs, 2, 914, TiposFormaEmisionFacturaENUM.Manual, "", "", "", #1/1/2030#, "", Integer.MinValue, 1, 0, 1)
+                                 oTABLA_PUNTOS_VENTA.UPDATE_NUMERO_FACTURA_OTROS(trs, 2, 15)
+                              End Sub)
+      Assert.Equal(15, CInt(Tesoreria.Valor("SELECT NUMERO_FACTURA_OTROS FROM TABLA_PUNTOS_VENTA")))
+   End Sub
+
    <Fact>
    Public Sub Un_cliente_se_graba_con_exclusiones_de_impuestos_y_precios_propios()
       Base("ELVEDOR_TEST_CLIENTES", AddressOf oTABLA_CLIENTES.CREATE, AddressOf oTABLA_CLIENTES.CREATE_TABLA_CLIENTES_EXCLUSION_IMPUESTOS, AddressOf oTABLA_CLIENTES_ITEMS_PRECIOS.CREATE_TABLA_CLIENTES_ITEMS_PRECIO)

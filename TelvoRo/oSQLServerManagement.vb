@@ -141,7 +141,9 @@ Public Class oSQLServerManagement
     Dim cadena_conexion As String
     Dim ln_alter_login As String
 
-    cadena_conexion = "Server=" & nombre_servidor & "\" & nombre_instancia & ";Initial Catalog = master; User ID =" & login_name & "; Password =" & password
+    ' The server knows the login's old password, not the new one, so the change is made through
+    ' the station's own login.
+    cadena_conexion = "Server=" & nombre_servidor & "\" & nombre_instancia & ";Initial Catalog = master; User ID =" & LOGIN_NAME_SQLSERVER & "; Password =" & PASSWORD_SQLSERVER
 
     ln_alter_login = "USE MASTER; ALTER LOGIN [" & Replace(login_name, "]", "]]") & "] WITH PASSWORD = N'" & Replace(password, "'", "''") & "'"
 

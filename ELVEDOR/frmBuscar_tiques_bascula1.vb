@@ -287,6 +287,10 @@ Public Class frmBuscar_tiques_bascula1
 
         If txtNumero_bascula.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.NUMERO_BASCULA = " & txtNumero_bascula.Text
         If txtNumero_tique.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.NUMERO_TIQUE = " & txtNumero_tique.Text
+        ' The caller gives @CONDUCTOR, @DOMINIO and @DOMINIO_ACOPLADO the typed text between % signs.
+        If txtConductor.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.CONDUCTOR LIKE @CONDUCTOR"
+        If txtDominio.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.DOMINIO LIKE @DOMINIO"
+        If txtDominio_acoplado.Text <> "" Then SQL_WHERE = SQL_WHERE & " AND TIQUES_BASCULA.DOMINIO_ACOPLADO LIKE @DOMINIO_ACOPLADO"
 
         ' The document type is filtered on the supplier table, not on the ticket.
         If txtTipo_documento.SelectedValue IsNot DBNull.Value Then SQL_WHERE = SQL_WHERE & " AND TABLA_PROVEEDORES.TIPO_DOCUMENTO = " & txtTipo_documento.SelectedValue.ToString

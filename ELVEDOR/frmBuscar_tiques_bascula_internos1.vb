@@ -154,6 +154,10 @@ Public Class frmBuscar_tiques_bascula_internos1
 
     If txtNumero_bascula.Text <> "" Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.NUMERO_BASCULA = " & txtNumero_bascula.Text
     If txtNumero_tique.Text <> "" Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.NUMERO_TIQUE = " & txtNumero_tique.Text
+    ' The caller gives @CONDUCTOR, @DOMINIO and @DOMINIO_ACOPLADO the typed text between % signs.
+    If txtConductor.Text <> "" Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.CONDUCTOR LIKE @CONDUCTOR"
+    If txtDominio.Text <> "" Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.DOMINIO LIKE @DOMINIO"
+    If txtDominio_acoplado.Text <> "" Then SQL_WHERE &= " AND TIQUES_BASCULA_INTERNOS.DOMINIO_ACOPLADO LIKE @DOMINIO_ACOPLADO"
 
     ' Substring(5) drops the leading " AND " (five characters). With no filters, the shared
     ' null-filter constant is returned instead of an empty string.

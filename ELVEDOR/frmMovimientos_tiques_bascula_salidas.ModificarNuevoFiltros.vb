@@ -561,6 +561,9 @@ Partial Public Class frmMovimientos_tiques_bascula_salidas
                                     .SQL_WHERE
 
                 Using da As New SqlClient.SqlDataAdapter(sql, CADENA_CONEXION_SQLSERVER(Integer.MinValue))
+                    da.SelectCommand.Parameters.AddWithValue("@CONDUCTOR", "%" & .txtConductor.Text & "%")
+                    da.SelectCommand.Parameters.AddWithValue("@DOMINIO", "%" & .txtDominio.Text & "%")
+                    da.SelectCommand.Parameters.AddWithValue("@DOMINIO_ACOPLADO", "%" & .txtDominio_acoplado.Text & "%")
                     dtREGISTROS.Rows.Clear()
 
                     da.Fill(dtREGISTROS)

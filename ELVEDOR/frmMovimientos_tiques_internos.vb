@@ -412,6 +412,9 @@ Public Class frmMovimientos_tiques_internos
                 Dim sql As String = oTIQUES_BASCULA_INTERNOS.SQL & " WHERE TIQUES_BASCULA_INTERNOS.REGISTRO_CUIT = @REGISTRO_CUIT AND " & .SQL_WHERE
                 Using dt_adapter As New SqlClient.SqlDataAdapter(sql, mDB.CADENA_CONEXION_SQLSERVER)
                     dt_adapter.SelectCommand.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+                    dt_adapter.SelectCommand.Parameters.AddWithValue("@CONDUCTOR", "%" & .txtConductor.Text & "%")
+                    dt_adapter.SelectCommand.Parameters.AddWithValue("@DOMINIO", "%" & .txtDominio.Text & "%")
+                    dt_adapter.SelectCommand.Parameters.AddWithValue("@DOMINIO_ACOPLADO", "%" & .txtDominio_acoplado.Text & "%")
 
                     dtREGISTROS.Rows.Clear()
                     dt_adapter.Fill(dtREGISTROS)

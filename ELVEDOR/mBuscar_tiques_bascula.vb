@@ -18,6 +18,9 @@ Module mBuscar_tiques_bascula
                         ' crear adaptador
                         Using ADAPTADOR As New SqlClient.SqlDataAdapter(TelvoRo.oTIQUES_BASCULA.SQL & " WHERE REGISTRO_CUIT = " & TelvoRo.mDB.REGISTRO_CUIT _
                             & " AND " & .SQL_WHERE, CONEXION)
+                            ADAPTADOR.SelectCommand.Parameters.AddWithValue("@CONDUCTOR", "%" & .txtConductor.Text & "%")
+                            ADAPTADOR.SelectCommand.Parameters.AddWithValue("@DOMINIO", "%" & .txtDominio.Text & "%")
+                            ADAPTADOR.SelectCommand.Parameters.AddWithValue("@DOMINIO_ACOPLADO", "%" & .txtDominio_acoplado.Text & "%")
 
                             Dim DT As New DataTable
 

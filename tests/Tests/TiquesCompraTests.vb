@@ -366,6 +366,11 @@ Public Class TiquesCompraTests
       Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
       Assert.Equal({hoy}, Estacion.Lista(f))
       Assert.Empty(d.Mensajes)
+      ' PEREZ drove both: a search for another driver finds none.
+      respuesta = Sub(b) Aceptar(b, "txtConductor", "GOMEZ")
+      Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Empty(Estacion.Lista(f))
+      Assert.Equal({"No se encontraron registros."}, d.Mensajes)
    End Sub
 
    <Fact>

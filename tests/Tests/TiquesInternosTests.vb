@@ -113,12 +113,16 @@ Public Class TiquesInternosTests
       Estacion.Opcion(f, "FiltroHoyToolStripMenuItem").PerformClick()
       Assert.Equal({hoy, yv2}, Estacion.Lista(f))
       Assert.Empty(d.Mensajes)
+      ' PEREZ drove them all: a search for another driver finds none.
+      respuesta = Sub(b) Aceptar(b, "txtConductor", "GOMEZ")
+      Estacion.Opcion(f, "BuscarParametrizadoToolStripMenuItem").PerformClick()
+      Assert.Empty(Estacion.Lista(f))
       ' The search's button for the origin, with the origin type still blank, asks for it.
       Using b As New frmBuscar_tiques_bascula_internos1
          b.Show()
          Pulsar(b, "cmdBuscarProcedencia")
       End Using
-      Assert.Equal({"Seleccione la procedencia."}, d.Mensajes.Select(Function(m) m.Split(ChrW(13))(0)))
+      Assert.Equal({"No se encontraron registros.", "Seleccione la procedencia."}, d.Mensajes.Select(Function(m) m.Split(ChrW(13))(0)))
    End Sub
 
    ''' <summary>

@@ -75,6 +75,24 @@ Public Class VentasFacturasTests
                                      TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(1210D), Nothing, Nothing, "1.0")
    End Function
 
+   ''' <summary>Invoice A 2-n of client 25 on current account, 1000 plus 21 % VAT with 10 YV1, with that part paid in cash; its registro.</summary>
+   Private Shared Function FacturaCuentaCorriente(trs As SqlTransaction, numero As Integer, pagado As Decimal) As Integer
+      Return oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaA, "A", 2, numero, numero,
+                                     25, TiposCondicionIVAClientesENUM.ResponsableInscripto, TiposDocumentoENUM.CUIT, "20111222333", "ALMACEN SUR", "", "", "", "", "POSADAS", "3300", 14, "", TiposCondicionVentaENUM.CuentaCorriente, TiposConceptoFacturaVentaENUM.Producto,
+                                     Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, pagado, 0D, 0D, "", Integer.MinValue,
+                                     TiposControlEntregaFacturaVentaENUM.Otro, 1, "", Nothing, pagado, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
+                                     TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, If(pagado = 0D, New DataSetASIENTOS_TESORERIA, Contado(pagado)), Nothing, Nothing, "1.0")
+   End Function
+
+   ''' <summary>Invoice B 2-n of 500 plus 21 % VAT, paid in cash, with 5 YV1, queued with that program version; its queue registro.</summary>
+   Private Shared Function EnCola(trs As SqlTransaction, numero As Integer, version As String) As Integer
+      Return oCOLA_VENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.RECE, TiposFormaEmisionFacturaENUM.WebServiceWSFEV1, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, numero, numero,
+                                     Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
+                                     Nothing, Nothing, Nothing, 0D, 0D, 500D, 0D, 0D, 105D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 605D, 605D, 0D, 0D, "", Integer.MinValue,
+                                     TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 605D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
+                                     TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(5D), Nothing, Contado(605D), Nothing, Nothing, version)
+   End Function
+
    <Fact>
    Public Sub Una_factura_se_graba_con_stock_y_tesoreria_cambia_anula_restituye_y_se_borra()
       Base("ELVEDOR_TEST_VENTAS_FACTURAS")
@@ -149,13 +167,7 @@ Public Class VentasFacturasTests
            AddressOf oCOLA_VENTAS_FACTURAS_REMITOS.CREATE, AddressOf oCOLA_ASIENTOS_TESORERIA.CREATE, AddressOf oCOLA_ASIENTOS_TESORERIA_IMPUTACIONES.CREATE, AddressOf oCOLA_ASIENTOS_TESORERIA_TARJETAS_DEBITO.CREATE,
            AddressOf oCOLA_ASIENTOS_TESORERIA_TARJETAS_CREDITO.CREATE, AddressOf oCOLA_ASIENTOS_TESORERIA_CHEQUES_TERCEROS.CREATE, AddressOf oCOLA_ASIENTOS_TESORERIA_VALES_COMPRA.CREATE)
       Dim cola, registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 cola = oCOLA_VENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.RECE, TiposFormaEmisionFacturaENUM.WebServiceWSFEV1, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 32, 32,
-                                                                     Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
-                                                                     Nothing, Nothing, Nothing, 0D, 0D, 500D, 0D, 0D, 105D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 605D, 605D, 0D, 0D, "", Integer.MinValue,
-                                                                     TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 605D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
-                                                                     TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(5D), Nothing, Contado(605D), Nothing, Nothing, "1.0")
-                              End Sub)
+      BaseDatos.EnTransaccion(Sub(trs) cola = EnCola(trs, 32, "1.0"))
       BaseDatos.EnTransaccion(Sub(trs)
                                  registro = oVENTAS_FACTURAS.INSERT_FROM_COLA_VENTAS_FACTURAS(trs, 0, cola, "74123456789012", #6/13/2024#, "1.0")
                                  oCOLA_VENTAS_FACTURAS.UPDATE_BORRADO_TRUE(trs, 0, cola, TiposEstadoColaENUM.Grabado)
@@ -168,13 +180,7 @@ Public Class VentasFacturasTests
       Assert.Equal(TiposEstadoColaENUM.Grabado, oCOLA_VENTAS_FACTURAS.SELECT_TIPO_ESTADO_COLA(0, cola))
 
       ' One queued without the program's version stores none.
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 cola = oCOLA_VENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.RECE, TiposFormaEmisionFacturaENUM.WebServiceWSFEV1, #6/3/2024#, TiposComprobanteENUM.FacturaB, "B", 2, 33, 33,
-                                                                     Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "CONSUMIDOR FINAL", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, TiposConceptoFacturaVentaENUM.Producto,
-                                                                     Nothing, Nothing, Nothing, 0D, 0D, 500D, 0D, 0D, 105D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 605D, 605D, 0D, 0D, "", Integer.MinValue,
-                                                                     TiposControlEntregaFacturaVentaENUM.Factura, 1, "", Nothing, 605D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
-                                                                     TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(5D), Nothing, Contado(605D), Nothing, Nothing)
-                              End Sub)
+      BaseDatos.EnTransaccion(Sub(trs) cola = EnCola(trs, 33, Nothing))
       Assert.Equal(DBNull.Value, Tesoreria.Valor("SELECT VER FROM COLA_VENTAS_FACTURAS WHERE REGISTRO = " & cola))
    End Sub
 
@@ -232,11 +238,7 @@ Public Class VentasFacturasTests
       Base("ELVEDOR_TEST_RECIBOS", AddressOf oRECIBOS.CREATE, AddressOf oRECIBOS_FACTURAS.CREATE, AddressOf oRECIBOS_VALES_COMPRA.CREATE, AddressOf oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA.CREATE, AddressOf oRECIBOS_OTROS_CONCEPTOS.CREATE)
       Dim registro, recibo As Integer
       BaseDatos.EnTransaccion(Sub(trs)
-                                 registro = oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaA, "A", 2, 41, 41,
-                                                                    25, TiposCondicionIVAClientesENUM.ResponsableInscripto, TiposDocumentoENUM.CUIT, "20111222333", "ALMACEN SUR", "", "", "", "", "POSADAS", "3300", 14, "", TiposCondicionVentaENUM.CuentaCorriente, TiposConceptoFacturaVentaENUM.Producto,
-                                                                    Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 0D, 0D, 0D, "", Integer.MinValue,
-                                                                    TiposControlEntregaFacturaVentaENUM.Otro, 1, "", Nothing, 0D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
-                                                                    TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, New DataSetASIENTOS_TESORERIA, Nothing, Nothing, "1.0")
+                                 registro = FacturaCuentaCorriente(trs, 41, 0D)
                               End Sub)
       Dim ds As New DataSetVENTAS_RECIBOS
       VentasTests.Fila(Of DataSetVENTAS_RECIBOS.RECIBOS_FACTURASRow)(ds.RECIBOS_FACTURAS, "NUMERO_LOCAL_FACTURA", 0, "REGISTRO_FACTURA", registro, "RENGLON", 1, "IMPORTE", 1000D, "DESCRIPCION", "FA A 0002-00000041", "TIPO_MONEDA", 1, "COTIZACION_MONEDA_FACTURA", 1D, "COTIZACION_MONEDA_RECIBO", 1D)
@@ -321,11 +323,7 @@ Public Class VentasFacturasTests
    Public Sub El_saldo_con_las_facturas_incobrables_descuenta_su_parte_de_contado()
       Base("ELVEDOR_TEST_SALDO_CLIENTE", AddressOf oRECIBOS.CREATE, AddressOf oRECIBOS_FACTURAS.CREATE, AddressOf oRECIBOS_VALES_COMPRA.CREATE, AddressOf oRECIBOS_IMPUTACIONES_PAGOS_A_CUENTA.CREATE, AddressOf oVALES_COMPRA.CREATE)
       BaseDatos.EnTransaccion(Sub(trs)
-                                 oVENTAS_FACTURAS.INSERT(trs, TiposRegimenFacturacionENUM.FORMULARIO_PREIMPRESO, TiposFormaEmisionFacturaENUM.Manual, #6/3/2024#, TiposComprobanteENUM.FacturaA, "A", 2, 42, 42,
-                                                         25, TiposCondicionIVAClientesENUM.ResponsableInscripto, TiposDocumentoENUM.CUIT, "20111222333", "ALMACEN SUR", "", "", "", "", "POSADAS", "3300", 14, "", TiposCondicionVentaENUM.CuentaCorriente, TiposConceptoFacturaVentaENUM.Producto,
-                                                         Nothing, Nothing, Nothing, 0D, 0D, 1000D, 0D, 0D, 210D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1210D, 210D, 0D, 0D, "", Integer.MinValue,
-                                                         TiposControlEntregaFacturaVentaENUM.Otro, 1, "", Nothing, 210D, 0D, Short.MinValue, Integer.MinValue, 0, Nothing, Nothing, 1, 1, Integer.MinValue, 0, Short.MinValue,
-                                                         TiposMonedaENUM.PESOS, 1D, TiposCobranzaFacturaCreditoENUM.Nulo, False, Factura(10D), Nothing, Contado(210D), Nothing, Nothing, "1.0")
+                                 FacturaCuentaCorriente(trs, 42, 210D)
                                  Call New SqlCommand("UPDATE VENTAS_FACTURAS SET INCOBRABLE = 1", trs.Connection, trs).ExecuteNonQuery()
                               End Sub)
       Assert.Equal(1000D, oTABLA_CLIENTES.SELECT_CTACTE_SALDO(25, Nothing, Nothing, True, False, TiposMonedaENUM.PESOS))

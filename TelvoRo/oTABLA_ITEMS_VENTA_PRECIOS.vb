@@ -703,7 +703,8 @@ Public Class oTABLA_ITEMS_VENTA_PRECIOS
     ''' <summary>
     ''' Recomputes the net price of codigo in each list of dtListas from the item cost. Item-level
     ''' percentages take priority. Only when the item has no row in a list are both margin and
-    ''' differential taken from that list's defaults, and a list with no default margin is skipped.
+    ''' differential taken from that list's defaults, and the row is then inserted with them; a list
+    ''' with no default margin is skipped.
     ''' </summary>
     Public Shared Sub RECALCULO_DESATENDIDO_PRECIOS_VENTA(ByVal trs As SqlClient.SqlTransaction, ByVal codigo As String, ByVal dtListas As DataTable)
 
@@ -716,6 +717,8 @@ Public Class oTABLA_ITEMS_VENTA_PRECIOS
             ' not changes made earlier in trs.
             Dim porcentaje_margen_lista As Single = SELECT_PORCENTAJE_MARGEN(codigo, codigo_lista_precios)
             Dim porcentaje_diferencial_lista As Single = SELECT_PORCENTAJE_DIFERENCIAL(codigo, codigo_lista_precios)
+            ' Without a row in the list there is nothing to update, so the price is inserted below.
+            Dim sin_fila As Boolean = porcentaje_margen_lista = Single.MinValue
 
             If porcentaje_margen_lista = Single.MinValue Then
                 If drListas("PORCENTAJE_MARGEN") IsNot DBNull.Value Then
@@ -740,10 +743,16 @@ Public Class oTABLA_ITEMS_VENTA_PRECIOS
                 Dim impuesto_iglyn As Decimal = oTABLA_ITEMS_VENTA.SELECT_IMPUESTO_ICLYGN(codigo)
                 Dim impuesto_th As Decimal = oTABLA_ITEMS_VENTA.SELECT_IMPUESTO_TH(codigo)
 
-                UPDATE_PRECIO_VENTA(trs, codigo, codigo_lista_precios, precio_margen, Date.Now)
-
                 Dim precio_final As Decimal = mDB.Redondeo(mDB.CALCULA_PRECIO_FINAL(precio_margen, porcentaje_iva, porcentaje_impuesto_interno, impuesto_interno_fijo, impuesto_iglyn, impuesto_th), oTABLA_CUITS.SELECT_DECIMALES_PRECIO_VENTA_DESATENDIDO(mDB.REGISTRO_CUIT))
                 precio_margen = mDB.Redondeo(mDB.CALCULA_PRECIO_NETO(precio_final, porcentaje_iva, porcentaje_impuesto_interno, impuesto_interno_fijo, impuesto_iglyn, impuesto_th), mVariablesGlobales.DECIMALES_PRECIO)
+
+                ' The net stored is the one derived back from the rounded final price, as in the
+                ' cost-driven update above.
+                If sin_fila Then
+                    INSERT(trs, codigo, codigo_lista_precios, precio_margen, Date.Now, mTiposGeneral.TiposActualizacionPrecioVentaENUM.Desatendido, porcentaje_margen_lista, porcentaje_diferencial_lista)
+                Else
+                    UPDATE_PRECIO_VENTA(trs, codigo, codigo_lista_precios, precio_margen, Date.Now)
+                End If
 
             End If
 

@@ -605,7 +605,7 @@ Public Class oVENTAS_PEDIDOS
 
 #Region "Select"
 
-    Public Shared Function SELECT_TIPO_DOCUMENTO() As Int16
+    Public Shared Function SELECT_TIPO_DOCUMENTO(ByVal numero_local As Byte, ByVal registro As Int32) As Int16
 
         ' These readers open their own connection outside any caller transaction. They do not
         ' see uncommitted changes of an open transaction, and under default locking they can
@@ -614,9 +614,11 @@ Public Class oVENTAS_PEDIDOS
 
             _ConnSQLS.Open()
 
-            Using _Cmd As New SqlCommand("SELECT TIPO_DOCUMENTO FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", _ConnSQLS)
+            Using _Cmd As New SqlCommand("SELECT TIPO_DOCUMENTO FROM VENTAS_PEDIDOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", _ConnSQLS)
 
                 _Cmd.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+                _Cmd.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
+                _Cmd.Parameters.AddWithValue("@REGISTRO", registro)
 
                 Dim _Dr As SqlDataReader = _Cmd.ExecuteReader
                 ' The result of Read is not checked, so the order must exist. With no row,

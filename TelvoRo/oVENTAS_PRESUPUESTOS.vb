@@ -442,15 +442,15 @@ Public Class oVENTAS_PRESUPUESTOS
         End Using
     End Sub
     ''' <summary>
-    ''' This reads the first row the server returns for the tax ID. Without ORDER BY that row is not
-    ''' fixed. With no quotes at all, DR(0) throws InvalidOperationException because Read found no
-    ''' row.
+    ''' With no such quote, DR(0) throws InvalidOperationException because Read found no row.
     ''' </summary>
-    Public Shared Function SELECT_TIPO_DOCUMENTO() As Short
+    Public Shared Function SELECT_TIPO_DOCUMENTO(numero_local As Byte, registro As Integer) As Short
         Using CN As New SqlConnection(CADENA_CONEXION_SQLSERVER())
             CN.Open()
-            Using CMD As New SqlCommand("SELECT TIPO_DOCUMENTO FROM VENTAS_PRESUPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT", CN)
+            Using CMD As New SqlCommand("SELECT TIPO_DOCUMENTO FROM VENTAS_PRESUPUESTOS WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND NUMERO_LOCAL = @NUMERO_LOCAL AND REGISTRO = @REGISTRO", CN)
                 CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
+                CMD.Parameters.AddWithValue("@NUMERO_LOCAL", numero_local)
+                CMD.Parameters.AddWithValue("@REGISTRO", registro)
                 Dim DR As SqlDataReader = CMD.ExecuteReader
                 DR.Read()
                 SELECT_TIPO_DOCUMENTO = DR(0)

@@ -58,6 +58,9 @@ Public Class VentasTests
                               End Sub)
       Assert.Equal(10D, oVENTAS_PEDIDOS.SELECT_ITEMS_CANTIDAD(0, registro, 1))
       Assert.Equal(1210D, oVENTAS_PEDIDOS.SELECT_IMPORTE_TOTAL(0, registro))
+      ' The document type is the order's own, with another order of the company beside it.
+      BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("INSERT INTO VENTAS_PEDIDOS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, TIPO_DOCUMENTO) VALUES (1, 0, " & registro + 1 & ", 80)", trs.Connection, trs).ExecuteNonQuery())
+      Assert.Equal({96S, 80S}, {oVENTAS_PEDIDOS.SELECT_TIPO_DOCUMENTO(0, registro), oVENTAS_PEDIDOS.SELECT_TIPO_DOCUMENTO(0, registro + 1)})
 
       ds.VENTAS_PEDIDOS_ITEMS(0).CANTIDAD = 12D
       BaseDatos.EnTransaccion(Sub(trs)
@@ -86,6 +89,8 @@ Public Class VentasTests
                               End Sub)
       Assert.Equal("YERBA", oVENTAS_PRESUPUESTOS.SELECT_ITEMS_DESCRIPCION(0, registro, 1))
       Assert.Equal(registro, oVENTAS_PRESUPUESTOS.SELECT_REGISTRO(1, 3, 2024))
+      BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("INSERT INTO VENTAS_PRESUPUESTOS (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, TIPO_DOCUMENTO) VALUES (1, 0, " & registro + 1 & ", 80)", trs.Connection, trs).ExecuteNonQuery())
+      Assert.Equal({99S, 80S}, {oVENTAS_PRESUPUESTOS.SELECT_TIPO_DOCUMENTO(0, registro), oVENTAS_PRESUPUESTOS.SELECT_TIPO_DOCUMENTO(0, registro + 1)})
 
       BaseDatos.EnTransaccion(Sub(trs)
                                  oVENTAS_PRESUPUESTOS.UPDATE(trs, 0, registro, #4/2/2024#, 1, 3, Integer.MinValue, TiposCondicionIVAClientesENUM.ConsumidorFinal, 99, "", "MOSTRADOR", "", "", "", "", "", "", Short.MinValue, "", TiposCondicionVentaENUM.Contado, 1, #4/30/2024#,
@@ -168,7 +173,10 @@ Public Class VentasTests
 
    ''' <summary>
    ''' The unattended recalculation prices an item from its cost with the item's own margin on the
-   ''' list (cost 85 at 40 % gives 119), not with the list's default margin of 30 %.
+   ''' list (cost 85 at 40 % gives 119), not with the list's default margin of 30 %; on a list where
+   ''' the item has no price yet, with that default (110.50), and the price is added. With prices
+   ''' of 2 decimals, as the library's caller sets them, the net stored is the one whose final
+   ''' price with VAT 10.5 % is whole: 131 / 1.105 = 118.55 and 122 / 1.105 = 110.41.
    ''' </summary>
    <Fact>
    Public Sub El_recalculo_desatendido_de_precios_usa_el_margen_propio_del_item()
@@ -176,6 +184,7 @@ Public Class VentasTests
            AddressOf oTABLA_ITEMS_VENTA_PRECIOS.CREATE, AddressOf oTABLA_ITEMS_VENTA_BULTOS.CREATE)
       BaseDatos.EnTransaccion(Sub(trs)
                                  oTABLA_LISTAS_PRECIOS.INSERT(trs, 2, "MAYORISTA", 30)
+                                 oTABLA_LISTAS_PRECIOS.INSERT(trs, 3, "MINORISTA", 30)
                                  Using cmd As New SqlCommand("UPDATE TABLA_LISTAS_PRECIOS SET PORCENTAJE_MARGEN = 30, PORCENTAJE_DIFERENCIAL = 0", trs.Connection, trs)
                                     cmd.ExecuteNonQuery()
                                  End Using
@@ -186,8 +195,13 @@ Public Class VentasTests
       Using da As New SqlDataAdapter(oTABLA_LISTAS_PRECIOS.SQL, mDB.CADENA_CONEXION_SQLSERVER)
          da.Fill(listas)
       End Using
-      BaseDatos.EnTransaccion(Sub(trs) oTABLA_ITEMS_VENTA_PRECIOS.RECALCULO_DESATENDIDO_PRECIOS_VENTA(trs, "YV1", listas))
-      Assert.Equal(119D, oTABLA_ITEMS_VENTA_PRECIOS.SELECT_PRECIO("YV1", 2))
+      mVariablesGlobales.DECIMALES_PRECIO = 2
+      Try
+         BaseDatos.EnTransaccion(Sub(trs) oTABLA_ITEMS_VENTA_PRECIOS.RECALCULO_DESATENDIDO_PRECIOS_VENTA(trs, "YV1", listas))
+      Finally
+         mVariablesGlobales.DECIMALES_PRECIO = 0
+      End Try
+      Assert.Equal({118.55D, 110.41D}, {oTABLA_ITEMS_VENTA_PRECIOS.SELECT_PRECIO("YV1", 2), oTABLA_ITEMS_VENTA_PRECIOS.SELECT_PRECIO("YV1", 3)})
    End Sub
 
    ''' <summary>An order of one line, valid until fecha_vigencia (Nothing: no date); its registro.</summary>

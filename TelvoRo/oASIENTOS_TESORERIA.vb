@@ -530,8 +530,10 @@ Partial Public Class oASIENTOS_TESORERIA
       ' The reversal has to run before the header and imputations are rewritten.
       ' REVERTIR_ASIENTO_DIARIO_TESORERIA reads them back from the database through trs, so
       ' calling it later would reverse the new amounts instead of the old ones, and the journal
-      ' would no longer net to the stored entry.
-      If oGT_MODULOS_HABILITADOS.TESORERIA Then
+      ' would no longer net to the stored entry. A voided entry was already reversed by
+      ' UPDATE_ANULAR, so it is neither reversed nor posted again, as in DELETE_HARD.
+      Dim esta_anulada As Boolean = SELECT_ANULADO(numero_local, registro)
+      If oGT_MODULOS_HABILITADOS.TESORERIA AndAlso Not esta_anulada Then
          REVERTIR_ASIENTO_DIARIO_TESORERIA(trs, numero_local, registro, "REVERSIÓN DEL MOVIMIENTO POR MODIFICACIONES")
       End If
 
@@ -748,7 +750,7 @@ Partial Public Class oASIENTOS_TESORERIA
       ' the reversal at the start, the journal holds the old lines, their mirror image and the new
       ' lines, and its balance equals the new amounts only. Example: old cash debit 100, new cash
       ' debit 120 gives +100, -100, +120 = 120.
-      If oGT_MODULOS_HABILITADOS.TESORERIA Then
+      If oGT_MODULOS_HABILITADOS.TESORERIA AndAlso Not esta_anulada Then
          INSERT_ASIENTO_DIARIO_TESORERIA(trs, numero_local, registro, "REGISTRO ACTUALIZADO")
       End If
 

@@ -47,7 +47,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_PROPIOS_ANULADOS
                     "TIPO_ENTREGA TINYINT, " &
                     "DEPOSITO_CODIGO_BANCO NVARCHAR(10), " &
                     "DEPOSITO_CODIGO_SUCURSAL NVARCHAR(10), " &
-                    "DEPOSITO_NOMBRE_BANCO NVARCHAR(10), " &
+                    "DEPOSITO_NOMBRE_BANCO NVARCHAR(50), " &
                     "DEPOSITO_NUMERO_CUENTA NVARCHAR(22), " &
                     "REGISTRO_INTERNO INT, " &
                     "RENGLON_IMPUTACION SMALLINT, " &

@@ -26,7 +26,7 @@ Public Class oASIENTOS_TESORERIA_CHEQUES_TERCEROS_PASADOS
                      "TIPO_ENTREGA TINYINT, " & _
                      "DEPOSITO_CODIGO_BANCO NVARCHAR(10), " & _
                      "DEPOSITO_CODIGO_SUCURSAL NVARCHAR(10), " & _
-                     "DEPOSITO_NOMBRE_BANCO NVARCHAR(10), " & _
+                     "DEPOSITO_NOMBRE_BANCO NVARCHAR(50), " & _
                      "DEPOSITO_NUMERO_CUENTA NVARCHAR(22), " & _
                      "RENGLON_IMPUTACION SMALLINT, " & _
                      " NUMERO_LOCAL_CHEQUE INT NOT NULL, " & _

@@ -36,6 +36,14 @@ Public Class TesoreriaTests
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_TARJETAS_CREDITO")))
       Assert.Equal(1100D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
 
+      ' Voided, the entry nets to zero in the journal, and a change to it keeps it so; restored, it posts what it holds.
+      BaseDatos.EnTransaccion(Sub(trs) oASIENTOS_TESORERIA.UPDATE_ANULAR(trs, 0, asiento))
+      ds.ASIENTOS_TESORERIA_IMPUTACIONES(0).IMPORTE_DEBE = 400D
+      BaseDatos.EnTransaccion(Sub(trs) oTRANSACCIONES_TESORERIA.UPDATE(trs, registro, #2024-03-06#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR DOS", "COBRO VARIOS", 1200D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, ds))
+      Assert.Equal(0D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
+      BaseDatos.EnTransaccion(Sub(trs) oASIENTOS_TESORERIA.UPDATE_REVERTIR_ANULAR(trs, 0, asiento))
+      Assert.Equal(1200D, CDec(Tesoreria.Valor("SELECT SUM(IMPORTE_DEBE - IMPORTE_HABER) FROM DIARIO_TESORERIA_IMPUTACIONES")))
+
       oTRANSACCIONES_TESORERIA.DELETE(registro)
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA")))
       Assert.Equal(0, CInt(Tesoreria.Valor("SELECT COUNT(*) FROM ASIENTOS_TESORERIA_IMPUTACIONES")))
@@ -140,7 +148,10 @@ Public Class TesoreriaTests
       Assert.Equal(32768, oTABLA_CAJAS.SELECT_NUMERO_CIERRE(2))
    End Sub
 
-   ''' <summary>An entry with own cheques 1001 and 1002, of which only 1001 gets cashed, then voided.</summary>
+   ''' <summary>
+   ''' An entry with own cheques 1001 and 1002, of which only 1001 gets cashed, then voided; 1002 to be
+   ''' deposited in a bank whose name is longer than a code.
+   ''' </summary>
    <Fact>
    Public Sub Un_cheque_propio_cobrado_o_anulado_cuenta_aunque_el_siguiente_del_asiento_no_lo_este()
       Tesoreria.Empresa("ELVEDOR_TEST_CHEQUES_PROPIOS")
@@ -151,14 +162,15 @@ Public Class TesoreriaTests
       Dim ds = Tesoreria.ValoresDeUnAsiento()
       Dim cp = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.NewASIENTOS_TESORERIA_CHEQUES_PROPIOSRow
       cp.ItemArray = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS(0).ItemArray
-      cp.NUMERO_CHEQUE = "1002"
+      cp.NUMERO_CHEQUE = "1002" : cp.DEPOSITO_NOMBRE_BANCO = "BANCO DE LA NACION ARGENTINA"
       ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.AddASIENTOS_TESORERIA_CHEQUES_PROPIOSRow(cp)
       Dim registro As Integer
       BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 16, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "PAGO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, ds))
       Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
       Assert.False(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_DEBITADOS(0, asiento))
+      Assert.Equal("BANCO DE LA NACION ARGENTINA", Tesoreria.Valor("SELECT DEPOSITO_NOMBRE_BANCO FROM ASIENTOS_TESORERIA_CHEQUES_PROPIOS WHERE NUMERO_CHEQUE = '1002'"))
       For Each tabla In {"COBRADOS", "ANULADOS"}
-         BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("INSERT INTO ASIENTOS_TESORERIA_CHEQUES_PROPIOS_" & tabla & " (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, BANCO, NUMERO_CHEQUE) VALUES (" & mDB.REGISTRO_CUIT & ", 0, 99, 'MACRO', '1001')", trs.Connection, trs).ExecuteNonQuery())
+         BaseDatos.EnTransaccion(Sub(trs) Call New SqlCommand("INSERT INTO ASIENTOS_TESORERIA_CHEQUES_PROPIOS_" & tabla & " (REGISTRO_CUIT, NUMERO_LOCAL, REGISTRO, BANCO, NUMERO_CHEQUE, DEPOSITO_NOMBRE_BANCO) VALUES (" & mDB.REGISTRO_CUIT & ", 0, 99, 'MACRO', '1001', 'BANCO DE LA NACION ARGENTINA')", trs.Connection, trs).ExecuteNonQuery())
       Next
       Assert.True(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_DEBITADOS(0, asiento))
       Assert.True(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_ANULADOS(0, asiento))

@@ -462,7 +462,7 @@ Public Class oSERVIDOR_CENTRAL_VENTAS_REMITOS
 
     End Function
     ''' <summary>
-    ''' Returns the highest NUMERO2 for this point of sale, letter and TIPO_COMPROBANTE across every
+    ''' Returns the highest NUMERO2 for this point of sale, letter and TIPO_REMITO across every
     ''' local of REGISTRO_CUIT. There is no NUMERO_LOCAL filter. Returns 0 when no such note exists.
     ''' </summary>
     Public Shared Function SELECT_MAX_NUMERO2(ByVal punto_venta As Integer, ByVal letra As String, ByVal tipo_comprobante As Int16) As Long
@@ -473,7 +473,7 @@ Public Class oSERVIDOR_CENTRAL_VENTAS_REMITOS
 
             Using COMANDO As New SqlCommand("SELECT MAX(NUMERO2) FROM VENTAS_REMITOS WHERE REGISTRO_CUIT = " & REGISTRO_CUIT & " AND NUMERO1 = " & punto_venta &
                                       " AND LETRA = @LETRA" &
-                                      " AND TIPO_COMPROBANTE = " & tipo_comprobante, CONEXION)
+                                      " AND TIPO_REMITO = " & tipo_comprobante, CONEXION)
 
                 ' Nothing is sent as an empty string, because a parameter whose value is Nothing
                 ' counts as not supplied and the command fails.

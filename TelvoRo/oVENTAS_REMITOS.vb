@@ -1076,7 +1076,7 @@ Public Class oVENTAS_REMITOS
                                                               "REGISTRO_CUIT = " & mDB.REGISTRO_CUIT & " AND " &
                                                               "NUMERO1 = " & punto_venta & " AND " &
                                                               "LETRA = @LETRA AND " &
-                                                              "TIPO_COMPROBANTE = " & tipo_comprobante, cnn)
+                                                              "TIPO_REMITO = " & tipo_comprobante, cnn)
 
                 cmd.Parameters.AddWithValue("@LETRA", letra)
 

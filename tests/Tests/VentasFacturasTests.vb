@@ -214,6 +214,8 @@ Public Class VentasFacturasTests
                                                                  TiposCondicionVentaENUM.CuentaCorriente, "", "", "", "", 1, TiposControlFacturacionRemitoENUM.Controlado, 1, 1, Integer.MinValue, 0, Short.MinValue, False, False, dsr)
                               End Sub)
       Assert.Equal(-10D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("YV1", 1, ""))
+      ' The last number of its point of sale, letter and type, here and on the central server.
+      Assert.Equal({77L, 77L}, {oVENTAS_REMITOS.SELECT_MAX_NUMERO2(2, "R", TiposRemitoVentaENUM.RemitoR), oSERVIDOR_CENTRAL_VENTAS_REMITOS.SELECT_MAX_NUMERO2(2, "R", TiposRemitoVentaENUM.RemitoR)})
 
       Dim ds = Factura(10D)
       VentasTests.Fila(Of DataSetVENTAS_FACTURAS.VENTAS_FACTURAS_REMITOSRow)(ds.VENTAS_FACTURAS_REMITOS, "RENGLON", 1, "NUMERO_LOCAL_REMITO", 0, "REGISTRO_REMITO", remito, "RENGLON_REMITO", 1, "CANTIDAD", 10D)

@@ -135,8 +135,9 @@ Public Class oTABLA_RODADOS_ITEMS
    End Function
 
    ''' <summary>
-   ''' Takes KM_ACTUAL from the header of the supply record with the highest REGISTRO that includes
-   ''' this code. The INNER JOIN skips items whose header row is missing.
+   ''' Takes KM_ACTUAL from the header of the vehicle's supply record with the highest REGISTRO that
+   ''' includes this code; this and the reads below join the header for its NUMERO_RODADO, so items
+   ''' whose header row is missing are skipped.
    ''' </summary>
    Shared Function SELECT_KM_ACTUAL(numero As Short, codigo As String) As Decimal
       Dim res As Decimal
@@ -153,10 +154,12 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO 
             ORDER BY PROVISIONES_RODADOS_ITEMS.REGISTRO DESC", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar()
             ' No matching record gives Nothing, which is mapped to the Decimal.MinValue sentinel.
             If o IsNot Nothing Then
@@ -189,9 +192,11 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar
             If o Is DBNull.Value Then
                Return Decimal.MinValue
@@ -208,11 +213,13 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO AND 
             PROVISIONES_RODADOS_ITEMS.REGISTRO < @ULTIMO_REGISTRO
             ORDER BY PROVISIONES_RODADOS_ITEMS.REGISTRO DESC", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             cmd.Parameters.AddWithValue("@ULTIMO_REGISTRO", ultimo_registro)
             o = cmd.ExecuteScalar()
             ' A code seen in only one record finds no earlier row and returns Decimal.MinValue.
@@ -245,10 +252,12 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO 
             ORDER BY PROVISIONES_RODADOS_ITEMS.REGISTRO DESC", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar
             If o IsNot Nothing AndAlso o IsNot DBNull.Value Then
                ' CInt rounds to the nearest whole number, with halves going to even: 1234.5 gives
@@ -282,9 +291,11 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar
             If o Is DBNull.Value Then
                Return Decimal.MinValue
@@ -301,6 +312,7 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO AND 
             PROVISIONES_RODADOS_ITEMS.REGISTRO < @ULTIMO_REGISTRO
             ORDER BY PROVISIONES_RODADOS_ITEMS.REGISTRO DESC", cn)
@@ -308,6 +320,7 @@ Public Class oTABLA_RODADOS_ITEMS
             ' Parameters are matched by name, so their order here need not follow the SQL.
             cmd.Parameters.AddWithValue("@ULTIMO_REGISTRO", ultimo_registro)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar
             If o IsNot Nothing AndAlso o IsNot DBNull.Value Then
                ' Same rounding as SELECT_KM_ANTERIOR: 1235.5 becomes 1236.
@@ -339,10 +352,12 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO 
             ORDER BY PROVISIONES_RODADOS_ITEMS.REGISTRO DESC", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar()
             If o IsNot Nothing Then
                res = o
@@ -373,9 +388,11 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO", cn)
             cmd.Parameters.AddWithValue("@REGISTRO_CUIT", REGISTRO_CUIT)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar
             If o Is DBNull.Value Then
                Return Decimal.MinValue
@@ -392,6 +409,7 @@ Public Class oTABLA_RODADOS_ITEMS
             PROVISIONES_RODADOS.REGISTRO = PROVISIONES_RODADOS_ITEMS.REGISTRO 
             WHERE 
             PROVISIONES_RODADOS_ITEMS.REGISTRO_CUIT = @REGISTRO_CUIT AND 
+            PROVISIONES_RODADOS.NUMERO_RODADO = @NUMERO AND 
             PROVISIONES_RODADOS_ITEMS.CODIGO = @CODIGO AND 
             PROVISIONES_RODADOS_ITEMS.REGISTRO < @ULTIMO_REGISTRO 
             ORDER BY PROVISIONES_RODADOS_ITEMS.REGISTRO DESC", cn)
@@ -399,6 +417,7 @@ Public Class oTABLA_RODADOS_ITEMS
             ' Named parameters, so adding @ULTIMO_REGISTRO before @CODIGO does not matter.
             cmd.Parameters.AddWithValue("@ULTIMO_REGISTRO", ultimo_registro)
             cmd.Parameters.AddWithValue("@CODIGO", codigo)
+            cmd.Parameters.AddWithValue("@NUMERO", numero)
             o = cmd.ExecuteScalar()
             If o IsNot Nothing Then
                res = o

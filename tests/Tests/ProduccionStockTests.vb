@@ -66,10 +66,17 @@ Public Class ProduccionStockTests
       item.CANTIDAD_ANTERIOR = Decimal.MinValue : item.KM_ANTERIOR = Decimal.MinValue : item.PRECIO_NETO_COMPRA = 85D : item.FECHA_PRECIO_COMPRA = #3/1/2023# : item.BULTO = False
       ds.ITEMS.AddITEMSRow(item)
 
-      BaseDatos.EnTransaccion(Sub(trs) oPROVISIONES_RODADOS.INSERT(trs, mTiposGeneral.TiposFormaEmisionProvisionRodadosENUM.Manual, Date.Today, 1, 3,
-                                                                   mTiposGeneral.TiposProveedorProvisionRodadosENUM.AlmacenInterno, 5, "AB123CD", "CAMION", 120000D, 1, 0, Short.MinValue, "", ds))
+      Dim provision = Sub(rodado As Short, km As Decimal) BaseDatos.EnTransaccion(Sub(trs) oPROVISIONES_RODADOS.INSERT(trs, mTiposGeneral.TiposFormaEmisionProvisionRodadosENUM.Manual, Date.Today, 1, 3,
+                                                                   mTiposGeneral.TiposProveedorProvisionRodadosENUM.AlmacenInterno, rodado, "AB123CD", "CAMION", km, 1, 0, Short.MinValue, "", ds))
+      provision(5, 120000D)
       Assert.Equal(-2D, oASIENTOS_STOCK.SELECT_STOCK_ACTUAL("MP1", 1, ""))
       Assert.True(oTABLA_RODADOS_ITEMS.EXISTE(5, "MP1"))
+      ' Vehicle 5's readings of MP1 stay its own when vehicle 6 takes it last.
+      item.CANTIDAD = 3D
+      provision(5, 121000D)
+      item.CANTIDAD = 4D
+      provision(6, 50000D)
+      Assert.Equal({121000D, 120000D, 3D}, {oTABLA_RODADOS_ITEMS.SELECT_KM_ACTUAL(5, "MP1"), oTABLA_RODADOS_ITEMS.SELECT_KM_ACTUAL_PENULTIMO_REGISTRO(5, "MP1"), oTABLA_RODADOS_ITEMS.SELECT_CANTIDAD(5, "MP1")})
    End Sub
 
    ''' <summary>

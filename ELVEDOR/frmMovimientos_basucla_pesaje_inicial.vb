@@ -1056,7 +1056,8 @@ Public Class frmMovimientos_basucla_pesaje_inicial
                         bytTIPO_CONTROL_FACTURACION = TiposControlFacturacionTiquesBasculaENUM.SIN_CONTROL
                     End If
 
-                    bytTIPO_OPERADOR = CByte(.txtTipo_operador.SelectedValue)
+                    ' The blank row (no operator type, as for a producer without CUIT) is stored as NULL.
+                    If .txtTipo_operador.SelectedValue IsNot DBNull.Value Then bytTIPO_OPERADOR = CByte(.txtTipo_operador.SelectedValue)
                     strNUMERO_OPERADOR = .txtNumero_operador.Text
 
                     Dim intNUMERO_TIQUE As Integer = oTIQUES_BASCULA.ULTIMO_TIQUE(shoNUMERO_BASCULA) + 1

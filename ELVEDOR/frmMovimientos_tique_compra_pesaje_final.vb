@@ -256,8 +256,10 @@ Public Class frmMovimientos_tique_compra_pesaje_final
             Exit Sub
         End If
 
-        ' DBNull here means the blank row added in the constructor is still selected.
-        If txtTipo_operador.SelectedValue Is DBNull.Value Then
+        ' DBNull here means the blank row added in the constructor is still selected. Producers
+        ' without CUIT choose no operator type: the combo is disabled for them.
+        If CByte(txtTipo_productor.SelectedValue) <> TiposProductorMateriaPrimaENUM.Productor_sin_CUIT AndAlso
+            txtTipo_operador.SelectedValue Is DBNull.Value Then
             oMessageBox.MostrarError("Indique el tipo de operador INYM.", Me.Text, "Si es un producto no regulado indique Otros productos no regulados.")
             txtTipo_operador.Focus()
             Exit Sub

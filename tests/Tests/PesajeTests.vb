@@ -246,8 +246,14 @@ Public Class PesajeTests
       Dim f = Abrir("ELVEDOR_TEST_PESAJE_FINAL")
       Dim inicial = Elegir(f)
       Dim lote As String = Nothing
+      Dim sin_cuit = False
       Using d = Responder(Sub(x)
-                             If x.Name = "frmMovimientos_tique_compra_pesaje_final" Then
+                             If x.Name = "frmMovimientos_tique_compra_pesaje_final" AndAlso sin_cuit Then
+                                Control(Of ComboBox)(x, "txtTipo_operador").SelectedIndex = 0
+                                Control(Of ComboBox)(x, "txtTipo_productor").SelectedValue = CByte(Module2.TiposProductorMateriaPrimaENUM.Productor_sin_CUIT)
+                                Grabar(x, "txtNumero_proveedor", "", "txtPeso_salida", "5700")
+                                If x.Visible Then Pulsar(x, "cmdCancelar")
+                             ElseIf x.Name = "frmMovimientos_tique_compra_pesaje_final" Then
                                 lote = Control(Of TextBox)(x, "txtNumero_lote").Text
                                 Control(Of ComboBox)(x, "txtTipo_productor").SelectedValue = CByte(Module2.TiposProductorMateriaPrimaENUM.Proveedor)
                                 Pulsar(x, "cmdBuscarProveedor")
@@ -268,6 +274,14 @@ Public Class PesajeTests
          Boton(f, "PesajeFinalTiqueBasculaInternoToolStripButton1")
          Assert.Equal(3, d.Mensajes.Count)
          Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(2))
+         ' A producer without CUIT takes no operator type (its combo, disabled, on the blank row): the dialog saves too, and the licence refuses it.
+         sin_cuit = True
+         d.Formularios.RemoveAll(Function(x) x.Name = "frmMovimientos_tique_compra_pesaje_final")
+         Boton(f, "PesajeFinalTiqueBasculaCompraToolStripButton1")
+         Assert.Equal(6, d.Mensajes.Count)
+         Assert.StartsWith("No especificó el número de chacra.", d.Mensajes(3))
+         Assert.Equal("A continuación seleccione el almacén de destino.", d.Mensajes(4))
+         Assert.StartsWith("La fecha excede la licencia de uso.", d.Mensajes(5))
          ' The dialogs the licence refused stay undisposed; left to Mono's finalizer, their Dispose stalls the runner's end.
          For Each x In d.Formularios
             x.Dispose()

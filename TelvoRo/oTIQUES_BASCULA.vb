@@ -1026,7 +1026,8 @@ Public Class oTIQUES_BASCULA
   End Function
 
   ''' <summary>
-  ''' The same direct conversion applies. The total is NULL whenever the crew cost was cleared.
+  ''' The total is NULL whenever the crew cost was cleared; like SELECT_COSTO_CUADRILLERO, that
+  ''' gives Decimal.MinValue.
   ''' </summary>
   Public Shared Function SELECT_IMPORTE_TOTAL_CUADRILLERO(ByVal registro As Int32) As Decimal
     Dim importe_total_cuadrillero As Decimal
@@ -1035,7 +1036,8 @@ Public Class oTIQUES_BASCULA
       Using CMD As New SqlClient.SqlCommand("SELECT IMPORTE_TOTAL_CUADRILLERO FROM TIQUES_BASCULA WHERE REGISTRO_CUIT = @REGISTRO_CUIT AND REGISTRO = @REGISTRO", SQL_CONEXION)
         CMD.Parameters.AddWithValue("@REGISTRO_CUIT", mDB.REGISTRO_CUIT)
         CMD.Parameters.AddWithValue("@REGISTRO", registro)
-        importe_total_cuadrillero = CMD.ExecuteScalar
+        Dim total As Object = CMD.ExecuteScalar
+        importe_total_cuadrillero = If(total Is DBNull.Value, Decimal.MinValue, total)
       End Using
     End Using
     Return importe_total_cuadrillero

@@ -290,6 +290,18 @@ Public Class TiquesCompraTests
       Assert.Equal({"Importe por kg inválido.", "Proceso concluido."}, d.Mensajes.Skip(2))
       Assert.Equal({4280D, 3600D}, registros.Select(Function(r) CDec(Estacion.Columna("TIQUES_BASCULA", r, "IMPORTE_PAGADO_CUADRILLERO"))))
       Assert.Equal(registros, Estacion.Lista(f))
+      ' With its crew cost cleared, the second has no crew total: the payment leaves it out and says so.
+      BaseDatos.EnTransaccion(Sub(trs) oTIQUES_BASCULA.UPDATE_COSTO_CUADRILLERO(trs, registros(1), Decimal.MinValue, Nothing, Nothing, Module2.TiposCostoCuadrilleroENUM.Otro))
+      Estacion.Elegir(f, registros(1))
+      respuesta = Luego(Sub(o)
+                           Control(Of TextBox)(o, "txtImporte_unitario").Text = "0,5"
+                           Control(Of TextBox)(o, "txtDescripcion").Text = "COSECHA NOVIEMBRE"
+                           Pulsar(o, "cmdGrabar")
+                        End Sub)
+      Estacion.Opcion(f, "PagoServicioDeCosechaToolStripMenuItem").PerformClick()
+      Assert.StartsWith("El importe total de costo de cosecha en el tique Nº 01-00000002 es inferior al pago establecido.", d.Mensajes(4))
+      Assert.Equal({"Proceso concluido."}, d.Mensajes.Skip(5))
+      Assert.Equal(3600D, CDec(Estacion.Columna("TIQUES_BASCULA", registros(1), "IMPORTE_PAGADO_CUADRILLERO")))
    End Sub
 
    <Fact>

@@ -8,16 +8,27 @@ Imports Xunit
 ''' </summary>
 Public Class TesoreriaTests
 
-   <Fact>
-   Public Sub Una_transaccion_con_todos_los_valores_se_graba_modifica_y_borra()
-      Tesoreria.Empresa("ELVEDOR_TEST_TESORERIA")
+   ''' <summary>A company with the entry tables and the treasury transactions' table.</summary>
+   Private Shared Sub Transacciones(nombre As String)
+      Tesoreria.Empresa(nombre)
       BaseDatos.EnTransaccion(Sub(trs)
                                  Tesoreria.CrearTablasAsientos(trs)
                                  oTRANSACCIONES_TESORERIA.CREATE(trs)
                               End Sub)
-      Dim ds = Tesoreria.ValoresDeUnAsiento()
+   End Sub
+
+   ''' <summary>Receipt 1-numero of 1000 from supplier 7 with these values, through oTRANSACCIONES_TESORERIA.INSERT; its registro.</summary>
+   Private Shared Function Grabar(numero As Integer, descripcion As String, ds As DataSetASIENTOS_TESORERIA) As Integer
       Dim registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 15, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "COBRO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, ds))
+      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, numero, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", descripcion, 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, ds))
+      Return registro
+   End Function
+
+   <Fact>
+   Public Sub Una_transaccion_con_todos_los_valores_se_graba_modifica_y_borra()
+      Transacciones("ELVEDOR_TEST_TESORERIA")
+      Dim ds = Tesoreria.ValoresDeUnAsiento()
+      Dim registro = Grabar(15, "COBRO VARIOS", ds)
 
       Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
       Assert.Equal(1000D, oASIENTOS_TESORERIA.SELECT_IMPORTE_TOTAL(0, asiento))
@@ -154,18 +165,13 @@ Public Class TesoreriaTests
    ''' </summary>
    <Fact>
    Public Sub Un_cheque_propio_cobrado_o_anulado_cuenta_aunque_el_siguiente_del_asiento_no_lo_este()
-      Tesoreria.Empresa("ELVEDOR_TEST_CHEQUES_PROPIOS")
-      BaseDatos.EnTransaccion(Sub(trs)
-                                 Tesoreria.CrearTablasAsientos(trs)
-                                 oTRANSACCIONES_TESORERIA.CREATE(trs)
-                              End Sub)
+      Transacciones("ELVEDOR_TEST_CHEQUES_PROPIOS")
       Dim ds = Tesoreria.ValoresDeUnAsiento()
       Dim cp = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.NewASIENTOS_TESORERIA_CHEQUES_PROPIOSRow
       cp.ItemArray = ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS(0).ItemArray
       cp.NUMERO_CHEQUE = "1002" : cp.DEPOSITO_NOMBRE_BANCO = "BANCO DE LA NACION ARGENTINA"
       ds.ASIENTOS_TESORERIA_CHEQUES_PROPIOS.AddASIENTOS_TESORERIA_CHEQUES_PROPIOSRow(cp)
-      Dim registro As Integer
-      BaseDatos.EnTransaccion(Sub(trs) registro = oTRANSACCIONES_TESORERIA.INSERT(trs, #2024-03-05#, "RECIBO", "1.1", "X", 1, 16, Integer.MinValue, 7, 1, "20111111112", "PROVEEDOR UNO", "PAGO VARIOS", 1000D, 0D, mTiposGeneral.TiposMonedaENUM.PESOS, 1D, 1, ds))
+      Dim registro = Grabar(16, "PAGO VARIOS", ds)
       Dim asiento = oASIENTOS_TESORERIA.SELECT_REGISTRO(mTiposGeneral.TiposMovimientosTesoreriaENUM.Transaccion, 0, registro)
       Assert.False(oASIENTOS_TESORERIA.SELECT_EXISTE_CHEQUES_PROPIOS_DEBITADOS(0, asiento))
       Assert.Equal("BANCO DE LA NACION ARGENTINA", Tesoreria.Valor("SELECT DEPOSITO_NOMBRE_BANCO FROM ASIENTOS_TESORERIA_CHEQUES_PROPIOS WHERE NUMERO_CHEQUE = '1002'"))
